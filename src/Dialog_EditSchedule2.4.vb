@@ -704,4 +704,10 @@ Partial Public Class Dialog_EditSchedule2
     Private Sub CheckBox_Repeat_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox_Repeat.CheckedChanged
 
     End Sub
+
+    Private Sub ComboBox_StartTime_To_DataSet()
+    End Sub
+
+    Private Sub ComboBox_EndTime_To_DataSet()
+    End Sub
 End Class

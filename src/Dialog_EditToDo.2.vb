@@ -453,4 +453,7 @@ Partial Public Class Dialog_EditToDo
 
     End Sub
 
+    Public Overloads Sub ShowDialog(ByVal int_Kind As Integer, ByVal lng_ID As Long, ByVal dat_PickUp As Date, ByVal lng_Display_Order As Long, ByVal int_ToDo_Check As Integer, ByVal dat_ToDoBaseDate As Date, ByVal SLocation As System.Drawing.Point)
+    End Sub
+
 End Class

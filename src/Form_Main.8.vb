@@ -508,4 +508,10 @@ Partial Public Class Form_Main
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
 
     End Sub
+
+    Private Sub Unit_ID_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_Dat_N As Integer, ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer, ByRef dat_Pick As Date, ByVal ScBox As St_ScheduleBox)
+    End Sub
+
+    Private Sub ToDo_Unit_ID_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_Dat_N As Integer, ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer, ByRef dat_Pick As Date, ByVal TDBox As St_ToDoBox, ByRef lng_Display_Order As Long, ByRef int_ToDo_Check As Integer, ByRef dat_BaseDate As Date)
+    End Sub
 End Class

@@ -1448,4 +1448,10 @@ Err_Timer1_Tick:
         MouseOut()
     End Sub
 
+    Private Sub Unit_ID_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_Dat_N As Integer, ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer, ByRef dat_Pick As Date, ByVal ScBox As St_ScheduleBox)
+    End Sub
+
+    Private Sub Draw_Scale2(ByVal img As Image, ByVal dat_P As Date, ByVal int_Brink As Integer)
+    End Sub
+
 End Class

@@ -308,6 +308,12 @@ Module Module1
 
     Public Const lng_G_RepeatLimit As Integer = 3000
 
+    Public Const c_int_G_DisplayModeBoth As Integer = 0
+    Public Const c_int_G_DisplayModeSchedule As Integer = 1
+    Public Const c_int_G_DisplayModeToDo As Integer = 2
+    Public Const c_int_G_DisplayModeBigCal As Integer = 3
+    Public Const c_int_G_Dialog_Mode_New As Integer = 0
+
     Public int_G_ToDo_Sort_Priority As Integer = 0
     Public int_G_ToDo_Sort_Checked As Integer = 0
     ''' <summary>
@@ -2554,6 +2560,9 @@ L_END:
             If bol_G_Trace1 Then myLog.Flush()
             If bol_G_Trace2 Then myLog2.Flush()
         End If
+    End Sub
+
+    Public Sub DB_Schedule_Unit_RepeatWrite(ByVal int_Mode As Integer, ByRef lng_Count As Long, ByVal rs_S As rs_Schedule, ByVal int_UpdateMode As Integer, ByVal dat_Update As Date)
     End Sub
 
 End Module

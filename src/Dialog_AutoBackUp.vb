@@ -1,0 +1,3 @@
+Public Class Dialog_AutoBackUp
+    Inherits System.Windows.Forms.Form
+End Class

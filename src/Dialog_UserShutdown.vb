@@ -1,0 +1,3 @@
+Public Class Dialog_UserShutdown
+    Inherits System.Windows.Forms.Form
+End Class
