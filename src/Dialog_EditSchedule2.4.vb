@@ -705,9 +705,110 @@ Partial Public Class Dialog_EditSchedule2
 
     End Sub
 
+    ''' <summary>
+    ''' The reverse of ComboBox_DateTime_Set for the start: the day stays, and the end is only
+    ''' touched when it would no longer come after the start.
+    ''' </summary>
     Private Sub ComboBox_StartTime_To_DataSet()
+        rs_S.StartTime = rs_S.StartTime.Date.AddHours(ComboBox_StartHour.SelectedIndex).AddMinutes(ComboBox_StartMinute.SelectedIndex)
+        If rs_S.EndTime <= rs_S.StartTime Then
+            Call ComboBox_EndTime_To_DataSet()
+        Else
+            Call Draw_Cursor(PictureBox_TrackBar, rs_S.StartTime.Date)
+        End If
     End Sub
 
+    ''' <summary>
+    ''' The end is read as the start day or the next day (ComboBox_EndDay) plus hour and minute. An
+    ''' end not after the start becomes the start plus one minute, as the hour handlers do.
+    ''' </summary>
     Private Sub ComboBox_EndTime_To_DataSet()
+        rs_S.EndTime = rs_S.StartTime.Date.AddDays(ComboBox_EndDay.SelectedIndex).AddHours(ComboBox_EndHour.SelectedIndex).AddMinutes(ComboBox_EndMinute.SelectedIndex)
+        If rs_S.EndTime <= rs_S.StartTime Then
+            rs_S.EndTime = rs_S.StartTime.AddMinutes(1)
+            Call ComboBox_DateTime_Set()
+        End If
+        Call Draw_Cursor(PictureBox_TrackBar, rs_S.StartTime.Date)
+    End Sub
+
+    ''' <summary>
+    ''' A day picked on the calendar moves the schedule there with its time of day and length. The
+    ''' repeat end is kept on or after it without the picker switching repetition on.
+    ''' </summary>
+    Private Sub PictureBox_Cal_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox_Cal.MouseClick
+        Dim int_Day As Integer
+        Dim ts As TimeSpan = rs_S.EndTime.Subtract(rs_S.StartTime)
+
+        Call Cal_MouseClick(0, int_G_CalMode, int_Day, dat_G_Cal, PictureBox_Cal, PBoxCal_img0, e.X, e.Y)
+        If int_Day <> 0 Then
+            rs_S.StartTime = dat_G_Cal.Date.Add(rs_S.StartTime.TimeOfDay)
+            rs_S.EndTime = rs_S.StartTime.Add(ts)
+            If int_G_Kind = 0 Then
+                Call Label_Set(dat_G_Cal)
+                If DateTimePicker_Repeat.Value.Date < dat_G_Cal Then
+                    bol_G_FormLoad = True
+                    DateTimePicker_Repeat.Value = dat_G_Cal
+                    bol_G_FormLoad = False
+                End If
+            End If
+            Call Draw_Cursor(PictureBox_TrackBar, rs_S.StartTime.Date)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Dragging with the left button moves the start marker (its right edge is the start), the end
+    ''' marker (its left edge is the end; the lower row is the next day) or the bar, which moves
+    ''' the start and keeps the length. Times go in 10-minute steps on the start's day, and the
+    ''' start stays before the end. The first move with the button held picks what is dragged.
+    ''' </summary>
+    Private Sub PictureBox_TrackBar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox_TrackBar.MouseMove
+        Static int_Off As Integer
+        Dim sng_H As Single = (PBox_img.Width - CursorStart.DX - CursorEnd.DX - 4) / 24
+        Dim int_Min As Integer
+        Dim dat_New As Date
+
+        If e.Button <> Windows.Forms.MouseButtons.Left Then
+            bol_HitCursorStart = False
+            bol_HitCursorEnd = False
+            bol_HitCursorBody0 = False
+            bol_HitCursorBody1 = False
+            Exit Sub
+        End If
+        If Not (bol_HitCursorStart Or bol_HitCursorEnd Or bol_HitCursorBody0 Or bol_HitCursorBody1) Then
+            ' The markers are drawn over the bar, so they are tried first.
+            bol_HitCursorStart = New Rectangle(CursorStart.X, CursorStart.Y, CursorStart.DX, CursorStart.DY).Contains(e.Location)
+            bol_HitCursorEnd = Not bol_HitCursorStart And New Rectangle(CursorEnd.X, CursorEnd.Y, CursorEnd.DX, CursorEnd.DY).Contains(e.Location)
+            bol_HitCursorBody0 = Not (bol_HitCursorStart Or bol_HitCursorEnd) And New Rectangle(CursorBody0.X, CursorBody0.Y, CursorBody0.DX, CursorBody0.DY).Contains(e.Location)
+            bol_HitCursorBody1 = Not (bol_HitCursorStart Or bol_HitCursorEnd Or bol_HitCursorBody0) And New Rectangle(CursorBody1.X, CursorBody1.Y, CursorBody1.DX, CursorBody1.DY).Contains(e.Location)
+            If Not (bol_HitCursorStart Or bol_HitCursorEnd Or bol_HitCursorBody0 Or bol_HitCursorBody1) Then Exit Sub
+            ' The distance from the pointer to the line it drags, so the line does not jump.
+            If bol_HitCursorEnd Then
+                int_Off = CursorEnd.X - e.X
+            Else
+                int_Off = CursorStart.X + CursorStart.DX - e.X
+            End If
+        End If
+        ' The line is at CursorStart.DX plus hours times sng_H. Example: 22.9 px per hour and a
+        ' line at 60 + 206 give 9 h, so 540 minutes.
+        int_Min = CInt((e.X + int_Off - CursorStart.DX) / sng_H * 6) * 10
+        If int_Min < 0 Then int_Min = 0
+        If bol_HitCursorEnd Then
+            If int_Min > 1440 Then int_Min = 1440
+            dat_New = rs_S.StartTime.Date.AddMinutes(int_Min)
+            ' Below the middle between the two rows (y 28 and 42) is the next day.
+            If e.Y > 35 Then dat_New = dat_New.AddDays(1)
+            If dat_New > rs_S.StartTime Then rs_S.EndTime = dat_New
+        Else
+            If int_Min > 1430 Then int_Min = 1430
+            dat_New = rs_S.StartTime.Date.AddMinutes(int_Min)
+            If bol_HitCursorStart Then
+                If dat_New < rs_S.EndTime Then rs_S.StartTime = dat_New
+            Else
+                rs_S.EndTime = dat_New.Add(rs_S.EndTime.Subtract(rs_S.StartTime))
+                rs_S.StartTime = dat_New
+            End If
+        End If
+        Call ComboBox_DateTime_Set()
+        Call Draw_Cursor(PictureBox_TrackBar, rs_S.StartTime.Date)
     End Sub
 End Class

@@ -509,7 +509,25 @@ Partial Public Class Form_Main
 
     End Sub
 
+    ''' <summary>
+    ''' The schedule box under the point (image coordinates of PictureBox1), as Box_Picker finds
+    ''' it. dat_Pick is the day column and time of day under the point, to the minute.
+    ''' </summary>
     Private Sub Unit_ID_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_Dat_N As Integer, ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer, ByRef dat_Pick As Date, ByVal ScBox As St_ScheduleBox)
+        Dim int_Col As Integer
+        Dim int_Min As Integer
+
+        Call Box_Picker(int_X, int_Y, ScBox.int_X, ScBox.int_Y, ScBox.int_DX, ScBox.int_DY, ScBox.lng_Schedule_ID, ScBox.lng_Schedule_Unit_ID, ScBox.int_SRepeatCheck, _
+                        lng_Schedule_ID, lng_Unit_ID, int_SRepeat)
+        ' Columns and hours as Set_ScheduleBox lays them out: days after the scale, hour h at
+        ' int_G_TimePitch * h + 18.
+        int_Col = Int((int_X - lng_G_ScaleWidth) / ((PictureBox1.Width - lng_G_ScaleWidth - 16) / int_Dat_N))
+        If int_Col < 0 Then int_Col = 0
+        If int_Col > int_Dat_N - 1 Then int_Col = int_Dat_N - 1
+        int_Min = Int((int_Y - 18) * 60 / int_G_TimePitch)
+        If int_Min < 0 Then int_Min = 0
+        If int_Min > 1439 Then int_Min = 1439
+        dat_Pick = dat_G_Cal.Date.AddDays(int_Col).AddMinutes(int_Min)
     End Sub
 
     Private Sub ToDo_Unit_ID_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_Dat_N As Integer, ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer, ByRef dat_Pick As Date, ByVal TDBox As St_ToDoBox, ByRef lng_Display_Order As Long, ByRef int_ToDo_Check As Integer, ByRef dat_BaseDate As Date)

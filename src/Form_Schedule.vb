@@ -1448,10 +1448,60 @@ Err_Timer1_Tick:
         MouseOut()
     End Sub
 
+    ''' <summary>
+    ''' The bar under the point (timeline coordinates), as Box_Picker finds it. dat_Pick is
+    ''' dat_G_P's day at the time under the point, to the minute.
+    ''' </summary>
     Private Sub Unit_ID_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_Dat_N As Integer, ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer, ByRef dat_Pick As Date, ByVal ScBox As St_ScheduleBox)
+        Dim int_Min As Integer
+
+        Call Box_Picker(int_X, int_Y, ScBox.int_X, ScBox.int_Y, ScBox.int_DX, ScBox.int_DY, ScBox.lng_Schedule_ID, ScBox.lng_Schedule_Unit_ID, ScBox.int_SRepeatCheck, _
+                        lng_Schedule_ID, lng_Unit_ID, int_SRepeat)
+        ' Hour h is at int_G_TimePitch * h + int_G_Offset_Left + 10, as in Set_ScheduleBox.
+        int_Min = Int((int_X - int_G_Offset_Left - 10) * 60 / int_G_TimePitch)
+        If int_Min < 0 Then int_Min = 0
+        If int_Min > 1439 Then int_Min = 1439
+        dat_Pick = dat_G_P.Date.AddMinutes(int_Min)
     End Sub
 
+    ''' <summary>
+    ''' The opaque ground under the bars: a light yellow band with the hours centred on their lines
+    ''' and quarter-hour ticks, hour lines at the bars' x (int_G_TimePitch * h + int_G_Offset_Left
+    ''' + 10), and, in blink phase 0, the current time in red, down the whole height when dat_P is
+    ''' today.
+    ''' </summary>
     Private Sub Draw_Scale2(ByVal img As Image, ByVal dat_P As Date, ByVal int_Brink As Integer)
+        Dim g As Graphics = Graphics.FromImage(img)
+        Dim int_H, int_X, int_Q, int_L As Integer
+        Dim str_H As String
+
+        g.Clear(PictureBox_Gr.BackColor)
+        g.FillRectangle(Brushes.LightYellow, 0, 0, img.Width, lng_G_ScaleHeight)
+        g.DrawLine(Pens.Gray, 0, lng_G_ScaleHeight, img.Width, lng_G_ScaleHeight)
+        For int_H = 0 To 24
+            int_X = int_G_TimePitch * int_H + int_G_Offset_Left + 10
+            g.DrawLine(Pens.Gray, int_X, lng_G_ScaleHeight, int_X, img.Height)
+            str_H = int_H & ":00"
+            stringSize_Scale = g.MeasureString(str_H, font_Scale)
+            g.DrawString(str_H, font_Scale, Brushes.Black, int_X - stringSize_Scale.Width / 2, 2)
+            If int_H < 24 Then
+                ' 5, 10 and 5 px ticks at a quarter, a half and three quarters of the hour.
+                For int_Q = 1 To 3
+                    int_L = 5
+                    If int_Q = 2 Then int_L = 10
+                    g.DrawLine(Pens.Gray, int_X + int_G_TimePitch * int_Q \ 4, lng_G_ScaleHeight - int_L, int_X + int_G_TimePitch * int_Q \ 4, lng_G_ScaleHeight)
+                Next
+            End If
+        Next
+        If int_Brink = 0 Then
+            int_X = int_G_TimePitch * (Now.Hour + Now.Minute / 60) + int_G_Offset_Left + 10
+            If dat_P.Date = Today Then
+                g.DrawLine(Pens.Red, int_X, 0, int_X, img.Height)
+            Else
+                g.DrawLine(Pens.Red, int_X, 0, int_X, lng_G_ScaleHeight)
+            End If
+        End If
+        g.Dispose()
     End Sub
 
 End Class

@@ -2562,7 +2562,98 @@ L_END:
         End If
     End Sub
 
+    ''' <summary>
+    ''' The hit test of the views' Unit_ID_Picker over the parallel arrays of their boxes: the last
+    ''' box that holds the point, edges included, gives its Schedule_ID, Unit_ID and SRepeatCheck;
+    ''' with none, all three are 0. Slots with Unit_ID 0, such as the spare last one, are passed
+    ''' over.
+    ''' </summary>
+    Sub Box_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_BX() As Integer, ByVal int_BY() As Integer, ByVal int_DX() As Integer, ByVal int_DY() As Integer, _
+                   ByVal lng_BSchedule_ID() As Long, ByVal lng_BUnit_ID() As Long, ByVal int_BSRepeat() As Integer, _
+                   ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer)
+        Dim int_I As Integer
+
+        lng_Schedule_ID = 0
+        lng_Unit_ID = 0
+        int_SRepeat = 0
+        For int_I = 0 To lng_BUnit_ID.Length - 1
+            If lng_BUnit_ID(int_I) > 0 And int_BX(int_I) <= int_X And int_X <= int_BX(int_I) + int_DX(int_I) And _
+               int_BY(int_I) <= int_Y And int_Y <= int_BY(int_I) + int_DY(int_I) Then
+                lng_Schedule_ID = lng_BSchedule_ID(int_I)
+                lng_Unit_ID = lng_BUnit_ID(int_I)
+                int_SRepeat = int_BSRepeat(int_I)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Counts in lng_Count the days of rs_S's occurrences from StartTime's day to RepeatEndDate's
+    ''' day: StartTime's day alone without repetition; every Cycle days, weeks, months or years
+    ''' counted from StartTime's day (ARepeatCheck), so that a monthly 31st falls on 30 April; or
+    ''' each day whose month bit is set in WeekMonth and whose weekday's mask (Sun..Sat, bit 0 for
+    ''' the first such weekday of the month, bit 4 for the fifth) holds its week (WeekCheck). With
+    ''' int_UpdateMode above 0, days before dat_Update's day are left out, as
+    ''' DB_Schedule_Unit_AllDelete keeps their units. Mode 0 also writes one unit per day, at most
+    ''' lng_G_RepeatLimit, each with rs_S's time of day, length and alarm lead.
+    ''' </summary>
     Public Sub DB_Schedule_Unit_RepeatWrite(ByVal int_Mode As Integer, ByRef lng_Count As Long, ByVal rs_S As rs_Schedule, ByVal int_UpdateMode As Integer, ByVal dat_Update As Date)
+        Dim rs_U As rs_Schedule
+        Dim dat_Base As Date = rs_S.StartTime.Date
+        Dim dat_D As Date
+        Dim lng_K As Long = 0
+        Dim bol_Hit As Boolean
+        Dim lng_Week() As Long = {rs_S.Sun, rs_S.Mon, rs_S.Tue, rs_S.Wed, rs_S.Thu, rs_S.Fri, rs_S.Sat}
+
+        lng_Count = 0
+        If int_Mode = 0 Then bol_G_DataFileBusy = True
+        Do
+            bol_Hit = True
+            If rs_S.SRepeatCheck = 0 Then
+                If lng_K > 0 Then Exit Do
+                dat_D = dat_Base
+            ElseIf rs_S.ARepeatCheck > 0 Then
+                ' Each date is counted from the first one, never from the one before. A step past
+                ' the year 9999 ends the list.
+                Try
+                    Select Case rs_S.Unit
+                        Case 1
+                            dat_D = dat_Base.AddDays(7 * rs_S.Cycle * lng_K)
+                        Case 2
+                            dat_D = dat_Base.AddMonths(rs_S.Cycle * lng_K)
+                        Case 3
+                            dat_D = dat_Base.AddYears(rs_S.Cycle * lng_K)
+                        Case Else
+                            dat_D = dat_Base.AddDays(rs_S.Cycle * lng_K)
+                    End Select
+                Catch ex As ArgumentOutOfRangeException
+                    Exit Do
+                End Try
+            ElseIf rs_S.WeekCheck > 0 Then
+                dat_D = dat_Base.AddDays(lng_K)
+                bol_Hit = (rs_S.WeekMonth And (1 << (dat_D.Month - 1))) <> 0 And _
+                          (lng_Week(dat_D.DayOfWeek) And (1 << ((dat_D.Day - 1) \ 7))) <> 0
+            Else
+                Exit Do
+            End If
+            If rs_S.SRepeatCheck > 0 And dat_D > rs_S.RepeatEndDate.Date Then Exit Do
+            If int_UpdateMode > 0 And dat_D < dat_Update.Date Then bol_Hit = False
+            If bol_Hit Then
+                lng_Count = lng_Count + 1
+                If int_Mode = 0 And lng_Count <= lng_G_RepeatLimit Then
+                    rs_U = rs_S
+                    rs_U.StartTime = dat_D.Add(rs_S.StartTime.TimeOfDay)
+                    rs_U.EndTime = rs_U.StartTime.Add(rs_S.EndTime.Subtract(rs_S.StartTime))
+                    rs_U.AlarmTime1 = rs_U.StartTime.Add(rs_S.AlarmTime1.Subtract(rs_S.StartTime))
+                    rs_U.AlarmTime2 = rs_U.StartTime.Add(rs_S.AlarmTime2.Subtract(rs_S.StartTime))
+                    Call DB_Schedule_Unit_Buffer(rs_U)
+                End If
+            End If
+            lng_K = lng_K + 1
+        Loop
+        If int_Mode = 0 Then
+            If lng_Count > 0 Then Call DB_Schedule_UnitBufferAllWrite()
+            bol_G_DataFileBusy = False
+        End If
     End Sub
 
 End Module
