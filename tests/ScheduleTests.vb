@@ -147,14 +147,15 @@ Public Class ScheduleTests
     <Fact>
     Public Sub New_schedule_from_the_main_window_button()
         App.Start()
-        Dim dat_Now As Date
+        Dim dat_Now(1) As Date
         App.Ui(Sub()
-                   dat_Now = Now
+                   dat_Now(0) = Now
                    F.Form_Main.Button_NewSchedule.PerformClick()
+                   dat_Now(1) = Now
                End Sub)
         SaveAs("i4 button")
         Dim r = Units("i4 button").Rows.Cast(Of DataRow)().Single()
-        Assert.Equal(dat_Now.Date.AddHours(dat_Now.Hour).AddMinutes(dat_Now.Minute \ 10 * 10), CDate(r("StartTime")))
+        Assert.Contains(CDate(r("StartTime")), dat_Now.Select(Function(d) d.Date.AddHours(d.Hour).AddMinutes(d.Minute \ 10 * 10)))
         Assert.Equal(CDate(r("StartTime")).AddHours(1), CDate(r("EndTime")))
         Assert.Equal(1L, App.Query("SELECT COUNT(*) FROM Schedule WHERE Schedule_ID = " & r("Schedule_ID")).Rows(0)(0))
     End Sub
