@@ -1,3 +1,5 @@
+''' <summary>
+''' Asks before the program ends; OK (終了) returns OK, and the caller ends the program.
+''' </summary>
 Public Class Dialog_UserShutdown
-    Inherits System.Windows.Forms.Form
 End Class

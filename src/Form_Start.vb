@@ -64,6 +64,9 @@ Public Class Form_Start
         Call DB_Unit_ReFitAlarm()
         Call ToDo_Shift_Check(Today)
 
+        '付箋の読込
+        Call Fusen_Load()
+
         '画面表示
         Form_Main.Show()
         reg_Sfusen = Registry.CurrentUser.OpenSubKey(str_G_Reg & CStr(lng_G_Ver), False)
