@@ -155,7 +155,7 @@ Public Class ScheduleTests
                End Sub)
         SaveAs("i4 button")
         Dim r = Units("i4 button").Rows.Cast(Of DataRow)().Single()
-        Assert.Contains(CDate(r("StartTime")), dat_Now.Select(Function(d) d.Date.AddHours(d.Hour).AddMinutes(d.Minute \ 10 * 10)))
+        Assert.Contains(CDate(r("StartTime")), dat_Now.Select(Function(d) d.Date.AddHours(d.Hour).AddMinutes((d.Minute \ 10) * 10)))
         Assert.Equal(CDate(r("StartTime")).AddHours(1), CDate(r("EndTime")))
         Assert.Equal(1L, App.Query("SELECT COUNT(*) FROM Schedule WHERE Schedule_ID = " & r("Schedule_ID")).Rows(0)(0))
     End Sub
