@@ -1,3 +1,5 @@
+Imports Microsoft.Win32
+
 Partial Public Class Dialog_EditToDo
     Inherits System.Windows.Forms.Form
 
@@ -454,6 +456,48 @@ Partial Public Class Dialog_EditToDo
     End Sub
 
     Public Overloads Sub ShowDialog(ByVal int_Kind As Integer, ByVal lng_ID As Long, ByVal dat_PickUp As Date, ByVal lng_Display_Order As Long, ByVal int_ToDo_Check As Integer, ByVal dat_ToDoBaseDate As Date, ByVal SLocation As System.Drawing.Point)
+        Dim cc As RegistryKey
+        cc = Registry.CurrentUser.OpenSubKey(str_G_Reg & lng_G_Ver, True)
+        If cc Is Nothing Then cc = Registry.CurrentUser.CreateSubKey(str_G_Reg & lng_G_Ver)
+        int_G_Updatemethod = CInt(cc.GetValue("Updatemethod", 0))
+        cc.Close()
+        int_G_Kind = int_Kind
+        lng_G_ID = lng_ID
+        lng_G_Display_Order = lng_Display_Order
+        int_G_ToDo_Check = int_ToDo_Check
+        dat_G_ToDoBaseDate = dat_ToDoBaseDate.Date
+        ' Load puts this into DateTimePicker_UpdateDate, so it must be a real date.
+        dat_G_UpdateDate = dat_PickUp.Date
+        'データ初期化
+        rs_T.Clear()
+        rs_T.ToDo_Mode = 1
+        If int_G_Kind = 0 Then
+            rs_T.Schedule_ID = lng_ID
+        Else
+            rs_T.Unit_ID = lng_ID
+        End If
+        If lng_ID > 0 Then
+            Call DB_Schedule_Read(int_G_Kind, rs_T)
+            bol_G_TanpinToDo_Editting = True
+            '繰越ToDo：基準日が表示日より前（くり返し全体は除く）
+            bol_G_KurikoshiMode = dat_G_ToDoBaseDate < dat_PickUp.Date And (int_G_Kind <> 0 Or rs_T.SRepeatCheck = 0)
+            If bol_G_KurikoshiMode Then
+                ' The Schedule row keeps the first date; the ToDo stays on the day it was carried to.
+                rs_T.StartTime = dat_PickUp.Date
+                rs_T.EndTime = dat_PickUp.Date
+            End If
+        Else
+            '新規登録時
+            ' A new ToDo starts unticked at the end of its day, whatever ToDo the menu was opened on.
+            lng_G_Display_Order = 0
+            int_G_ToDo_Check = 0
+            rs_T.StartTime = dat_PickUp.Date
+            rs_T.EndTime = dat_PickUp.Date
+            rs_T.RepeatEndDate = dat_PickUp.Date
+        End If
+        Me.Location = SLocation
+        ' Modeless: Load disables the other windows and FormClosed enables them again.
+        Me.Show()
     End Sub
 
 End Class

@@ -581,6 +581,24 @@ Partial Public Class Dialog_EditToDo
         End If
     End Sub
 #Region " [PictureBox_Cal] "
+    Private Sub PictureBox_Cal_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox_Cal.MouseClick
+        Dim int_Day As Integer
+        Call Cal_MouseClick(0, int_G_CalMode, int_Day, dat_G_Cal, PictureBox_Cal, PBoxCal_img0, e.X, e.Y)
+        '日付（または今日）を選んだ時、ToDoをその日へ
+        If int_Day <> 0 Then
+            rs_T.StartTime = dat_G_Cal.Date
+            rs_T.EndTime = dat_G_Cal.Date
+            If int_G_Kind = 0 Then
+                Call Label_Set(dat_G_Cal)
+                ' As in Load: the flag keeps DateTimePicker_Repeat_ValueChanged from switching repeat on.
+                If DateTimePicker_Repeat.Value.Date < dat_G_Cal Then
+                    bol_G_FormLoad = True
+                    DateTimePicker_Repeat.Value = dat_G_Cal
+                    bol_G_FormLoad = False
+                End If
+            End If
+        End If
+    End Sub
     Private Sub PictureBox_Cal_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox_Cal.MouseLeave
         Call Draw_Cal_img(int_G_CalMode, 1, dat_G_Cal, PictureBox_Cal, PBoxCal_img0)
     End Sub
