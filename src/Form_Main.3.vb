@@ -212,8 +212,6 @@ Partial Public Class Form_Main
 
         If bol_G_Trace = True Then zlog("Form_Main_Load End")
 
-        PictureBox2.ContextMenuStrip = ContextMenuStrip2
-
     End Sub
 
     Public Sub ContextMenuStrip_Set()

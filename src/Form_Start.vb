@@ -39,8 +39,20 @@ Public Class Form_Start
         '設定読込
         reg_Sfusen = Registry.CurrentUser.CreateSubKey(str_G_Reg & CStr(lng_G_Ver))
         int_G_Fusen_UnDelete = reg_Sfusen.GetValue("Fusen_UnDelete", 0)
+        int_G_ScheduleViewer_OnScreen = reg_Sfusen.GetValue("ScheduleViewer_OnScreen", 0)
+        int_G_ToDoViewer_OnScreen = reg_Sfusen.GetValue("ToDoViewer_OnScreen", 0)
+        int_G_ToDo_Sort_Priority = reg_Sfusen.GetValue("ToDo_Sort_Priority", 0)
+        int_G_ToDo_Sort_Checked = reg_Sfusen.GetValue("ToDo_Sort_Checked", 0)
+        size_G_Fusen = New Size(reg_Sfusen.GetValue("Fusen_Width", 200), reg_Sfusen.GetValue("Fusen_Height", 100))
+        int_G_Fusen_OnScreen = reg_Sfusen.GetValue("Fusen_OnScreen", 0)
+        int_G_Schedule_Fusen_TopMost = reg_Sfusen.GetValue("Schedule_Fusen_TopMost", 0)
+        int_G_Sound = reg_Sfusen.GetValue("Sound", 0)
+        int_G_Gradation = reg_Sfusen.GetValue("Gradation", 0)
+        int_G_IME_Mode = reg_Sfusen.GetValue("IME_Mode", 1)
+        int_G_WebHelp = reg_Sfusen.GetValue("WebHelp", 0)
+        int_G_AutoBackUp_Days = reg_Sfusen.GetValue("AutoBackUp_Days", int_GConst_PriorityA)
+        int_G_AutoBackUp_Dirs = reg_Sfusen.GetValue("AutoBackUp_Dirs", int_GConst_PriorityBase)
         reg_Sfusen.Close()
-        size_G_Fusen = New Size(200, 100)
 
         'ライセンス確認（DB_Read_Initより前）
         Call Check_License(int_L)
