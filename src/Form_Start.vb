@@ -23,7 +23,6 @@ Public Class Form_Start
 
     Private Sub Form_Start_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim int_L As Integer
-        Dim int_Ver As Integer
         Dim bol_New As Boolean
         Dim reg_Sfusen As RegistryKey
 
@@ -67,17 +66,7 @@ Public Class Form_Start
             Cm.CommandText = IO.File.ReadAllText(IO.Path.Combine(str_G_MyPath, str_SchemaFileName))
             Cm.ExecuteNonQuery()
         End If
-        Call DB_Read_Init(bol_New)
-        Call DB_Read_DataVer(int_Ver)
-        If int_Ver < lng_G_DataVer Then
-            Call Data_Processing()
-            Call DB_Write_DataVer(lng_G_DataVer)
-        End If
-        Call DB_Unit_ReFitAlarm()
-        Call ToDo_Shift_Check(Today)
-
-        '付箋の読込
-        Call Fusen_Load()
+        Call Data_Read(bol_New)
 
         '画面表示
         Form_Main.Show()
@@ -96,6 +85,26 @@ Public Class Form_Start
         dat_Day = Today
         Call Synchronization_Second()
         Timer1.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Reads the open data file, at start-up and after Data_Load: the tables, an older data
+    ''' version brought up, the alarms, the ToDos carried over to today, and the notes.
+    ''' </summary>
+    Private Sub Data_Read(ByVal bol_New As Boolean)
+        Dim int_Ver As Integer
+
+        Call DB_Read_Init(bol_New)
+        Call DB_Read_DataVer(int_Ver)
+        If int_Ver < lng_G_DataVer Then
+            Call Data_Processing()
+            Call DB_Write_DataVer(lng_G_DataVer)
+        End If
+        Call DB_Unit_ReFitAlarm()
+        Call ToDo_Shift_Check(Today)
+
+        '付箋の読込
+        Call Fusen_Load()
     End Sub
 
     Private Sub Form_Start_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

@@ -70,10 +70,10 @@ Public Module App
         Start()
     End Sub
 
-    ''' <summary>Reads the data file with SQL of the test's own.</summary>
-    Public Function Query(str_Sql As String) As DataTable
+    ''' <summary>Reads the data file (or another data file) with SQL of the test's own.</summary>
+    Public Function Query(str_Sql As String, Optional str_File As String = Nothing) As DataTable
         Dim dt As New DataTable()
-        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & DataFile)
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & If(str_File, DataFile))
             Using adp As New Mono.Data.Sqlite.SqliteDataAdapter(str_Sql, cn)
                 adp.Fill(dt)
             End Using
