@@ -72,7 +72,6 @@ Partial Public Class Form_Start
     ''' </summary>
     Public Sub Data_CSV_F_Load(ByVal str_File As String)
         Dim str_S(lng_GConst_CSVN + 1) As String
-        Dim str_Line As String
         Dim int_Cn As Integer
         Dim int_Err As Integer
         Dim lng_FNum As Long
@@ -83,13 +82,7 @@ Partial Public Class Form_Start
         Using sr As New IO.StreamReader(str_File)
             sr.ReadLine()
             While Not sr.EndOfStream
-                str_Line = sr.ReadLine()
-                Call CSV_Line_Check(str_Line, int_Err)
-                While int_Err = 1 And Not sr.EndOfStream
-                    str_Line = str_Line & vbCrLf & sr.ReadLine()
-                    Call CSV_Line_Check(str_Line, int_Err)
-                End While
-                Call CSV_Line(str_Line, str_S, int_Cn)
+                Call CSV_Line(CSV_ReadLine(sr), str_S, int_Cn)
                 Call StrD_Mid(str_S(10), int_Err)
                 Call StrD_Mid(str_S(11), int_Err)
                 rs.Clear()
@@ -128,12 +121,26 @@ Partial Public Class Form_Start
     End Sub
 
     ''' <summary>
+    ''' Reads one CSV line, joining the next lines while a quoted field runs on.
+    ''' </summary>
+    Private Function CSV_ReadLine(ByVal sr As IO.StreamReader) As String
+        Dim str_Line As String = sr.ReadLine()
+        Dim int_Err As Integer
+
+        Call CSV_Line_Check(str_Line, int_Err)
+        While int_Err = 1 And Not sr.EndOfStream
+            str_Line = str_Line & vbCrLf & sr.ReadLine()
+            Call CSV_Line_Check(str_Line, int_Err)
+        End While
+        Return str_Line
+    End Function
+
+    ''' <summary>
     ''' Replaces all ToDos with those of a CSV file: one ToDo per line, the date (yyyy/MM/dd) first,
     ''' then the memo in quotes. Lines whose date does not pass Date_Check are skipped.
     ''' </summary>
     Public Sub ToDo_FP_CSV_Load(ByVal str_File As String)
         Dim str_S(lng_GConst_CSVN + 1) As String
-        Dim str_Line As String
         Dim str_Memo As String
         Dim int_Cn As Integer
         Dim int_Err As Integer
@@ -142,13 +149,7 @@ Partial Public Class Form_Start
         Call DB_Unit_AllDelete(1)
         Using sr As New IO.StreamReader(str_File)
             While Not sr.EndOfStream
-                str_Line = sr.ReadLine()
-                Call CSV_Line_Check(str_Line, int_Err)
-                While int_Err = 1 And Not sr.EndOfStream
-                    str_Line = str_Line & vbCrLf & sr.ReadLine()
-                    Call CSV_Line_Check(str_Line, int_Err)
-                End While
-                Call CSV_Line(str_Line, str_S, int_Cn)
+                Call CSV_Line(CSV_ReadLine(sr), str_S, int_Cn)
                 Call Date_Check(str_S(0), int_Err)
                 If int_Err = 0 Then
                     str_Memo = str_S(1)
