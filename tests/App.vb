@@ -132,6 +132,14 @@ Public Module App
         Return frm
     End Function
 
+    ''' <summary>
+    ''' The open notes, in FNum order, from Form_Start's own list: Mono leaves a note out of
+    ''' Application.OpenForms for a moment while its fading opacity renews its window.
+    ''' </summary>
+    Public Function Notes() As List(Of Global.SYVOTRO.Form_Fusen)
+        Return Ui(Function() CType(GetType(Global.SYVOTRO.Form_Start).GetField("frm_F", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Global.SYVOTRO.My.MyProject.Forms.Form_Start), List(Of Global.SYVOTRO.Form_Fusen)).Where(Function(f) f IsNot Nothing AndAlso Not f.IsDisposed).ToList())
+    End Function
+
     ''' <summary>Answers the open message box (MsgBox) with r and returns its text.</summary>
     Public Function AnswerMsgBox(r As DialogResult) As String
         Dim frm As Form = Nothing

@@ -16,7 +16,11 @@ Public Class FileTests
                    rs.StartTime = dat_Start
                    rs.EndTime = dat_Start.AddHours(1)
                    rs.ToDoBaseDate = dat_Start.Date
+                   rs.AlarmTime1 = dat_Start
                    rs.Memo = str_Memo
+                   ' The editor's mapping of an unticked note box (FCheck 0).
+                   rs.FON = 1
+                   rs.FOFF = 1
                    Module1.DB_Schedule_Write(0, rs, 0)
                    Module1.DB_Schedule_Write(1, rs, 0)
                End Sub)
@@ -57,7 +61,7 @@ Public Class FileTests
     End Sub
 
     Private Shared Function Notes() As List(Of Form_Fusen)
-        Return App.Ui(Function() Application.OpenForms.OfType(Of Form_Fusen)().OrderBy(Function(f) f.lng_G_Fusen_ID).ToList())
+        Return App.Notes().OrderBy(Function(f) f.lng_G_Fusen_ID).ToList()
     End Function
 
     ''' <summary>A note from the main window's 新規 付箋 button, with a memo typed in.</summary>
@@ -157,7 +161,7 @@ Public Class FileTests
     Public Sub Save_then_load_drops_the_changes_made_between()
         App.Start()
         AddUnit(0, Today.AddDays(3).AddHours(8), "保存時の予定")
-        Dim lng_Kept = NewNote("保存時の付箋").lng_G_Fusen_ID
+        NewNote("保存時の付箋")
         Dim str_File = IO.Path.Combine(App.Home, "save.fsc")
         Dim ar As IAsyncResult = Nothing
         Dim d = OpenFiles(ar)
@@ -167,7 +171,7 @@ Public Class FileTests
         App.EndUi(ar)
 
         AddUnit(0, Today.AddDays(3).AddHours(11), "保存後の予定")
-        Dim lng_Later = NewNote("保存後の付箋").lng_G_Fusen_ID
+        NewNote("保存後の付箋")
         d = OpenFiles(ar)
         ar2 = App.BeginUi(Sub() d.Button_Load.PerformClick())
         AnswerFileDialog(d.OpenFileDialog1, str_File)
@@ -176,10 +180,11 @@ Public Class FileTests
 
         Assert.Contains("保存時の予定", Memos(0))
         Assert.DoesNotContain("保存後の予定", Memos(0))
-        Dim lst = Notes()
-        Assert.Contains(lng_Kept, lst.Select(Function(f) f.lng_G_Fusen_ID))
-        Assert.DoesNotContain(lng_Later, lst.Select(Function(f) f.lng_G_Fusen_ID))
-        Assert.Empty(App.Query("SELECT * FROM Fusen WHERE Fusen_ID = " & lng_Later).Rows)
+        ' The loaded file hands out the later note's ID again, so the notes are told by their memos.
+        Dim lst = App.Ui(Function() Notes().Select(Function(f) f.TextBox1.Text).ToList())
+        Assert.Contains("保存時の付箋", lst)
+        Assert.DoesNotContain("保存後の付箋", lst)
+        Assert.Empty(App.Query("SELECT * FROM Fusen WHERE FMemo = '保存後の付箋'").Rows)
     End Sub
 
     <Fact>
@@ -193,9 +198,11 @@ Public Class FileTests
                    f.SetDesktopLocation(40, 60)
                    f.bol_G_TopMost = True
                End Sub)
-        Dim Shape = Function() App.Ui(Function() Notes().Select(Function(n) String.Join("|", n.TextBox1.Text, n.str_G_Title, n.Width, n.Height, n.DesktopLocation, n.bol_G_TopMost, n.bol_G_Brink, n.lng_G_Opacity, n.col_BackColor.ToArgb())).ToList())
+        ' Other notes (alarm notes of other tests' schedules among them) may come and go meanwhile.
+        Dim Mine = Function() Notes().Where(Function(n) App.Ui(Function() n.TextBox1.Text.StartsWith("メモ, カンマ") Or n.TextBox1.Text = "二枚目")).ToList()
+        Dim Shape = Function() App.Ui(Function() Mine().Select(Function(n) String.Join("|", n.TextBox1.Text, n.str_G_Title, n.Width, n.Height, n.DesktopLocation, n.bol_G_TopMost, n.bol_G_Brink, n.lng_G_Opacity, n.col_BackColor.ToArgb())).ToList())
         Dim lst_Before = Shape()
-        Dim lng_IDs = Notes().Select(Function(n) n.lng_G_Fusen_ID).ToList()
+        Dim lng_IDs = Mine().Select(Function(n) n.lng_G_Fusen_ID).ToList()
         Dim str_Csv = IO.Path.Combine(App.Home, "notes.csv")
         Dim ar As IAsyncResult = Nothing
         Dim d = OpenFiles(ar)
@@ -212,8 +219,8 @@ Public Class FileTests
         App.EndUi(ar)
 
         Assert.Equal(lst_Before, Shape())
-        Assert.Empty(Notes().Select(Function(n) n.lng_G_Fusen_ID).Intersect(lng_IDs))
-        Assert.Equal(lst_Before.Count, App.Query("SELECT * FROM Fusen WHERE FAck > 0").Rows.Count)
+        Assert.Empty(Mine().Select(Function(n) n.lng_G_Fusen_ID).Intersect(lng_IDs))
+        Assert.Single(App.Query("SELECT * FROM Fusen WHERE FAck > 0 AND FMemo = '二枚目'").Rows)
     End Sub
 
     <Fact>

@@ -24,7 +24,7 @@ Public Class FusenTests
     End Function
 
     Private Shared Function Notes() As IEnumerable(Of Form_Fusen)
-        Return Application.OpenForms.OfType(Of Form_Fusen)().ToList()
+        Return App.Notes()
     End Function
 
     Private Shared Function IsOpen(lng_ID As Long) As Boolean
