@@ -161,6 +161,33 @@ Public Class ScheduleTests
     End Sub
 
     <Fact>
+    Public Sub Alarm_note_pops_up_at_the_alarm_and_closes_after_the_end()
+        App.Start()
+        App.Ui(Sub() F.Form_Main.Button_NewSchedule.PerformClick())
+        SaveAs("i4 alarm", Sub(d)
+                               d.CheckBox_FusenSet.Checked = True
+                               d.CheckBox_FusenReset.Checked = True
+                               d.CheckBox_FusenSound.Checked = True
+                           End Sub)
+        ' The editor starts it at the current ten minutes, so the clock's TimeCheck pops it at once.
+        Dim note As Form_Fusen = Nothing
+        App.WaitFor(Function()
+                        note = App.Notes().FirstOrDefault(Function(n) App.Ui(Function() n.TextBox1.Text) = "i4 alarm")
+                        Return note IsNot Nothing
+                    End Function)
+        Dim r = Units("i4 alarm").Rows(0)
+        Assert.Equal(note.lng_G_Fusen_ID, CLng(r("Fusen_ID")))
+        Assert.Equal(1L, CLng(r("FON")))
+        Assert.Equal(1L, CLng(r("AlarmDone")))
+        Assert.StartsWith(CDate(r("StartTime")).ToString("HH:mm"), App.Ui(Function() note.str_G_Title).Split(" "c)(1))
+
+        ' The clock at the end time closes it.
+        App.Ui(Sub() Module1.TimeCheck(CDate(r("EndTime")).AddMinutes(1)))
+        Assert.True(App.Ui(Function() note.IsDisposed))
+        Assert.Equal(1L, CLng(Units("i4 alarm").Rows(0)("FOFF")))
+    End Sub
+
+    <Fact>
     Public Sub New_schedule_from_a_double_click_on_the_main_window_and_on_the_viewer()
         App.Start()
         NewAtFreeTime("i4 main double-click", Sub(d) Raise(F.Form_Main.PictureBox1, "MouseDoubleClick", Mouse(MainPoint(d))))
