@@ -531,36 +531,27 @@ Partial Public Class Form_Main
     End Sub
 
     ''' <summary>
-    ''' Finds the ToDo box under (int_X, int_Y), image coordinates, as ToDo_Check_Picker does: edges
-    ''' count and the last box wins. On a miss the IDs, repeat flag, order and tick are 0, dat_Pick
+    ''' Finds the ToDo box under (int_X, int_Y), image coordinates, with Box_Picker: edges count and
+    ''' the last box wins. On a miss the IDs, repeat flag, order and tick are 0, dat_Pick
     ''' is the date of the column (as wide as in Draw_ToDo) and dat_BaseDate is left as it was.
     ''' </summary>
     Private Sub ToDo_Unit_ID_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_Dat_N As Integer, ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer, ByRef dat_Pick As Date, ByVal TDBox As St_ToDoBox, ByRef lng_Display_Order As Long, ByRef int_ToDo_Check As Integer, ByRef dat_BaseDate As Date)
-        Dim int_I As Long
+        Dim int_I As Integer
         Dim int_Col As Integer
 
-        lng_Schedule_ID = 0
-        lng_Unit_ID = 0
-        int_SRepeat = 0
         lng_Display_Order = 0
         int_ToDo_Check = 0
         int_Col = Int(int_X / ((PictureBox2.Width - 16) / int_Dat_N))
         If int_Col < 0 Then int_Col = 0
         If int_Col > int_Dat_N - 1 Then int_Col = int_Dat_N - 1
         dat_Pick = dat_G_Cal.Date.AddDays(int_Col)
-        For int_I = 0 To TDBox.lng_Schedule_ID.Length - 1
-            ' The spare last slot has no unit and no box.
-            If TDBox.lng_Schedule_Unit_ID(int_I) > 0 And _
-               TDBox.int_X(int_I) <= int_X And int_X <= TDBox.int_X(int_I) + TDBox.int_DX(int_I) And _
-               TDBox.int_Y(int_I) <= int_Y And int_Y <= TDBox.int_Y(int_I) + TDBox.int_DY(int_I) Then
-                lng_Schedule_ID = TDBox.lng_Schedule_ID(int_I)
-                lng_Unit_ID = TDBox.lng_Schedule_Unit_ID(int_I)
-                int_SRepeat = TDBox.int_SRepeatCheck(int_I)
-                dat_Pick = TDBox.dat_Start(int_I).Date
-                lng_Display_Order = TDBox.lng_Display_Order(int_I)
-                int_ToDo_Check = TDBox.int_ToDo_Check(int_I)
-                dat_BaseDate = TDBox.dat_BaseDate(int_I)
-            End If
-        Next
+        int_I = Box_Picker(int_X, int_Y, TDBox.int_X, TDBox.int_Y, TDBox.int_DX, TDBox.int_DY, TDBox.lng_Schedule_ID, TDBox.lng_Schedule_Unit_ID, TDBox.int_SRepeatCheck, _
+                           lng_Schedule_ID, lng_Unit_ID, int_SRepeat)
+        If int_I >= 0 Then
+            dat_Pick = TDBox.dat_Start(int_I).Date
+            lng_Display_Order = TDBox.lng_Display_Order(int_I)
+            int_ToDo_Check = TDBox.int_ToDo_Check(int_I)
+            dat_BaseDate = TDBox.dat_BaseDate(int_I)
+        End If
     End Sub
 End Class

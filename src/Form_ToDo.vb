@@ -1661,27 +1661,19 @@ ErrHandle:
     ''' The same hit test as Form_Main's. On a miss dat_Pick is the day shown, dat_G_P.
     ''' </summary>
     Private Sub ToDo_Unit_ID_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_Dat_N As Integer, ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer, ByRef dat_Pick As Date, ByVal TDBox As St_ToDoBox, ByRef lng_Display_Order As Long, ByRef int_ToDo_Check As Integer, ByRef dat_BaseDate As Date)
-        Dim n As Long
+        Dim int_I As Integer
 
-        lng_Schedule_ID = 0
-        lng_Unit_ID = 0
-        int_SRepeat = 0
         lng_Display_Order = 0
         int_ToDo_Check = 0
         dat_Pick = dat_G_P.Date
-        For n = 0 To TDBox.lng_Schedule_ID.Length - 1
-            If TDBox.lng_Schedule_Unit_ID(n) > 0 And _
-               TDBox.int_X(n) <= int_X And int_X <= TDBox.int_X(n) + TDBox.int_DX(n) And _
-               TDBox.int_Y(n) <= int_Y And int_Y <= TDBox.int_Y(n) + TDBox.int_DY(n) Then
-                lng_Schedule_ID = TDBox.lng_Schedule_ID(n)
-                lng_Unit_ID = TDBox.lng_Schedule_Unit_ID(n)
-                int_SRepeat = TDBox.int_SRepeatCheck(n)
-                dat_Pick = TDBox.dat_Start(n).Date
-                lng_Display_Order = TDBox.lng_Display_Order(n)
-                int_ToDo_Check = TDBox.int_ToDo_Check(n)
-                dat_BaseDate = TDBox.dat_BaseDate(n)
-            End If
-        Next n
+        int_I = Box_Picker(int_X, int_Y, TDBox.int_X, TDBox.int_Y, TDBox.int_DX, TDBox.int_DY, TDBox.lng_Schedule_ID, TDBox.lng_Schedule_Unit_ID, TDBox.int_SRepeatCheck, _
+                           lng_Schedule_ID, lng_Unit_ID, int_SRepeat)
+        If int_I >= 0 Then
+            dat_Pick = TDBox.dat_Start(int_I).Date
+            lng_Display_Order = TDBox.lng_Display_Order(int_I)
+            int_ToDo_Check = TDBox.int_ToDo_Check(int_I)
+            dat_BaseDate = TDBox.dat_BaseDate(int_I)
+        End If
     End Sub
 
 End Class

@@ -2563,16 +2563,17 @@ L_END:
     End Sub
 
     ''' <summary>
-    ''' The hit test of the views' Unit_ID_Picker over the parallel arrays of their boxes: the last
-    ''' box that holds the point, edges included, gives its Schedule_ID, Unit_ID and SRepeatCheck;
-    ''' with none, all three are 0. Slots with Unit_ID 0, such as the spare last one, are passed
-    ''' over.
+    ''' The hit test of the views' Unit_ID_Picker and ToDo_Unit_ID_Picker over the parallel arrays
+    ''' of their boxes: the last box that holds the point, edges included, gives its Schedule_ID,
+    ''' Unit_ID and SRepeatCheck, and its index is returned; with none, all three are 0 and the
+    ''' result is -1. Slots with Unit_ID 0, such as the spare last one, are passed over.
     ''' </summary>
-    Sub Box_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_BX() As Integer, ByVal int_BY() As Integer, ByVal int_DX() As Integer, ByVal int_DY() As Integer, _
-                   ByVal lng_BSchedule_ID() As Long, ByVal lng_BUnit_ID() As Long, ByVal int_BSRepeat() As Integer, _
-                   ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer)
+    Function Box_Picker(ByVal int_X As Integer, ByVal int_Y As Integer, ByVal int_BX() As Integer, ByVal int_BY() As Integer, ByVal int_DX() As Integer, ByVal int_DY() As Integer, _
+                        ByVal lng_BSchedule_ID() As Long, ByVal lng_BUnit_ID() As Long, ByVal int_BSRepeat() As Integer, _
+                        ByRef lng_Schedule_ID As Long, ByRef lng_Unit_ID As Long, ByRef int_SRepeat As Integer) As Integer
         Dim int_I As Integer
 
+        Box_Picker = -1
         lng_Schedule_ID = 0
         lng_Unit_ID = 0
         int_SRepeat = 0
@@ -2582,9 +2583,10 @@ L_END:
                 lng_Schedule_ID = lng_BSchedule_ID(int_I)
                 lng_Unit_ID = lng_BUnit_ID(int_I)
                 int_SRepeat = int_BSRepeat(int_I)
+                Box_Picker = int_I
             End If
         Next
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Counts in lng_Count the days of rs_S's occurrences from StartTime's day to RepeatEndDate's
