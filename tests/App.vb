@@ -59,6 +59,11 @@ Public Module App
     Public Sub [Stop]()
         If thr_Ui Is Nothing OrElse Not thr_Ui.IsAlive Then Exit Sub
         Ui(Sub() Application.Exit())
+        Ended()
+    End Sub
+
+    ''' <summary>Waits for the program, told to end, to end.</summary>
+    Public Sub Ended()
         Assert.True(thr_Ui.Join(30000), "the program did not end")
         ' The end of the process would release the data file; this process goes on.
         Global.SYVOTRO.Module1.Cn.Close()
@@ -80,6 +85,21 @@ Public Module App
         End Using
         Return dt
     End Function
+
+    ''' <summary>Changes the data file with SQL of the test's own.</summary>
+    Public Sub Exec(str_Sql As String)
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & DataFile)
+            cn.Open()
+            Using cm As New Mono.Data.Sqlite.SqliteCommand(str_Sql, cn)
+                cm.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>Raises a control's event through its own On... method, as the user's action does.</summary>
+    Public Sub Raise(ctl As Object, str_Event As String, e As EventArgs)
+        ctl.GetType().GetMethod("On" & str_Event, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(ctl, {e})
+    End Sub
 
     ''' <summary>Runs code on the program's thread and waits for it.</summary>
     Public Function Ui(Of T)(f As Func(Of T)) As T

@@ -55,11 +55,6 @@ Public Class FileTests
                End Sub)
     End Sub
 
-    ''' <summary>Clicks a button; the CSV buttons are hidden, so through its own OnClick.</summary>
-    Private Shared Sub Click(btn As Button)
-        GetType(Button).GetMethod("OnClick", Flags).Invoke(btn, {EventArgs.Empty})
-    End Sub
-
     Private Shared Function Notes() As List(Of Form_Fusen)
         Return App.Notes().OrderBy(Function(f) f.lng_G_Fusen_ID).ToList()
     End Function
@@ -70,7 +65,7 @@ Public Class FileTests
         Dim f = Notes().Last()
         App.Ui(Sub()
                    f.TextBox1.Text = str_Memo
-                   f.TextBox1.GetType().GetMethod("OnLostFocus", Flags).Invoke(f.TextBox1, {EventArgs.Empty})
+                   App.Raise(f.TextBox1, "LostFocus", EventArgs.Empty)
                End Sub)
         Return f
     End Function
@@ -87,7 +82,7 @@ Public Class FileTests
                                       "2026/1/5,""日付の形が違う""" & vbCrLf)
         Dim ar As IAsyncResult = Nothing
         Dim d = OpenFiles(ar)
-        Dim ar2 = App.BeginUi(Sub() Click(d.Button_FP_CSVToDo_Load))
+        Dim ar2 = App.BeginUi(Sub() App.Raise(d.Button_FP_CSVToDo_Load, "Click", EventArgs.Empty))
         AnswerFileDialog(d.OpenFileDialog1, str_Csv)
         App.EndUi(ar2)
         App.EndUi(ar)
@@ -206,14 +201,14 @@ Public Class FileTests
         Dim str_Csv = IO.Path.Combine(App.Home, "notes.csv")
         Dim ar As IAsyncResult = Nothing
         Dim d = OpenFiles(ar)
-        Dim ar2 = App.BeginUi(Sub() Click(d.Button_CSV_F_Save))
+        Dim ar2 = App.BeginUi(Sub() App.Raise(d.Button_CSV_F_Save, "Click", EventArgs.Empty))
         AnswerFileDialog(d.SaveFileDialog1, str_Csv)
         App.EndUi(ar2)
         App.EndUi(ar)
         Assert.StartsWith("Num,ID,X,Y,DX,DY,Opacity,TopMost,Brink,Color,Title,Massage" & vbLf, IO.File.ReadAllText(str_Csv).Replace(vbCr, ""))
 
         d = OpenFiles(ar)
-        ar2 = App.BeginUi(Sub() Click(d.Button_CSV_F_Load))
+        ar2 = App.BeginUi(Sub() App.Raise(d.Button_CSV_F_Load, "Click", EventArgs.Empty))
         AnswerFileDialog(d.OpenFileDialog1, str_Csv)
         App.EndUi(ar2)
         App.EndUi(ar)

@@ -1,5 +1,3 @@
-Imports System.Reflection
-Imports System.Threading
 Imports SYVOTRO
 
 ''' <summary>
@@ -42,11 +40,6 @@ Public Class FusenTests
     Private Shared Function Row(lng_ID As Long) As DataRow
         Dim dt = App.Query("SELECT * FROM Fusen WHERE Fusen_ID = " & lng_ID)
         Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0))
-    End Function
-
-    ''' <summary>Calls a control's protected On... event method, as the window system would.</summary>
-    Private Shared Function Raise(obj As Object, str_On As String, e As EventArgs) As Action
-        Return Sub() obj.GetType().GetMethod(str_On, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(obj, New Object() {e})
     End Function
 
     ''' <summary>Presses a button of the open dialog F.</summary>
@@ -97,16 +90,16 @@ Public Class FusenTests
     <Fact>
     Public Sub Typing_a_memo_and_a_title()
         Dim f = NewNote()
-        App.Ui(Raise(f.PictureBox1, "OnMouseDoubleClick", Mouse(MouseButtons.Left, 10, 10)))
+        App.Ui(Sub() App.Raise(f.PictureBox1, "MouseDoubleClick", Mouse(MouseButtons.Left, 10, 10)))
         Assert.True(App.Ui(Function() f.Panel2.Visible))
         App.Ui(Sub() f.TextBox1.Text = "買い物" & vbCrLf & "牛乳")
-        App.Ui(Raise(f.TextBox1, "OnLostFocus", EventArgs.Empty))
+        App.Ui(Sub() App.Raise(f.TextBox1, "LostFocus", EventArgs.Empty))
         Assert.Equal("買い物" & vbCrLf & "牛乳", CStr(Row(f.lng_G_Fusen_ID)("FMemo")))
 
-        App.Ui(Raise(f, "OnMouseDoubleClick", Mouse(MouseButtons.Left, 20, 8)))
+        App.Ui(Sub() App.Raise(f, "MouseDoubleClick", Mouse(MouseButtons.Left, 20, 8)))
         Assert.True(App.Ui(Function() f.TextBox2.Visible))
         App.Ui(Sub() f.TextBox2.Text = "今日")
-        App.Ui(Raise(f.TextBox2, "OnKeyPress", New KeyPressEventArgs(ChrW(13))))
+        App.Ui(Sub() App.Raise(f.TextBox2, "KeyPress", New KeyPressEventArgs(ChrW(13))))
         Assert.Equal("今日", CStr(Row(f.lng_G_Fusen_ID)("FTitle")))
         Assert.False(App.Ui(Function() f.TextBox2.Visible))
     End Sub
@@ -125,7 +118,7 @@ Public Class FusenTests
                End Sub)
         ' the second cell of the palette's second row: col_BC(6)
         Dim sz = App.Ui(Function() dlg.PictureBox_Color.Size)
-        App.Ui(Raise(dlg.PictureBox_Color, "OnMouseClick", Mouse(MouseButtons.Left, sz.Width * 3 \ 10, sz.Height * 3 \ 4)))
+        App.Ui(Sub() App.Raise(dlg.PictureBox_Color, "MouseClick", Mouse(MouseButtons.Left, sz.Width * 3 \ 10, sz.Height * 3 \ 4)))
         App.Ui(Sub() dlg.OK_Button.PerformClick())
         App.EndUi(ar)
 
@@ -142,7 +135,7 @@ Public Class FusenTests
     <Fact>
     Public Sub Collapse_and_expand()
         Dim f = NewNote()
-        Dim act = Raise(f, "OnMouseClick", Mouse(MouseButtons.Left, 200 - 24, 8))
+        Dim act As Action = Sub() App.Raise(f, "MouseClick", Mouse(MouseButtons.Left, 200 - 24, 8))
         App.Ui(act)
         Assert.Equal(21, App.Ui(Function() f.Height))
         Assert.Equal(21L, CLng(Row(f.lng_G_Fusen_ID)("FDY")))
@@ -155,9 +148,9 @@ Public Class FusenTests
     <Fact>
     Public Sub Resize_by_the_corner()
         Dim f = NewNote()
-        App.Ui(Raise(f, "OnMouseMove", Mouse(MouseButtons.None, 198, 98)))
-        App.Ui(Raise(f, "OnMouseMove", Mouse(MouseButtons.Left, 198, 98)))
-        App.Ui(Raise(f, "OnMouseMove", Mouse(MouseButtons.Left, 248, 128)))
+        App.Ui(Sub() App.Raise(f, "MouseMove", Mouse(MouseButtons.None, 198, 98)))
+        App.Ui(Sub() App.Raise(f, "MouseMove", Mouse(MouseButtons.Left, 198, 98)))
+        App.Ui(Sub() App.Raise(f, "MouseMove", Mouse(MouseButtons.Left, 248, 128)))
         Dim r = Row(f.lng_G_Fusen_ID)
         Assert.Equal(250L, CLng(r("FDX")))
         Assert.Equal(130L, CLng(r("FDY")))
@@ -197,7 +190,7 @@ Public Class FusenTests
         App.Ui(Sub() Module1.int_G_Fusen_UnDelete = 1)
         ' the × button, 削除: kept in the deleted list
         Dim f = NewNote()
-        Dim ar = App.BeginUi(Raise(f, "OnMouseClick", Mouse(MouseButtons.Left, 200 - 10, 9)))
+        Dim ar = App.BeginUi(Sub() App.Raise(f, "MouseClick", Mouse(MouseButtons.Left, 200 - 10, 9)))
         Press(Of Dialog_DeleteFusen)(Function(d) d.OK_Button)
         App.EndUi(ar)
         Assert.False(IsOpen(f.lng_G_Fusen_ID))
@@ -230,7 +223,7 @@ Public Class FusenTests
         Dim Mark = Sub()
                        Dim i = RowOf()
                        App.Ui(Sub() grid(0, i).Selected = True)
-                       App.Ui(Raise(grid, "OnMouseUp", Mouse(MouseButtons.Left, 5, 5)))
+                       App.Ui(Sub() App.Raise(grid, "MouseUp", Mouse(MouseButtons.Left, 5, 5)))
                    End Sub
         Dim Answer = Sub(btn As Button)
                          Dim ar2 = App.BeginUi(Sub() btn.PerformClick())
@@ -239,7 +232,7 @@ Public Class FusenTests
                      End Sub
 
         ' edit (double-click on the active tab)
-        Dim ar3 = App.BeginUi(Raise(grid, "OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(2, RowOf(), 5, 5, Mouse(MouseButtons.Left, 5, 5))))
+        Dim ar3 = App.BeginUi(Sub() App.Raise(grid, "CellMouseDoubleClick", New DataGridViewCellMouseEventArgs(2, RowOf(), 5, 5, Mouse(MouseButtons.Left, 5, 5))))
         Dim dlg = App.WaitForm(Of Dialog_EditFusen)()
         App.Ui(Sub()
                    dlg.TextBox_Title.Text = "一覧から編集"
@@ -301,13 +294,10 @@ Public Class FusenTests
         App.EndUi(ar)
         Assert.True(App.Ui(Function() Forms.Form_Main.Visible))
 
-        Dim thr = CType(GetType(App).GetField("thr_Ui", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Thread)
         ar = App.BeginUi(Sub() f.終了ToolStripMenuItem.PerformClick())
         Press(Of Dialog_UserShutdown)(Function(d) d.OK_Button)
         App.EndUi(ar)
-        Assert.True(thr.Join(30000), "the program did not end")
-        ' as App.Stop does: the end of the process would release the data file
-        Module1.Cn.Close()
+        App.Ended()
         App.Start()
     End Sub
 

@@ -14,11 +14,6 @@ Public Class ScheduleTests
         End Get
     End Property
 
-    ''' <summary>Raises a control's event through its own On... method, as the user's action does.</summary>
-    Private Shared Sub Raise(ctl As Object, str_Event As String, e As EventArgs)
-        ctl.GetType().GetMethod("On" & str_Event, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(ctl, {e})
-    End Sub
-
     Private Shared Function Fld(obj As Object, str_Name As String) As Object
         Return obj.GetType().GetField(str_Name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(obj)
     End Function

@@ -28,7 +28,7 @@ Public Class SettingTests
 
     ''' <summary>A mouse click at (x, y) through the control's own OnMouseClick.</summary>
     Private Shared Sub Click(ctl As Control, x As Integer, y As Integer)
-        GetType(Control).GetMethod("OnMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        App.Raise(ctl, "MouseClick", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
     End Sub
 
     ''' <summary>Clicks colour n (0 to 9) of a palette in Dialog_Setting.</summary>
@@ -55,12 +55,7 @@ Public Class SettingTests
     ''' <summary>Ends the program, changes its data file with sql and starts it again.</summary>
     Private Shared Sub ChangeData(str_Sql As String)
         App.Stop()
-        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & App.DataFile)
-            cn.Open()
-            Using cm As New Mono.Data.Sqlite.SqliteCommand(str_Sql, cn)
-                cm.ExecuteNonQuery()
-            End Using
-        End Using
+        App.Exec(str_Sql)
         App.Start()
     End Sub
 

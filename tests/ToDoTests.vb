@@ -24,11 +24,6 @@ Public Class ToDoTests
         Return "T5 " & str_Name & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
 
-    ''' <summary>Raises an event as the control does, through its protected On... method.</summary>
-    Private Shared Sub Raise(ctl As Object, str_Event As String, e As EventArgs)
-        ctl.GetType().GetMethod("On" & str_Event, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Type() {e.GetType()}, Nothing).Invoke(ctl, New Object() {e})
-    End Sub
-
     Private Shared Function Mouse(int_X As Integer, int_Y As Integer, Optional int_Clicks As Integer = 1) As MouseEventArgs
         Return New MouseEventArgs(MouseButtons.Left, int_Clicks, int_X, int_Y, 0)
     End Function
@@ -126,15 +121,6 @@ Public Class ToDoTests
         Dim n = (dat - dat_0.AddDays(-dat_0.DayOfWeek)).Days
         Return Mouse(CInt((n Mod 7 + 0.5) * (pic.Width - 2) / 7), CInt((n \ 7 + 2.5) * (pic.Height - 2) / 9))
     End Function
-
-    Private Shared Sub Exec(str_Sql As String)
-        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & App.DataFile)
-            cn.Open()
-            Using cm As New Mono.Data.Sqlite.SqliteCommand(str_Sql, cn)
-                cm.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
 
     ''' <summary>Puts the ToDo on yesterday in the data file, as if it had been made then.</summary>
     Private Shared Sub ToYesterday(row As DataRow)
