@@ -19,7 +19,8 @@ Partial Public Class Dialog_EditSchedule2
         Dim int_F As Integer = 0
 
         ' Timer handling is held off while the entry is saved. It is switched back on, and
-        ' TimeCheck is run for the current time, only after the redraw at the end.
+        ' TimeCheck is run for the current time, after the redraw at the end; a refused entry
+        ' switches it back on as it returns.
         bol_G_TimerAck = False
         If bol_G_Trace Then zlog("Dialog_EditSchedule2 Button_OK_Click")
 
@@ -104,16 +105,21 @@ Partial Public Class Dialog_EditSchedule2
                 Call DB_Schedule_Unit_RepeatWrite(1, lng_ID, rs_S, int_F, dat_Up)
                 If lng_ID = 0 Then
                     Call MsgBox("くり返し期間内に、くり返し条件に該当する日が１日もありません。", MsgBoxStyle.Exclamation, Me.Text)
+                    bol_G_TimerAck = True
                     Exit Sub
                 End If
                 ' The single-day confirmation is skipped when CheckBox_Updatemethod is checked.
                 If lng_ID = 1 And CheckBox_Updatemethod.Checked = False Then
                     If MessageBox.Show("くり返し期間内に、くり返し条件に該当する日が１日しかありません。" & vbCrLf & _
                                        "このスケジュールを設定しますか？", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) _
-                                       = Windows.Forms.DialogResult.Cancel Then Exit Sub
+                                       = Windows.Forms.DialogResult.Cancel Then
+                        bol_G_TimerAck = True
+                        Exit Sub
+                    End If
                 End If
                 If lng_ID > 3000 Then
                     Call MsgBox("くり返し数が " & lng_ID & "個となっています。　くり返し数を" & 3000 & "個以下にしてください。", MsgBoxStyle.Exclamation, Me.Text)
+                    bol_G_TimerAck = True
                     Exit Sub
                 End If
             End If

@@ -388,15 +388,18 @@ Partial Public Class Dialog_EditToDo
                 Call DB_Schedule_Unit_RepeatWrite(1, lng_MaxRecCnt, rs_T, int_Temp1, dat_UpdateDate)
                 If lng_MaxRecCnt = 0 Then '繰り返す日が１日もない時
                     Call MsgBox("くり返し期間内に、くり返し条件に該当する日が１日もありません。", MsgBoxStyle.Exclamation, Me.Text)
+                    bol_G_TimerAck = True
                     Exit Sub
                 ElseIf lng_MaxRecCnt = 1 And Not CheckBox_Updatemethod.Checked Then '繰り返す日がただの１日の時
                     If MessageBox.Show("くり返し期間内に、くり返し条件に該当する日が１日しかありません。" & vbCrLf & _
                                        "このＴｏＤｏを設定しますか？", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then
+                        bol_G_TimerAck = True
                         Exit Sub
                     End If
                 ElseIf lng_MaxRecCnt > 3000 Then   'スケジュール作成数が多すぎる時
                     Call MsgBox("くり返し数が " & lng_MaxRecCnt & "個となっています。　くり返し数を" & _
                                 3000 & "個以下にしてください。", MsgBoxStyle.Exclamation, Me.Text)
+                    bol_G_TimerAck = True
                     Exit Sub
                 End If
                 ' Old units for this ID are deleted before the schedule row and the new units are
@@ -439,7 +442,7 @@ Partial Public Class Dialog_EditToDo
         ' The main form is re-enabled only when it is visible.
         If Form_Main.Visible = True Then Form_Main.Enabled = True
         Call All_ReDraw()
-        ' In this method the flag is set back to True only here, after a completed save.
+        ' The flag is set back to True here, after a completed save, and by each refusal above.
         bol_G_TimerAck = True
     End Sub
     Private Sub Button_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cancel.Click

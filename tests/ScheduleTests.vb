@@ -63,6 +63,14 @@ Public Class ScheduleTests
                End Sub)
     End Sub
 
+    ''' <summary>Ticks くり返し, with no rule, in the open editor and presses OK, which it refuses.</summary>
+    Private Shared Sub RefuseNoDay(chk As CheckBox, btn As Button)
+        App.Ui(Sub() Raise(chk, "Click", EventArgs.Empty))
+        Dim ar = App.BeginUi(Sub() btn.PerformClick())
+        Assert.Equal("くり返し期間内に、くり返し条件に該当する日が１日もありません。", App.AnswerMsgBox(DialogResult.OK))
+        App.EndUi(ar)
+    End Sub
+
     ''' <summary>
     ''' Right-clicks on pic at pt, picks item int_Item (0 新規, 1 編集) of the menu that opens and
     ''' returns whether 編集 was enabled.
@@ -156,20 +164,34 @@ Public Class ScheduleTests
     End Sub
 
     <Fact>
-    Public Sub Alarm_note_pops_up_at_the_alarm_and_closes_after_the_end()
+    Public Sub Alarm_note_pops_up_at_the_alarm_after_refused_OKs_and_closes_after_the_end()
         App.Start()
+        ' The alarm is at the start, 15 to 75 seconds away, so the clock pops it after the refusals.
+        Dim dat_Alarm = Now.AddSeconds(75)
         App.Ui(Sub() F.Form_Main.Button_NewSchedule.PerformClick())
         SaveAs("i4 alarm", Sub(d)
                                d.CheckBox_FusenSet.Checked = True
                                d.CheckBox_FusenReset.Checked = True
                                d.CheckBox_FusenSound.Checked = True
+                               d.TextBox_Fusen.Text = "0"
+                               d.ComboBox_StartHour.SelectedIndex = dat_Alarm.Hour
+                               d.ComboBox_StartMinute.SelectedIndex = dat_Alarm.Minute
                            End Sub)
-        ' The editor starts it at the current ten minutes, so the clock's TimeCheck pops it at once.
+        ' A refused OK in either editor, then Cancel, leaves the clock running.
+        Dim dlg = NewFromButton()
+        RefuseNoDay(dlg.CheckBox_Repeat, dlg.Button_OK)
+        App.Ui(Sub() dlg.Button_Cancel.PerformClick())
+        App.Ui(Sub() F.Form_Main.Button_NewToDo.PerformClick())
+        Dim dlg_T = App.WaitForm(Of Dialog_EditToDo)()
+        RefuseNoDay(dlg_T.CheckBox_Repeat, dlg_T.Button_OK)
+        App.Ui(Sub() dlg_T.Button_Cancel.PerformClick())
+        Assert.DoesNotContain("i4 alarm", App.Notes().Select(Function(n) App.Ui(Function() n.TextBox1.Text)))
+
         Dim note As Form_Fusen = Nothing
         App.WaitFor(Function()
                         note = App.Notes().FirstOrDefault(Function(n) App.Ui(Function() n.TextBox1.Text) = "i4 alarm")
                         Return note IsNot Nothing
-                    End Function)
+                    End Function, 90000)
         Dim r = Units("i4 alarm").Rows(0)
         Assert.Equal(note.lng_G_Fusen_ID, CLng(r("Fusen_ID")))
         Assert.Equal(1L, CLng(r("FON")))
@@ -376,18 +398,13 @@ Public Class ScheduleTests
     Public Sub The_editor_rejects_a_repeat_with_no_matching_day_or_over_3000_days()
         App.Start()
         Dim dlg = NewFromButton()
-        App.Ui(Sub()
-                   dlg.TextBox_Memo.Text = "i4 no day"
-                   Raise(dlg.CheckBox_Repeat, "Click", EventArgs.Empty)
-               End Sub)
-        Dim ar = App.BeginUi(Sub() dlg.Button_OK.PerformClick())
-        Assert.Equal("くり返し期間内に、くり返し条件に該当する日が１日もありません。", App.AnswerMsgBox(DialogResult.OK))
-        App.EndUi(ar)
+        App.Ui(Sub() dlg.TextBox_Memo.Text = "i4 no day")
+        RefuseNoDay(dlg.CheckBox_Repeat, dlg.Button_OK)
         App.Ui(Sub()
                    Raise(dlg.CheckBox_ARepeat, "Click", EventArgs.Empty)
                    dlg.DateTimePicker_Repeat.Value = dlg.DateTimePicker_Repeat.Value.AddDays(3000)
                End Sub)
-        ar = App.BeginUi(Sub() dlg.Button_OK.PerformClick())
+        Dim ar = App.BeginUi(Sub() dlg.Button_OK.PerformClick())
         Assert.Equal("くり返し数が 3001個となっています。　くり返し数を3000個以下にしてください。", App.AnswerMsgBox(DialogResult.OK))
         App.EndUi(ar)
         Assert.True(App.Ui(Function() dlg.Visible))
