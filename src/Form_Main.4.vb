@@ -344,8 +344,12 @@ Partial Public Class Form_Main
         Static bi As Boolean = False
 
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub             'Add-20060210
+        ' A re-entered call leaves the page being drawn in place.
+        If bi Then Exit Sub
         ' Height pitch * 24 + 20 matches int_WH in Set_ScheduleBox, so every Y computed there fits
         ' in the bitmap.
+        If PBox1_img0 IsNot Nothing Then PBox1_img0.Dispose()
+        If PBox1_img1 IsNot Nothing Then PBox1_img1.Dispose()
         PBox1_img0 = New Bitmap(PBox.Width, int_G_TimePitch * 24 + 20)          'Create Bitmap to Draw on
         PBox1_img1 = New Bitmap(PBox.Width, int_G_TimePitch * 24 + 20)          'Create Bitmap to Draw on
 
@@ -353,7 +357,7 @@ Partial Public Class Form_Main
         'bi Flag :=> TRUE   ( PictureBox1_Paint() を抑止 )
         'VScrollBar1.Max の更新で PictureBox1_Paint() を使用
         '描画処理終了後に前回のVScrollBar1.Value でLine を描画
-        If bi Or bol_Loading Then Exit Sub
+        If bol_Loading Then Exit Sub
         ' bi blocks re-entry, because changing the scroll bar range can raise paint or scroll
         ' events that call back here while drawing.
         bi = True
@@ -373,6 +377,9 @@ Partial Public Class Form_Main
         Dim int_H As Integer
 
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub             'Add-20060210
+        If bj Then Exit Sub
+        If PBox2_img0 IsNot Nothing Then PBox2_img0.Dispose()
+        If PBox2_img1 IsNot Nothing Then PBox2_img1.Dispose()
         PBox2_img0 = New Bitmap(PBox.Width, PBox.Height)                        'Create Bitmap to Draw on
         PBox2_img1 = New Bitmap(PBox.Width, PBox.Height)                        'Create Bitmap to Draw on
 
@@ -380,7 +387,7 @@ Partial Public Class Form_Main
         'bj Flag :=> TRUE   ( PictureBox2_Paint() を抑止 )
         'VScrollBar2.Max の更新で PictureBox2_Paint() を使用
         '描画処理終了後に前回のVScrollBar2.Value でLine を描画
-        If bj Or bol_Loading Then Exit Sub
+        If bol_Loading Then Exit Sub
         ' bj guards re-entry the same way bi does in Draw_All.
         bj = True
         Draw_ToDo(PBox2_img0, dSet_SS, ToDoBox, dat_G_Cal, int_Dat_N)

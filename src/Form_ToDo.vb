@@ -405,6 +405,14 @@ Public Class Form_ToDo
 
         Call Set_VScrollBarMax(VScrollBar1, PictureBox1, PBox2_img0)
 
+        ' A list that got shorter pulls the offset back as PictureBox1_Resize does, and the scroll
+        ' bar follows the offset.
+        If PBox2_img0.Height - PictureBox1.Height < -lng_PBox2_OffsetY Then
+            lng_PBox2_OffsetY = -(PBox2_img0.Height - PictureBox1.Height)
+            If lng_PBox2_OffsetY > 0 Then lng_PBox2_OffsetY = 0
+        End If
+        VScrollBar1.Value = -lng_PBox2_OffsetY
+
         Call Draw_Top()
 
         PictureBox1.Select()
@@ -420,12 +428,16 @@ Public Class Form_ToDo
         Static bol_Run As Boolean = False
         Dim col As Color
 
-        ' Both bitmaps are replaced before the guard, so PBox2_img0 is never Nothing afterwards,
-        ' even when drawing is skipped. Set_VScrollBarMax and the mouse handlers read its Height.
+        ' A re-entered call leaves the rows being drawn in place. Otherwise both bitmaps are
+        ' replaced before the loading guard, so PBox2_img0 is never Nothing afterwards, even when
+        ' drawing is skipped. Set_VScrollBarMax and the mouse handlers read its Height.
+        If bol_Run Then Exit Sub
+        If PBox2_img0 IsNot Nothing Then PBox2_img0.Dispose()
+        If PBox2_img1 IsNot Nothing Then PBox2_img1.Dispose()
         PBox2_img0 = New Bitmap(PBox.Width, 100)
         PBox2_img1 = New Bitmap(PBox.Width, 100)
 
-        If bol_Run Or bol_Loading Then Exit Sub
+        If bol_Loading Then Exit Sub
         bol_Run = True
 
         ' The list background is the base colour passed through Color_Tran three times. The form
@@ -531,6 +543,7 @@ Public Class Form_ToDo
         g.Dispose()
 
         '改めて描画
+        img.Dispose()
         img = New Bitmap(Width, nHeight + 1)
         g = Graphics.FromImage(img)
 
@@ -573,6 +586,7 @@ Public Class Form_ToDo
                                 Rect = New Rectangle(X, nHeight, Width, DY)
                                 Dim br_G_ToDo As System.Drawing.Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(Rect, col3, col2, Drawing2D.LinearGradientMode.Vertical)
                                 g.FillRectangle(br_G_ToDo, X, nHeight, Width, DY)
+                                br_G_ToDo.Dispose()
                             Case 1
                                 Rect = New Rectangle(X, nHeight, Width, th)
                                 Dim br_G_ToDo As System.Drawing.Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(Rect, col2, col3, Drawing2D.LinearGradientMode.Vertical)
@@ -580,6 +594,8 @@ Public Class Form_ToDo
                                 Dim br_G_ToDoEND As System.Drawing.Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(Rect, col3, col2, Drawing2D.LinearGradientMode.Vertical)
                                 g.FillRectangle(br_G_ToDo, X, nHeight, Width, th)
                                 g.FillRectangle(br_G_ToDoEND, X, nHeight + th, Width, DY - th)
+                                br_G_ToDo.Dispose()
+                                br_G_ToDoEND.Dispose()
                                 g.FillRectangle(New SolidBrush(col3), X, nHeight + th - 1, Width, 2)
                             Case Else
                                 Rect = New Rectangle(X, nHeight, Width, th)
@@ -588,27 +604,29 @@ Public Class Form_ToDo
                                 Dim br_G_ToDoEND As System.Drawing.Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(Rect, col2, col3, Drawing2D.LinearGradientMode.Vertical)
                                 g.FillRectangle(br_G_ToDo, X, nHeight, Width, th)
                                 g.FillRectangle(br_G_ToDoEND, X, nHeight + th, Width, DY - th)
+                                br_G_ToDo.Dispose()
+                                br_G_ToDoEND.Dispose()
                                 g.FillRectangle(New SolidBrush(col2), X, nHeight + th - 1, Width, 2)
                         End Select
 
                         Rect_S = New RectangleF(New System.Drawing.Point(X + 12, nHeight + 2), Siz)
                         If ToDoBox.int_ToDo_Check(n2) > 0 Then
-                            g.DrawString(ZW, Font_ToDoEnd, New System.Drawing.SolidBrush(Color.Black), Rect_S, format)
+                            g.DrawString(ZW, Font_ToDoEnd, Brushes.Black, Rect_S, format)
                         Else
-                            g.DrawString(ZW, Font_ToDo, New System.Drawing.SolidBrush(Color.Black), Rect_S, format)
+                            g.DrawString(ZW, Font_ToDo, Brushes.Black, Rect_S, format)
                         End If
 
-                        g.DrawRectangle(New Pen(Color.Gray, 1), X, nHeight, Width, DY)
+                        g.DrawRectangle(Pens.Gray, X, nHeight, Width, DY)
                         'チェックボックス作成
                         g.DrawRectangle(Pens.Black, X + 2, nHeight + 2, 10, 10)
                         If ToDoBox.int_ToDo_Check(n2) > 0 Then
-                            g.DrawLine(New Pen(Color.Black, 1), X + 2, nHeight + 5, X + 6, nHeight + 8)
-                            g.DrawLine(New Pen(Color.Black, 1), X + 2, nHeight + 5, X + 6, nHeight + 9)
-                            g.DrawLine(New Pen(Color.Black, 1), X + 2, nHeight + 5, X + 6, nHeight + 10)
+                            g.DrawLine(Pens.Black, X + 2, nHeight + 5, X + 6, nHeight + 8)
+                            g.DrawLine(Pens.Black, X + 2, nHeight + 5, X + 6, nHeight + 9)
+                            g.DrawLine(Pens.Black, X + 2, nHeight + 5, X + 6, nHeight + 10)
 
-                            g.DrawLine(New Pen(Color.Black, 1), X + 6, nHeight + 9, X + 12, nHeight)
-                            g.DrawLine(New Pen(Color.Black, 1), X + 6, nHeight + 10, X + 12, nHeight)
-                            g.DrawLine(New Pen(Color.Black, 1), X + 6, nHeight + 11, X + 12, nHeight)
+                            g.DrawLine(Pens.Black, X + 6, nHeight + 9, X + 12, nHeight)
+                            g.DrawLine(Pens.Black, X + 6, nHeight + 10, X + 12, nHeight)
+                            g.DrawLine(Pens.Black, X + 6, nHeight + 11, X + 12, nHeight)
                         End If
 
                         ToDoBox.int_X(n2) = X
@@ -624,6 +642,9 @@ Public Class Form_ToDo
         Next n
 
         g.Dispose()
+        Font_ToDo.Dispose()
+        Font_ToDoEnd.Dispose()
+        format.Dispose()
 
     End Sub
 
@@ -1248,6 +1269,7 @@ Public Class Form_ToDo
         Dim col As Color
 
         '上の線
+        If Form_imgG IsNot Nothing Then Form_imgG.Dispose()
         Form_imgG = New Bitmap(Me.Width, 20)
 
         Dim g As Graphics
@@ -1277,6 +1299,9 @@ Public Class Form_ToDo
 
         g.DrawString("今日", Font_ToDo, Brushes.Black, 150, 4)
         g.Dispose()
+        Font_ToDo.Dispose()
+        br_N.Dispose()
+        br_S.Dispose()
         Me.Invalidate()
 
         Exit Sub

@@ -421,6 +421,38 @@ Public Class ToDoTests
     End Sub
 
     <Fact>
+    Public Sub The_viewer_scrolled_to_the_end_stays_within_a_list_that_got_shorter()
+        App.Start()
+        ' A memo of 30 lines is taller than the viewer's list.
+        Dim row = NewToDo(Tag("tall") & String.Concat(Enumerable.Repeat(vbCrLf & "-", 29)))
+        Dim frm = Viewer()
+        Dim Field = Function(str_Name As String) GetType(Global.SYVOTRO.Form_ToDo).GetField(str_Name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
+        Dim Offset = Function() CLng(App.Ui(Function() Field("lng_PBox2_OffsetY")))
+        Try
+            App.Ui(Sub()
+                       frm.VScrollBar1.Value = frm.VScrollBar1.Maximum - frm.VScrollBar1.LargeChange + 1
+                       Raise(frm.VScrollBar1, "Scroll", New ScrollEventArgs(ScrollEventType.EndScroll, frm.VScrollBar1.Value))
+                   End Sub)
+            Assert.True(Offset() < -100)
+
+            ' Deleted in the main window, the tall row leaves the viewer's list.
+            DoubleClick(MainForm(), OnRow(MainForm(), row))
+            Dim dlg = Editor()
+            Dim ar = App.BeginUi(Sub() dlg.Button_Delete.PerformClick())
+            App.AnswerMsgBox(DialogResult.OK)
+            App.EndUi(ar)
+            Dim int_End = App.Ui(Function() Math.Max(0, CType(Field("PBox2_img0"), Bitmap).Height - frm.PictureBox1.Height))
+            Assert.InRange(-Offset(), 0, int_End)
+            Assert.Equal(-Offset(), App.Ui(Function() CLng(frm.VScrollBar1.Value)))
+        Finally
+            App.Ui(Sub()
+                       frm.VScrollBar1.Value = 0
+                       Raise(frm.VScrollBar1, "Scroll", New ScrollEventArgs(ScrollEventType.EndScroll, 0))
+                   End Sub)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Pickers_miss_and_hit()
         App.Start()
         Dim row = NewToDo(Tag("picked"))
