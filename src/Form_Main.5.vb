@@ -120,6 +120,7 @@ Partial Public Class Form_Main
 
 		' The bitmap is rebuilt at the measured size. The sizing pass must use the same font, wrap
 		' width and minimum height as the drawing pass below, or boxes get cut off.
+		img.Dispose()
 		img = New Bitmap(int_Img_DX, int_Img_DY + 1)
 		GR = Graphics.FromImage(img)
 		'	GRの設定
@@ -190,6 +191,7 @@ Partial Public Class Form_Main
 
 								GR.FillRectangle(LBrush, int_XX, int_YY, int_Rect_DX, int_Item_DY)
 								GR.FillRectangle(LBrush2, int_XX, int_YY + int_Item_DY, int_Rect_DX, int_Rect_DY - int_Item_DY)
+								LBrush2.Dispose()
 								'線も描く
 								GR.FillRectangle(New SolidBrush(col_B2), int_XX, int_YY + int_Item_DY - 1, int_Rect_DX, 2)
 							Case Else
@@ -207,9 +209,11 @@ Partial Public Class Form_Main
 
 								GR.FillRectangle(LBrush, int_XX, int_YY, int_Rect_DX, int_Item_DY)
 								GR.FillRectangle(LBrush2, int_XX, int_YY + int_Item_DY, int_Rect_DX, int_Rect_DY - int_Item_DY)
+								LBrush2.Dispose()
 								'線も描く
 								GR.FillRectangle(New SolidBrush(col_Back), int_XX, int_YY + int_Item_DY - 1, int_Rect_DX, 2)
 						End Select
+						LBrush.Dispose()
 
 						rect_Point = New Point(int_XX + 12, int_YY + 2)
 						rect_F = New RectangleF(rect_Point, sizeA1)
@@ -247,6 +251,8 @@ Partial Public Class Form_Main
 		Next k
 
 		GR.Dispose()
+		Font1.Dispose()
+		Font2.Dispose()
 	End Sub
 
 	''' <summary>
@@ -464,6 +470,7 @@ Partial Public Class Form_Main
 					Rect_Sub.Width = w_Sub
 					Rect_Sub.Height = h_Sub
 					GR_Sub.DrawImage(img, 0, 0, Rect_Sub, GraphicsUnit.Pixel)
+					GR_Sub.Dispose()
 				End If
 
 				' Title text is drawn only when the box is more than 6 pixels in both directions.
@@ -474,6 +481,7 @@ Partial Public Class Form_Main
 
 				If int_Rect_DX > sizeA1.Width And int_Rect_DY > sizeA1.Height Then
 					GR.DrawImage(Img_Sub, Rect_Sub)
+					Img_Sub.Dispose()
 					GR.DrawString(str_Text1, Font1, Brushes.Black, int_XX + int_Rect_DX - w_Sub, int_YY + int_Rect_DY - h_Sub)
 				End If
 
@@ -553,9 +561,9 @@ Partial Public Class Form_Main
 		'	現在時刻
 		If int_Brink = 0 Then
 			' The red marker is drawn only when int_Brink is 0. It goes on the ruler and, unless
-			' today is before dat_P, across today's column.
+			' today is outside the shown days, across today's column.
 			LG.DrawLine(New Pen(Color.Red), 0, y_Now, lng_G_ScaleWidth, y_Now)
-			If int_Day >= 0 Then
+			If int_Day >= 0 And int_Day < int_Dat_N Then
 				LG.DrawLine(New Pen(Color.Red), lng_G_ScaleWidth + int_Day * s_DX, y_Now, lng_G_ScaleWidth + (int_Day + 1) * s_DX, y_Now)
 			End If
 		End If
@@ -566,6 +574,8 @@ Partial Public Class Form_Main
 			j = s_DX * i + lng_G_ScaleWidth
 			LG.DrawLine(New Pen(Color.Gray), j, 0, j, y_max)
 		Next
+		Font_Scale.Dispose()
+		LG.Dispose()
 
 	End Sub
 
@@ -600,6 +610,7 @@ Partial Public Class Form_Main
 		Dim int_Work_X As Integer
 		Dim int_Work_Y As Integer
 		Dim sizeA1 As SizeF
+		If img IsNot Nothing Then img.Dispose()
 		img = New Bitmap(PBox.Width, PBox.Height)
 		GR = Graphics.FromImage(img)
 
@@ -707,6 +718,8 @@ Partial Public Class Form_Main
 							GR.FillRectangle(LBrush2, x, y - 1, s_DX, s_DY - y + 1)
 					End Select
 				End If
+				LBrush1.Dispose()
+				LBrush2.Dispose()
 
 				'	文字の組み立て
 				ReDim sstrD(5)
@@ -739,6 +752,7 @@ Partial Public Class Form_Main
 
 
 		GR.Dispose()
+		Font_Days.Dispose()
 
 		PBox.Invalidate()
 

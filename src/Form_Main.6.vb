@@ -36,6 +36,7 @@ Partial Public Class Form_Main
         str_Holiday_Title = ""
         ' img is passed ByRef and replaced by a new transparent bitmap each call, so the caller's
         ' reference points to the new image afterwards.
+        If img IsNot Nothing Then img.Dispose()
         img = New Bitmap(PBox.Width, PBox.Height)
         'GraphicsオブジェクトのClearメソッドを呼び、透明にする
         Dim g As Graphics = Graphics.FromImage(img)
@@ -148,6 +149,8 @@ Partial Public Class Form_Main
 
                     End Select
                 End If
+                brushDay.Dispose()
+                brushNightC.Dispose()
 
                 str_Week_AllTitle = CStr(Unit_Dat.Month) & "/" & _
                                     CStr(Unit_Dat.Day) & " (" & _
@@ -167,13 +170,14 @@ Partial Public Class Form_Main
                              Brushes.Black, X, Y)
             End If
 
-            g.DrawLine(New Pen(Color.Gray), _
+            g.DrawLine(Pens.Gray, _
                        DayTitleX, 0, _
                        DayTitleX, img.Height)
 
         Next
 
         g.Dispose()
+        MainFont.Dispose()
 
         ' The picture box is invalidated so it repaints with the new image.
         PBox.Invalidate()

@@ -131,6 +131,7 @@ Partial Public Class Form_Main
 		int_W_xx = int_W_x
 		int_W_yy = int_W_y
 
+		img.Dispose()
 		img = New Bitmap(PBox.Width, PBox.Height)
 		g = Graphics.FromImage(img)
 		g.Clear(Color.FromArgb(0, 255, 255, 255))
@@ -153,7 +154,9 @@ Partial Public Class Form_Main
 		int_Py = (int_W_y + 0.5) * Y_Solt_W
 		long_X = X_Solt_W
 		long_Y = Y_Solt_W
-		g.DrawRectangle(New Pen(Color.Blue, 2), int_Px, int_Py, long_X, long_Y)
+		Dim pen_W As New Pen(Color.Blue, 2)
+		g.DrawRectangle(pen_W, int_Px, int_Py, long_X, long_Y)
+		pen_W.Dispose()
 		g.Dispose()
 		PBox.Invalidate()
 
@@ -387,6 +390,8 @@ Partial Public Class Form_Main
 
 					objGr.FillRectangle(pb_W1, long_W_X1, long_W_Y1, long_W_ix, 7)
 					objGr.FillRectangle(pb_W2, long_W_X1, long_W_Y1 + 7, long_W_ix, 7)
+					pb_W1.Dispose()
+					pb_W2.Dispose()
 					objGr.DrawString(str_W_D, font_W, System.Drawing.Brushes.Black, long_font_Xs, long_font_Ys)
 				Else
 					'カレンダーの外の日付
@@ -528,6 +533,9 @@ Partial Public Class Form_Main
 			objGr.DrawLine(System.Drawing.Pens.Gray, 0, long_font_Ys, long_Width, long_font_Ys)
 		Next
 		objGr.Dispose()
+		font_W.Dispose()
+		font_W_s.Dispose()
+		font_b.Dispose()
 	End Sub
 
 

@@ -2070,10 +2070,10 @@ L_END:
         If int_Mode = 0 Then
             ' Previous and next month arrows, drawn 16 to 26 pixels in from each side in day view
             ' only. Cal_MouseClick treats header columns 0-1 and 5-6 as these arrows.
-            g.DrawLine(New Pen(Color.Blue, 1), 26, lng_Y + 2, 16, lng_Y + 6)
-            g.DrawLine(New Pen(Color.Blue, 1), 16, lng_Y + 6, 26, lng_Y + int_GConst_PriorityA)
-            g.DrawLine(New Pen(Color.Blue, 1), (lng_iW - 26), lng_Y + 2, (lng_iW - 16), lng_Y + 6)
-            g.DrawLine(New Pen(Color.Blue, 1), (lng_iW - 16), lng_Y + 6, (lng_iW - 26), lng_Y + int_GConst_PriorityA)
+            g.DrawLine(Pens.Blue, 26, lng_Y + 2, 16, lng_Y + 6)
+            g.DrawLine(Pens.Blue, 16, lng_Y + 6, 26, lng_Y + int_GConst_PriorityA)
+            g.DrawLine(Pens.Blue, (lng_iW - 26), lng_Y + 2, (lng_iW - 16), lng_Y + 6)
+            g.DrawLine(Pens.Blue, (lng_iW - 16), lng_Y + 6, (lng_iW - 26), lng_Y + int_GConst_PriorityA)
         End If
 
         'Cal
@@ -2187,6 +2187,8 @@ L_END:
         g.DrawString(str_R, fnt_red, Brushes.Red, lng_X - sf.Width, lng_Y)
 
         g.Dispose()
+        fnt_red.Dispose()
+        fnt_red_bold.Dispose()
         If int_Draw > 0 Then PBox.Invalidate()
     End Sub
 
