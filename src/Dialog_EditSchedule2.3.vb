@@ -209,6 +209,7 @@ Partial Public Class Dialog_EditSchedule2
 
 #Region "予定色の設定(PictureBox)"
     Private Sub Draw_ColorPalet(ByVal PBox As PictureBox, ByVal col_B As Color, ByVal N As Integer)
+        If PBox_Color_img IsNot Nothing Then PBox_Color_img.Dispose()
         PBox_Color_img = New Bitmap(PBox.Width, PBox.Height)
         Dim g As Graphics = Graphics.FromImage(PBox_Color_img)
         ' The palette is a 5 by 2 grid of col_BC(0) to col_BC(9), with num = i + j * 5. For
@@ -221,15 +222,17 @@ Partial Public Class Dialog_EditSchedule2
         For j = 0 To 1
             For i = 0 To 4
                 Color_Tran(col_BC(num), col)
-                g.FillRectangle(New SolidBrush(col), i * w1 + 4, j * h1 + 4, Int(w1 - 6), Int(h1 - 6))
+                Dim br As New SolidBrush(col)
+                g.FillRectangle(br, i * w1 + 4, j * h1 + 4, Int(w1 - 6), Int(h1 - 6))
+                br.Dispose()
                 ' Only RGB is compared, so a palette entry that differs only in alpha still counts
                 ' as the current colour.
                 If col_BC(num).R = col_B.R And col_BC(num).G = col_B.G And col_BC(num).B = col_B.B Then
-                    g.DrawRectangle(New Pen(Color.Blue), i * w1 + 2, j * h1 + 2, Int(w1 - 2), Int(h1 - 2))
+                    g.DrawRectangle(Pens.Blue, i * w1 + 2, j * h1 + 2, Int(w1 - 2), Int(h1 - 2))
                 End If
                 ' N marks the cell under the mouse. A value of -1 draws no grey frame.
                 If num = N Then
-                    g.DrawRectangle(New Pen(Color.Gray), i * w1 + 2, j * h1 + 2, Int(w1 - 2), Int(h1 - 2))
+                    g.DrawRectangle(Pens.Gray, i * w1 + 2, j * h1 + 2, Int(w1 - 2), Int(h1 - 2))
                 End If
                 num = num + 1
             Next
@@ -283,6 +286,7 @@ Partial Public Class Dialog_EditSchedule2
 
 #Region "カーソル表示(PictureBox)"
     Private Sub Draw_Cursor(ByVal PBox As PictureBox, ByVal dat_P As Date)
+        If PBox_img IsNot Nothing Then PBox_img.Dispose()
         PBox_img = New Bitmap(PBox.Width, PBox.Height)
         Dim g As Graphics = Graphics.FromImage(PBox_img)
         Dim col As Color
@@ -331,21 +335,22 @@ Partial Public Class Dialog_EditSchedule2
         CursorEnd.str_Time = Strings.Right("0" & rs_S.EndTime.Day, 2) & "日 " & Strings.Right("0" & rs_S.EndTime.Hour, 2) & ":" & Strings.Right("0" & rs_S.EndTime.Minute, 2)
         '----------------------------------------
         col = Color.Yellow
+        Dim br As New SolidBrush(col)
         If rs_S.StartTime.Date < (rs_S.EndTime.Date) Then
             ' On a cross-day entry, row one fills from the start line to the bar's right end (x0 +
             ' w1), and row two fills from x0 to the end line.
-            g.FillRectangle(New SolidBrush(col), CursorStart.X + CursorStart.DX, y0, w1 - CursorStart.X, h0 + 1)
+            g.FillRectangle(br, CursorStart.X + CursorStart.DX, y0, w1 - CursorStart.X, h0 + 1)
             CursorBody0.X = CursorStart.X + CursorStart.DX
             CursorBody0.Y = y0
             CursorBody0.DX = w1 - CursorStart.X
             CursorBody0.DY = h0 + 1
-            g.FillRectangle(New SolidBrush(col), x0, y0 + h0 + 14, CursorEnd.X - x0, h0 + 1)
+            g.FillRectangle(br, x0, y0 + h0 + 14, CursorEnd.X - x0, h0 + 1)
             CursorBody1.X = x0
             CursorBody1.Y = y0 + h0 + 14
             CursorBody1.DX = CursorEnd.X - x0
             CursorBody1.DY = h0 + 1
         Else
-            g.FillRectangle(New SolidBrush(col), CursorStart.X + CursorStart.DX, y0, CursorEnd.X - CursorStart.X - CursorStart.DX, h0 + 1)
+            g.FillRectangle(br, CursorStart.X + CursorStart.DX, y0, CursorEnd.X - CursorStart.X - CursorStart.DX, h0 + 1)
             CursorBody0.X = CursorStart.X + CursorStart.DX
             CursorBody0.Y = y0
             CursorBody0.DX = CursorEnd.X - CursorStart.X - CursorStart.DX
@@ -358,31 +363,33 @@ Partial Public Class Dialog_EditSchedule2
 
         ' Frames and hour lines are drawn after the yellow body so they stay visible on top of it.
         ' The markers come last so nothing covers them.
-        g.DrawRectangle(New Pen(Color.Gray, 1), x0, y0, w1, h0)
-        g.DrawRectangle(New Pen(Color.Gray, 1), x0, y0 + h0 + 14, w1, h0)
+        g.DrawRectangle(Pens.Gray, x0, y0, w1, h0)
+        g.DrawRectangle(Pens.Gray, x0, y0 + h0 + 14, w1, h0)
         '破線
         For i = 0 To 24
             xw = tw1 * i + x0
-            g.DrawLine(New Pen(Color.Gray, 1), xw, y0, xw, y0 + h0 * 2 + 14)
+            g.DrawLine(Pens.Gray, xw, y0, xw, y0 + h0 * 2 + 14)
         Next
 
         'カーソル(開始)
         g.FillRectangle(Brushes.MistyRose, CursorStart.X, CursorStart.Y, CursorStart.DX, CursorStart.DY)
-        g.DrawRectangle(New Pen(Color.Red, 1), CursorStart.X, CursorStart.Y, CursorStart.DX, CursorStart.DY)
-        g.DrawLine(New Pen(Color.Red, 1), CursorStart.X + CursorStart.DX, CursorStart.Y, CursorStart.X + CursorStart.DX, y0 + h0)
+        g.DrawRectangle(Pens.Red, CursorStart.X, CursorStart.Y, CursorStart.DX, CursorStart.DY)
+        g.DrawLine(Pens.Red, CursorStart.X + CursorStart.DX, CursorStart.Y, CursorStart.X + CursorStart.DX, y0 + h0)
         g.DrawString(CursorStart.str_Time, ft, Brushes.Black, CursorStart.X + 2, CursorStart.Y + 2)
 
         'カーソル(終了)
         g.FillRectangle(Brushes.LightBlue, CursorEnd.X, CursorEnd.Y, CursorEnd.DX, CursorEnd.DY)
-        g.DrawRectangle(New Pen(Color.Blue, 1), CursorEnd.X, CursorEnd.Y, CursorEnd.DX, CursorEnd.DY)
+        g.DrawRectangle(Pens.Blue, CursorEnd.X, CursorEnd.Y, CursorEnd.DX, CursorEnd.DY)
         If rs_S.StartTime.Date < (rs_S.EndTime.Date) Then
-            g.DrawLine(New Pen(Color.Blue, 1), CursorEnd.X, CursorEnd.Y, CursorEnd.X, y0 + h0 + 14)
+            g.DrawLine(Pens.Blue, CursorEnd.X, CursorEnd.Y, CursorEnd.X, y0 + h0 + 14)
         Else
-            g.DrawLine(New Pen(Color.Blue, 1), CursorEnd.X, CursorEnd.Y, CursorEnd.X, y0 + h0)
+            g.DrawLine(Pens.Blue, CursorEnd.X, CursorEnd.Y, CursorEnd.X, y0 + h0)
         End If
         g.DrawString(CursorEnd.str_Time, ft, Brushes.Black, CursorEnd.X + 2, CursorEnd.Y + 2)
 
         g.Dispose()
+        ft.Dispose()
+        br.Dispose()
         PBox.Invalidate() 'ペイントを再描画
     End Sub
 

@@ -206,6 +206,7 @@ Partial Public Class Dialog_EditToDo
 
         ' A new bitmap is created on every call. The picture box is only invalidated here, not
         ' given the image.
+        If PBox_Color_img IsNot Nothing Then PBox_Color_img.Dispose()
         PBox_Color_img = New Bitmap(PBox.Width, PBox.Height)
         G = System.Drawing.Graphics.FromImage(PBox_Color_img)
         W_Width = (PBox_Color_img.Width - 4) / 5
@@ -216,13 +217,15 @@ Partial Public Class Dialog_EditToDo
             For k = 0 To 4
                 'パレット描画
                 Color_Tran(col_BC(i), col_F)
-                G.FillRectangle(New SolidBrush(col_F), k * W_Width + 4, j * W_Height + 4, Int(W_Width - 6), Int(W_Height - 6))
+                Dim br As New SolidBrush(col_F)
+                G.FillRectangle(br, k * W_Width + 4, j * W_Height + 4, Int(W_Width - 6), Int(W_Height - 6))
+                br.Dispose()
                 '標準色は囲う
                 If col_BC(i).R = col_B.R And col_BC(i).G = col_B.G And col_BC(i).B = col_B.B Then
-                    G.DrawRectangle(New Pen(Color.Blue), k * W_Width + 2, j * W_Height + 2, Int(W_Width - 2), Int(W_Height - 2))
+                    G.DrawRectangle(Pens.Blue, k * W_Width + 2, j * W_Height + 2, Int(W_Width - 2), Int(W_Height - 2))
                 End If
                 If i = N Then
-                    G.DrawRectangle(New Pen(Color.Gray), k * W_Width + 2, j * W_Height + 2, Int(W_Width - 2), Int(W_Height - 2))
+                    G.DrawRectangle(Pens.Gray, k * W_Width + 2, j * W_Height + 2, Int(W_Width - 2), Int(W_Height - 2))
                 End If
                 i = i + 1
             Next k

@@ -149,6 +149,7 @@ Public Class Dialog_Holiday
             Loop
             reader.Close()
         Catch ex As Exception
+            reader.Close()
             MsgBox(int_i & "行目でファイル読込みエラーとなりました")
             Ld_Holiday = True
         End Try

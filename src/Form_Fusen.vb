@@ -832,6 +832,7 @@ Timer1_Tick_False:
         If PictureBox1.Width <= 12 Then Exit Sub
         If PictureBox1.Height <= 2 Then Exit Sub
 
+        If PBox1_imgG IsNot Nothing Then PBox1_imgG.Dispose()
         PBox1_imgG = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         newGraphics = Graphics.FromImage(PBox1_imgG)
         newGraphics.Clear(Color.FromArgb(0, 255, 255, 255))
@@ -841,6 +842,7 @@ Timer1_Tick_False:
         rect0 = New Rectangle(0, 0, PBox1_imgG.Width, PBox1_imgG.Height)
         brush0 = New LinearGradientBrush(rect0, col_Forecolor, col_BackColor1, LinearGradientMode.Vertical)
         newGraphics.FillRectangle(brush0, 0, 0, PBox1_imgG.Width, PBox1_imgG.Height)
+        brush0.Dispose()
         Dim Size0, SizeT As SizeF
         Dim Strtmp As String
         Size0 = New SizeF()
@@ -852,18 +854,24 @@ Timer1_Tick_False:
 
         RectF1 = New RectangleF(New Point(0, 3), Size0)
         int_Height = Size0.Height + 5
+        newGraphics.Dispose()
+        If PBox1_img0 IsNot Nothing Then PBox1_img0.Dispose()
+        If PBox1_img1 IsNot Nothing Then PBox1_img1.Dispose()
         PBox1_img0 = New Bitmap(PictureBox1.Width - 10, int_Height)
         PBox1_img1 = New Bitmap(PictureBox1.Width - 10, int_Height)
         newGraphics = Graphics.FromImage(PBox1_img0)
         newGraphics.Clear(Color.FromArgb(0, 255, 255, 255))
 
-        newGraphics.DrawString(Strtmp, Font12_1, New SolidBrush(Color.Black), RectF1, StrF1)
-
-        newGraphics = Graphics.FromImage(PBox1_img1)
-        newGraphics.Clear(Color.FromArgb(0, 255, 255, 255))
-        newGraphics.DrawString(Strtmp, Font12_1, New SolidBrush(Color.Black), RectF1, StrF1)
+        newGraphics.DrawString(Strtmp, Font12_1, Brushes.Black, RectF1, StrF1)
 
         newGraphics.Dispose()
+        newGraphics = Graphics.FromImage(PBox1_img1)
+        newGraphics.Clear(Color.FromArgb(0, 255, 255, 255))
+        newGraphics.DrawString(Strtmp, Font12_1, Brushes.Black, RectF1, StrF1)
+
+        newGraphics.Dispose()
+        Font12_1.Dispose()
+        StrF1.Dispose()
 
         If PBox1_img0.Height > PictureBox1.Height Then
             VScrollBar1.Visible = True
@@ -905,6 +913,7 @@ Timer1_Tick_False:
         Dim rect0 As Rectangle
         Dim rect1 As Rectangle
 
+        If img IsNot Nothing Then img.Dispose()
         img = New Bitmap(Width, 20)
 
         newGraphics = Graphics.FromImage(img)
@@ -927,6 +936,8 @@ Timer1_Tick_False:
         newGraphics.FillRectangle(brush0, 0, 0, img.Width, 10)
 
         newGraphics.FillRectangle(brush1, 0, 10, img.Width, 10)
+        brush0.Dispose()
+        brush1.Dispose()
 
         SizeT.Height = 12
         ' Title clip width is Width - 27 - 15. For a 200 px note that is 158, the width of
@@ -938,6 +949,7 @@ Timer1_Tick_False:
         Else
             newGraphics.DrawString(str_G_Title, Font12_1, Brushes.Black, RectF)
         End If
+        Font12_1.Dispose()
 
         ' Each stroke is drawn twice, one pixel apart, to make it 2 px thick.
         newGraphics.DrawLine(Pens.Black, Me.Width + int_Const_CloseButton_X, 6, Me.Width + int_Const_CloseButton_X + int_Const_CloseButton_Size, 13)

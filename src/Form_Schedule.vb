@@ -645,6 +645,7 @@ Partial Public Class Form_Schedule
 
         Dim gbr1 As System.Drawing.Drawing2D.LinearGradientBrush
         Dim gbr2 As System.Drawing.Drawing2D.LinearGradientBrush
+        Dim sbr1 As SolidBrush
         Dim g As Graphics
         Dim D As Long
         Dim lng_H As Integer
@@ -730,6 +731,7 @@ Partial Public Class Form_Schedule
 
                         g.FillRectangle(gbr1, lng_PX0, lng_PY0, lng_PX1, _
                             lng_H)
+                        gbr1.Dispose()
 
                     Case 1
                         gbr1 = New System.Drawing.Drawing2D.LinearGradientBrush( _
@@ -743,7 +745,11 @@ Partial Public Class Form_Schedule
                         g.FillRectangle(gbr1, lng_PX0, lng_PY0, lng_PX1, lng_W)
                         g.FillRectangle(gbr2, lng_PX0, lng_PY0 + lng_W, lng_PX1, _
                             lng_H - lng_W)
-                        g.FillRectangle(New SolidBrush(col_Border), lng_PX0, lng_PY0 + lng_W - 1, lng_PX1, 2)
+                        gbr1.Dispose()
+                        gbr2.Dispose()
+                        sbr1 = New SolidBrush(col_Border)
+                        g.FillRectangle(sbr1, lng_PX0, lng_PY0 + lng_W - 1, lng_PX1, 2)
+                        sbr1.Dispose()
                     Case Else
                         gbr1 = New System.Drawing.Drawing2D.LinearGradientBrush( _
                         New System.Drawing.Rectangle(lng_PX0, lng_PY0, lng_PX1, _
@@ -756,20 +762,26 @@ Partial Public Class Form_Schedule
                         g.FillRectangle(gbr1, lng_PX0, lng_PY0, lng_PX1, lng_W)
                         g.FillRectangle(gbr2, lng_PX0, lng_PY0 + lng_W, lng_PX1, _
                         lng_H - lng_W)
-                        g.FillRectangle(New SolidBrush(col_BackColor), lng_PX0, lng_PY0 + lng_W - 1, lng_PX1, 2)
+                        gbr1.Dispose()
+                        gbr2.Dispose()
+                        sbr1 = New SolidBrush(col_BackColor)
+                        g.FillRectangle(sbr1, lng_PX0, lng_PY0 + lng_W - 1, lng_PX1, 2)
+                        sbr1.Dispose()
                 End Select
 Draw_noGra:
 
                 ' Text is drawn only when the bar is more than 6 px wide and tall, inset by 1 px.
                 If lng_PX1 > 6 And lng_H > 6 Then
                     strectangle = New RectangleF(lng_PX0 + 1, lng_PY0 + 1, lng_PX1, lng_H - 2)
-                    g.DrawString(str_Text, font, New SolidBrush(Color.Black), strectangle, StrForm)
+                    g.DrawString(str_Text, font, Brushes.Black, strectangle, StrForm)
                 End If
 
-                g.DrawRectangle(New Pen(Color.Gray, 1), lng_PX0, lng_PY0, lng_PX1, lng_H)
+                g.DrawRectangle(Pens.Gray, lng_PX0, lng_PY0, lng_PX1, lng_H)
             End If
         Next
         g.Dispose()
+        font.Dispose()
+        StrForm.Dispose()
 
     End Sub
 
@@ -1287,6 +1299,7 @@ Err_Main_Timer:
         ' A new header bitmap, 20 px tall and as wide as the form, is made on each call, and
         ' Form_Schedule_Paint draws it. The label at X 206 sits just right of the check box, which
         ' starts at 191 and is 15 wide.
+        If Form_imgG IsNot Nothing Then Form_imgG.Dispose()
         Form_imgG = New Bitmap(Me.Width, 24 - 4)
         Dim g As Graphics = Graphics.FromImage(Form_imgG)
         Dim col As Color
@@ -1312,6 +1325,9 @@ Err_Main_Timer:
         g.DrawString("オートスクロール", font, Brushes.Black, 206, 4)
 
         g.Dispose()
+        font.Dispose()
+        gbr1.Dispose()
+        gbr2.Dispose()
         Me.Invalidate()
     End Sub
 
