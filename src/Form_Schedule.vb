@@ -645,7 +645,6 @@ Partial Public Class Form_Schedule
 
         Dim gbr1 As System.Drawing.Drawing2D.LinearGradientBrush
         Dim gbr2 As System.Drawing.Drawing2D.LinearGradientBrush
-        Dim sbr1 As SolidBrush
         Dim g As Graphics
         Dim D As Long
         Dim lng_H As Integer
@@ -747,9 +746,7 @@ Partial Public Class Form_Schedule
                             lng_H - lng_W)
                         gbr1.Dispose()
                         gbr2.Dispose()
-                        sbr1 = New SolidBrush(col_Border)
-                        g.FillRectangle(sbr1, lng_PX0, lng_PY0 + lng_W - 1, lng_PX1, 2)
-                        sbr1.Dispose()
+                        g.FillRectangle(New SolidBrush(col_Border), lng_PX0, lng_PY0 + lng_W - 1, lng_PX1, 2)
                     Case Else
                         gbr1 = New System.Drawing.Drawing2D.LinearGradientBrush( _
                         New System.Drawing.Rectangle(lng_PX0, lng_PY0, lng_PX1, _
@@ -764,9 +761,7 @@ Partial Public Class Form_Schedule
                         lng_H - lng_W)
                         gbr1.Dispose()
                         gbr2.Dispose()
-                        sbr1 = New SolidBrush(col_BackColor)
-                        g.FillRectangle(sbr1, lng_PX0, lng_PY0 + lng_W - 1, lng_PX1, 2)
-                        sbr1.Dispose()
+                        g.FillRectangle(New SolidBrush(col_BackColor), lng_PX0, lng_PY0 + lng_W - 1, lng_PX1, 2)
                 End Select
 Draw_noGra:
 
