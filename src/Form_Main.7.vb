@@ -91,6 +91,7 @@ Partial Public Class Form_Main
 
 	Private Sub BigCal_Cimg_Clear(ByRef PBox As PictureBox, ByRef img As Bitmap)
 		Dim g As System.Drawing.Graphics
+		If img IsNot Nothing Then img.Dispose()
 		img = New Bitmap(PBox.Width, PBox.Height)
 		g = Graphics.FromImage(img)
 		g.Clear(Color.FromArgb(0, 255, 255, 255))
@@ -186,13 +187,17 @@ Partial Public Class Form_Main
 			Exit Sub
 		End If
 
-		' Both layers are recreated at the box's current size before the guard, so a skipped draw
-		' (nested call or loading) leaves them blank rather than at the old size.
+		' bol_W is static and stops a second draw from starting while one is in progress, so a
+		' nested call leaves the layers being drawn in place. Otherwise both layers are recreated
+		' at the box's current size before the loading guard, so a draw skipped while loading
+		' leaves them blank rather than at the old size.
+		If bol_W = True Then Exit Sub
+		If PBox3_img0 IsNot Nothing Then PBox3_img0.Dispose()
+		If PBox3_img1 IsNot Nothing Then PBox3_img1.Dispose()
 		PBox3_img0 = New Bitmap(PBox.Width, PBox.Height)
 		PBox3_img1 = New Bitmap(PBox.Width, PBox.Height)
 
-		' bol_W is static and stops a second draw from starting while one is in progress.
-		If bol_W = True Or bol_Loading = True Then
+		If bol_Loading = True Then
 			Exit Sub
 		Else
 			bol_W = True

@@ -608,6 +608,8 @@ Partial Public Class Form_Schedule
         Draw_Scale_All(PBox)
 
         If PBox_img0.Width <> int_G_TimePitch * 24 + int_G_Offset_Left + 20 Or PBox_img0.Height <> PBox.Height Then
+            PBox_img0.Dispose()
+            PBox_img1.Dispose()
             PBox_img0 = New Bitmap(int_G_TimePitch * 24 + int_G_Offset_Left + 20, PBox.Height)
             PBox_img1 = New Bitmap(int_G_TimePitch * 24 + int_G_Offset_Left + 20, PBox.Height)
         End If
@@ -626,6 +628,8 @@ Partial Public Class Form_Schedule
         bol_Drawing = True
 
         If PBox_Scale_img0.Width <> int_G_TimePitch * 24 + int_G_Offset_Left + 30 Or PBox_Scale_img0.Height <> PBox.Height Then
+            PBox_Scale_img0.Dispose()
+            PBox_Scale_img1.Dispose()
             PBox_Scale_img0 = New Bitmap(int_G_TimePitch * 24 + int_G_Offset_Left + 30, PBox.Height)
             PBox_Scale_img1 = New Bitmap(int_G_TimePitch * 24 + int_G_Offset_Left + 30, PBox.Height)
         End If

@@ -2025,6 +2025,7 @@ L_END:
     ''' int_Draw above 0 invalidates PBox.
     ''' </summary>
     Sub Draw_Cal_img(ByVal int_Mode As Integer, ByVal int_Draw As Integer, ByVal dat_C As Date, ByVal PBox As PictureBox, ByRef img As Bitmap)
+        If img IsNot Nothing Then img.Dispose()
         img = New Bitmap(PBox.Width, PBox.Height)
         Dim lng_iW As Integer = img.Width
         Dim lng_iH As Integer = img.Height
