@@ -189,18 +189,18 @@ Public Class Dialog_Files
             int_G_Fusen_UnDelete = 0
         End If
         ' Registryに書き込む
-        Dim reg_JalnoRo As Microsoft.Win32.RegistryKey
+        Dim reg_Sfusen As Microsoft.Win32.RegistryKey
         ' OpenSubKey returns Nothing when the key is missing. The path includes lng_G_Ver, so each
         ' version keeps its own setting.
-        reg_JalnoRo = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(str_G_Reg & lng_G_Ver, True)
+        reg_Sfusen = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(str_G_Reg & lng_G_Ver, True)
         'キーが存在しないときは、作成する
-        If reg_JalnoRo Is Nothing Then
-            reg_JalnoRo = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(str_G_Reg & lng_G_Ver)
+        If reg_Sfusen Is Nothing Then
+            reg_Sfusen = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(str_G_Reg & lng_G_Ver)
         End If
         '値を保存する
-        reg_JalnoRo.SetValue("Fusen_UnDelete", int_G_Fusen_UnDelete)
+        reg_Sfusen.SetValue("Fusen_UnDelete", int_G_Fusen_UnDelete)
         '閉じる
-        reg_JalnoRo.Close()
+        reg_Sfusen.Close()
     End Sub
 
     ' ToDo一覧  ********************************
