@@ -92,7 +92,7 @@ Public Class Dialog_Holiday
 
         Dim dat1 As Date
         Dim str_HolidayNameData As String
-        Dim Ld_Holiday As Boolean = False
+        Dim bol_LoadError As Boolean = False
         Dim int_i As Long = 1
         Dim int_j As Long = 0
 
@@ -109,9 +109,9 @@ Public Class Dialog_Holiday
         Dim rs_G_S As rs_Schedule = Nothing
         Dim str_G_Msg1 As String = ""
 
-        Dim int_ASRW As Integer             '表行№
-        Dim str_ATXTl As String             '左行テキスト
-        int_ASRW = 1
+        Dim int_Updated As Integer          ' Holiday_Set returns 1 here when it updated a stored day
+        Dim str_Memo As String              'メモ
+        int_Updated = 1
 
         'データチェック
         Try
@@ -134,7 +134,7 @@ Public Class Dialog_Holiday
                         ' Field index 4 is read here, so during validation any dated line with
                         ' fewer than five fields throws and is caught below, which blocks the
                         ' whole load.
-                        str_ATXTl = str_CSV_Line(3).Replace("""", "") & vbCrLf & str_CSV_Line(4).Replace("""", "")
+                        str_Memo = str_CSV_Line(3).Replace("""", "") & vbCrLf & str_CSV_Line(4).Replace("""", "")
                     Else
                         ' Lists at most 21 date errors, but every error is still counted in int_j.
                         If int_j <= 20 Then
@@ -151,10 +151,10 @@ Public Class Dialog_Holiday
         Catch ex As Exception
             reader.Close()
             MsgBox(int_i & "行目でファイル読込みエラーとなりました")
-            Ld_Holiday = True
+            bol_LoadError = True
         End Try
 
-        If Ld_Holiday = False Then
+        If bol_LoadError = False Then
             If Not str_G_Msg1 = "" Then
                 MsgBox(str_G_Msg1)
             Else
@@ -174,9 +174,9 @@ Public Class Dialog_Holiday
                         If str_DateChk(1).Length >= 1 And str_DateChk(2).Length >= 1 Then       '日の有無
                             dat1 = New Date(Val(str_DateChk(0)), Val(str_DateChk(1)), Val(str_DateChk(2)))
                             str_HolidayNameData = str_CSV_Line(1).Replace("""", "")                                                          '休日名
-                            str_ATXTl = str_CSV_Line(3).Replace("""", "")
-                            ' Only field 3 is stored as the text, and the row number is always 1.
-                            Call Holiday_Set(dat1, int_ASRW, str_ATXTl, col_BC(0))
+                            str_Memo = str_CSV_Line(3).Replace("""", "")
+                            ' Only field 3 is stored as the text.
+                            Call Holiday_Set(dat1, int_Updated, str_Memo, col_BC(0))
                         Else
                             If int_j <= 20 Then
                                 str_G_Msg1 = str_G_Msg1 & int_i & "行目の日付にエラーがあります" & vbCrLf
