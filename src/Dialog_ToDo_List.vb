@@ -311,10 +311,10 @@ Error_Proc:
             If e.Button = MouseButtons.Left And e.RowIndex >= 0 Then
 
                 ' Schedule_ID を取得
-                lng_Schedule_ID = CLng(DataGridView_ToDo_List.Rows(e.RowIndex).Cells(1).Value)
+                lng_Schedule_ID = DataGridView_ToDo_List.Rows(e.RowIndex).Cells(1).Value
 
                 ' Unit_ID を取得
-                lng_Unit_ID = CLng(DataGridView_ToDo_List.Rows(e.RowIndex).Cells(2).Value)
+                lng_Unit_ID = DataGridView_ToDo_List.Rows(e.RowIndex).Cells(2).Value
 
                 ' SRepeatCheck を取得
                 int_UnitCount = DataGridView_ToDo_List.Rows(e.RowIndex).Cells(11).Value
@@ -445,10 +445,10 @@ Error_Proc:
             If DataGridView_ToDo_List.Rows(int_Rec).Cells(0).Value = "○" Then
 
                 ' Schedule_ID を取得
-                lng_Schedule_ID = CLng(obj_DataGridView.Rows(int_Rec).Cells(1).Value)
+                lng_Schedule_ID = obj_DataGridView.Rows(int_Rec).Cells(1).Value
 
                 ' Unit_ID を取得
-                lng_Unit_ID = CLng(obj_DataGridView.Rows(int_Rec).Cells(2).Value)
+                lng_Unit_ID = obj_DataGridView.Rows(int_Rec).Cells(2).Value
 
                 ' Schedule_Unitを削除
                 Call DB_Schedule_Unit_Delete(lng_Unit_ID)
@@ -479,7 +479,7 @@ Error_Proc:
         End If
 
         If bol_G_Trace = True Then
-            zlog("Dialog_ToDo_List DateTimePicker_Start_CloseUp " & CStr(DateTimePicker_Start.Value))
+            zlog("Dialog_ToDo_List DateTimePicker_Start_CloseUp " & DateTimePicker_Start.Value)
         End If
 
         ' A new range starts at its first row instead of the old scroll position.
@@ -507,7 +507,7 @@ Error_Proc:
         End If
 
         If bol_G_Trace = True Then
-            zlog("Dialog_ToDo_List DateTimePicker_End_CloseUp " & CStr(DateTimePicker_End.Value))
+            zlog("Dialog_ToDo_List DateTimePicker_End_CloseUp " & DateTimePicker_End.Value)
         End If
 
         int_G_TopRow = 0
