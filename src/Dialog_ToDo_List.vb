@@ -158,8 +158,8 @@ Public Class Dialog_ToDo_List
 
         Dim dat_Check_Date As Date                  ' チェック日時格納用
         Dim dat_ToDo_Date As Date                  ' ＴｏＤｏ日付格納用
-        Dim colorHTML As Integer
-        Dim pix As Color
+        Dim int_Color As Integer
+        Dim col_Color As Color
         Dim int_Priority As Integer
         Dim int_Rec As Integer
 
@@ -198,11 +198,11 @@ Public Class Dialog_ToDo_List
 
             ' BackColor is stored as a Win32 color integer. Color_Tran is applied twice, the
             ' second pass taking the first result.
-            colorHTML = obj_DataGridView(15, int_Rec).Value
-            pix = System.Drawing.ColorTranslator.FromWin32(colorHTML)
-            Call Color_Tran(pix, pix)
-            Call Color_Tran(pix, pix)
-            obj_DataGridView(14, int_Rec).Style.BackColor = pix
+            int_Color = obj_DataGridView(15, int_Rec).Value
+            col_Color = System.Drawing.ColorTranslator.FromWin32(int_Color)
+            Call Color_Tran(col_Color, col_Color)
+            Call Color_Tran(col_Color, col_Color)
+            obj_DataGridView(14, int_Rec).Style.BackColor = col_Color
 
         Next
 
@@ -229,7 +229,7 @@ Error_Proc:
 
     Private Sub Set_DataGridView(ByRef obj_DataGridView As DataGridView)
 
-        Dim column As New System.Windows.Forms.DataGridViewTextBoxCell()
+        Dim obj_TextCellTemplate As New System.Windows.Forms.DataGridViewTextBoxCell()
 
         obj_DataGridView.RowHeadersVisible = False ' 行の乗っているグレー列を無くす
 
@@ -239,12 +239,12 @@ Error_Proc:
         ' before it. The ten query columns end at 1,2,3,5,7,9,11,13,14,15, and the display columns
         ' 4,6,8,10,12 sit just left of the raw value they show. SetMark_DataGridView, the
         ' double-click and the delete all depend on this layout.
-        obj_DataGridView.Columns.Insert(0, New DataGridViewColumn(column))      '選択
-        obj_DataGridView.Columns.Insert(4, New DataGridViewColumn(column))      '元の日付:dat_G_ToDo_Orignal
-        obj_DataGridView.Columns.Insert(6, New DataGridViewColumn(column))      'チェック日時
-        obj_DataGridView.Columns.Insert(8, New DataGridViewColumn(column))      'ToDo_Check:チェック
-        obj_DataGridView.Columns.Insert(10, New DataGridViewColumn(column))     'SRepeatCheck:くり返し 
-        obj_DataGridView.Columns.Insert(12, New DataGridViewColumn(column))     'SPriority:優先順位
+        obj_DataGridView.Columns.Insert(0, New DataGridViewColumn(obj_TextCellTemplate))      '選択
+        obj_DataGridView.Columns.Insert(4, New DataGridViewColumn(obj_TextCellTemplate))      '元の日付:dat_G_ToDo_Orignal
+        obj_DataGridView.Columns.Insert(6, New DataGridViewColumn(obj_TextCellTemplate))      'チェック日時
+        obj_DataGridView.Columns.Insert(8, New DataGridViewColumn(obj_TextCellTemplate))      'ToDo_Check:チェック
+        obj_DataGridView.Columns.Insert(10, New DataGridViewColumn(obj_TextCellTemplate))     'SRepeatCheck:くり返し 
+        obj_DataGridView.Columns.Insert(12, New DataGridViewColumn(obj_TextCellTemplate))     'SPriority:優先順位
 
         obj_DataGridView.Columns(1).Visible = False             'Schedule_ID
         obj_DataGridView.Columns(2).Visible = False             'Unit_ID
@@ -292,7 +292,7 @@ Error_Proc:
         Dim dat_G_Now As Date = Now()
         Dim dat_G_Today As Date = Today()
         Dim int_License As Integer
-        Dim int_UnitCount As Integer
+        Dim int_SRepeatCheck As Integer
         Dim lng_Schedule_ID As Long
         Dim lng_Unit_ID As Long
         Dim dat_Start_Date As Date
@@ -317,7 +317,7 @@ Error_Proc:
                 lng_Unit_ID = DataGridView_ToDo_List.Rows(e.RowIndex).Cells(2).Value
 
                 ' SRepeatCheck を取得
-                int_UnitCount = DataGridView_ToDo_List.Rows(e.RowIndex).Cells(11).Value
+                int_SRepeatCheck = DataGridView_ToDo_List.Rows(e.RowIndex).Cells(11).Value
 
                 ' 開始の日付を取得
                 dat_Start_Date = DataGridView_ToDo_List.Rows(e.RowIndex).Cells(3).Value
@@ -326,7 +326,7 @@ Error_Proc:
                 dat_Start_Time = DataGridView_ToDo_List.Rows(e.RowIndex).Cells(5).Value
 
                 ' くり返しの有無によって「ToDoダイアログ」「選択ダイアログ」を制御
-                If int_UnitCount = 0 Then
+                If int_SRepeatCheck = 0 Then
                     ' 初期表示位置を編集
                     point.X = Left + 50
                     point.Y = Top + 50
