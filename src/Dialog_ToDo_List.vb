@@ -184,13 +184,13 @@ Public Class Dialog_ToDo_List
             int_Priority = obj_DataGridView(13, int_Rec).Value
             ' Only 10, 20, 30 and 40 get a letter; any other priority shows blank.
             Select Case int_Priority
-                Case Is = 10
+                Case Is = int_GConst_PriorityA
                     obj_DataGridView(12, int_Rec).Value = "A"
-                Case Is = 20
+                Case Is = int_GConst_PriorityB
                     obj_DataGridView(12, int_Rec).Value = "B"
-                Case Is = 30
+                Case Is = int_GConst_PriorityC
                     obj_DataGridView(12, int_Rec).Value = "C"
-                Case Is = 40
+                Case Is = int_GConst_PriorityD
                     obj_DataGridView(12, int_Rec).Value = "D"
                 Case Else
                     obj_DataGridView(12, int_Rec).Value = ""
