@@ -141,8 +141,8 @@ Public Class Dialog_Schedule_List
             End If
 
             dat_AlarmTime = CDate(obj_DataGridView.Item(9, int_I).Value)
-            int_AlarmSound = CInt(obj_DataGridView.Item(10, int_I).Value)
-            int_FCheck = CInt(obj_DataGridView.Item(11, int_I).Value)
+            int_AlarmSound = obj_DataGridView.Item(10, int_I).Value
+            int_FCheck = obj_DataGridView.Item(11, int_I).Value
             ' The alarm text is three mark characters, a space, then the time. With sound on and
             ' FCheck off it shows "A   09:30"; with both on it shows "AF  09:30"; with neither on
             ' the cell stays empty.
@@ -161,12 +161,12 @@ Public Class Dialog_Schedule_List
                     str_AlarmTime & " " & Format(dat_AlarmTime, "HH:mm")
             End If
 
-            int_ToDo_Check = CInt(obj_DataGridView.Item(13, int_I).Value)
+            int_ToDo_Check = obj_DataGridView.Item(13, int_I).Value
             If int_ToDo_Check > 0 Then
                 obj_DataGridView.Item(12, int_I).Value = "○"
             End If
 
-            long_Color = CInt(obj_DataGridView.Item(15, int_I).Value)
+            long_Color = obj_DataGridView.Item(15, int_I).Value
             ' The stored integer is read as a Win32 colour value (0x00BBGGRR).
             col_Color = System.Drawing.ColorTranslator.FromWin32(long_Color)
             Color_Tran(col_Color, col_Color)
@@ -306,9 +306,9 @@ ErrorHandler:
             int_G_TopRow = DataGridView_Schedule_List.FirstDisplayedScrollingRowIndex
             If e.Button = Windows.Forms.MouseButtons.Left And _
                     e.RowIndex >= 0 Then
-                long_Schedule_ID = CLng(DataGridView_Schedule_List.Rows(e.RowIndex).Cells(1).Value)
-                long_Unit_ID = CLng(DataGridView_Schedule_List.Rows(e.RowIndex).Cells(2).Value)
-                int_ToDo_Check = CInt(DataGridView_Schedule_List.Rows(e.RowIndex).Cells(13).Value)
+                long_Schedule_ID = DataGridView_Schedule_List.Rows(e.RowIndex).Cells(1).Value
+                long_Unit_ID = DataGridView_Schedule_List.Rows(e.RowIndex).Cells(2).Value
+                int_ToDo_Check = DataGridView_Schedule_List.Rows(e.RowIndex).Cells(13).Value
                 ' Column 13 is SRepeatCheck. Entries without the repeat flag open straight in the
                 ' schedule editor, and repeating ones go through the editor selection dialog.
                 If int_ToDo_Check = 0 Then
@@ -409,8 +409,8 @@ ErrorHandler:
         Dim long_Unit_Count As Long
         For int_Row = 0 To int_MaxRowCount - 1
             If DataGridView_Schedule_List.Rows(int_Row).Cells(0).Value = "○" Then
-                long_Schedule_ID = CLng(obj_DataGridView.Rows(int_Row).Cells(1).Value)
-                long_Unit_ID = CLng(obj_DataGridView.Rows(int_Row).Cells(2).Value)
+                long_Schedule_ID = obj_DataGridView.Rows(int_Row).Cells(1).Value
+                long_Unit_ID = obj_DataGridView.Rows(int_Row).Cells(2).Value
                 ' The unit is deleted first, then the count of remaining units is read. The parent
                 ' schedule is deleted only when that count reaches 0.
                 Call DB_Schedule_Unit_Delete(long_Unit_ID)
