@@ -114,12 +114,12 @@ Public Class Dialog_Schedule_List
             = Color.AliceBlue
         Dim str_AlarmTime As String
         Dim dat_StartTime, dat_EndTime, dat_AlarmTime As Date
-        Dim long_Color As Integer
+        Dim int_Color As Integer
         Dim col_Color As Color
         Dim int_AlarmSound As Integer
         Dim int_FCheck As Integer
         Dim str_Mark As String
-        Dim int_ToDo_Check As Integer
+        Dim int_SRepeatCheck As Integer
         Dim int_I As Integer
         Dim int_MaxRowCount As Integer
 
@@ -161,14 +161,14 @@ Public Class Dialog_Schedule_List
                     str_AlarmTime & " " & Format(dat_AlarmTime, "HH:mm")
             End If
 
-            int_ToDo_Check = obj_DataGridView.Item(13, int_I).Value
-            If int_ToDo_Check > 0 Then
+            int_SRepeatCheck = obj_DataGridView.Item(13, int_I).Value
+            If int_SRepeatCheck > 0 Then
                 obj_DataGridView.Item(12, int_I).Value = "○"
             End If
 
-            long_Color = obj_DataGridView.Item(15, int_I).Value
+            int_Color = obj_DataGridView.Item(15, int_I).Value
             ' The stored integer is read as a Win32 colour value (0x00BBGGRR).
-            col_Color = System.Drawing.ColorTranslator.FromWin32(long_Color)
+            col_Color = System.Drawing.ColorTranslator.FromWin32(int_Color)
             Color_Tran(col_Color, col_Color)
             Color_Tran(col_Color, col_Color)
             obj_DataGridView.Item(14, int_I).Style.BackColor = col_Color
@@ -296,7 +296,7 @@ ErrorHandler:
         ' Editing and deleting both need a licence value of exactly 1; any other value shows the
         ' licence dialog instead.
         If int_License = 1 Then
-            Dim int_ToDo_Check As Integer
+            Dim int_SRepeatCheck As Integer
             Dim long_Schedule_ID As Long
             Dim long_Unit_ID As Long
             Dim long_Parent_ID As Long
@@ -308,10 +308,10 @@ ErrorHandler:
                     e.RowIndex >= 0 Then
                 long_Schedule_ID = DataGridView_Schedule_List.Rows(e.RowIndex).Cells(1).Value
                 long_Unit_ID = DataGridView_Schedule_List.Rows(e.RowIndex).Cells(2).Value
-                int_ToDo_Check = DataGridView_Schedule_List.Rows(e.RowIndex).Cells(13).Value
+                int_SRepeatCheck = DataGridView_Schedule_List.Rows(e.RowIndex).Cells(13).Value
                 ' Column 13 is SRepeatCheck. Entries without the repeat flag open straight in the
                 ' schedule editor, and repeating ones go through the editor selection dialog.
-                If int_ToDo_Check = 0 Then
+                If int_SRepeatCheck = 0 Then
                     Dim point_Dialog As Point
                     point_Dialog.X = Me.Left + 50
                     point_Dialog.Y = Me.Top + 50
