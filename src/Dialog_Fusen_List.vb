@@ -147,15 +147,15 @@ Err_SetColors:
     ''' </summary>
     Private Sub Set_DataGridView(ByRef obj_DataGridView As DataGridView)
 
-        Dim obj_TextBoxColumn As New DataGridViewTextBoxCell
+        Dim obj_TextCellTemplate As New DataGridViewTextBoxCell
 
         obj_DataGridView.RowHeadersVisible = False
 
         obj_DataGridView.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
 
-        obj_DataGridView.Columns.Insert(0, New DataGridViewColumn(obj_TextBoxColumn))
-        obj_DataGridView.Columns.Insert(3, New DataGridViewColumn(obj_TextBoxColumn))
-        obj_DataGridView.Columns.Insert(6, New DataGridViewColumn(obj_TextBoxColumn))
+        obj_DataGridView.Columns.Insert(0, New DataGridViewColumn(obj_TextCellTemplate))
+        obj_DataGridView.Columns.Insert(3, New DataGridViewColumn(obj_TextCellTemplate))
+        obj_DataGridView.Columns.Insert(6, New DataGridViewColumn(obj_TextCellTemplate))
 
         obj_DataGridView.Columns(1).Visible = False
         obj_DataGridView.Columns(4).Visible = False
