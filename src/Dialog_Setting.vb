@@ -57,7 +57,7 @@ Public Class Dialog_Setting
         Dim bol_ReOpen As Boolean
 
         'メイン画面
-        Form_Main.Setting(If(CheckBox_Main_DisplayNow.Checked, 1, 0), If(CheckBox_Main_TimeCursor.Checked, 1, 0), CInt(ComboBox_Main_TimePitch.SelectedItem))
+        Form_Main.Setting(If(CheckBox_Main_DisplayNow.Checked, 1, 0), If(CheckBox_Main_TimeCursor.Checked, 1, 0), ComboBox_Main_TimePitch.SelectedItem)
         Form_Main.Regkey_Save()
 
         ' ビューアは閉じるときに今の値を書くので、書き込む前に保存して破棄する（モーダル表示中は無効になった画面のCloseが効かない）
