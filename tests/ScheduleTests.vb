@@ -156,8 +156,8 @@ Public Class ScheduleTests
                    F.Form_Main.Button_NewSchedule.PerformClick()
                    dat_Now(1) = Now
                End Sub)
-        SaveAs("i4 button")
-        Dim r = Units("i4 button").Rows.Cast(Of DataRow)().Single()
+        SaveAs("sc button")
+        Dim r = Units("sc button").Rows.Cast(Of DataRow)().Single()
         Assert.Contains(CDate(r("StartTime")), dat_Now.Select(Function(d) d.Date.AddHours(d.Hour).AddMinutes((d.Minute \ 10) * 10)))
         Assert.Equal(CDate(r("StartTime")).AddHours(1), CDate(r("EndTime")))
         Assert.Equal(1L, App.Query("SELECT COUNT(*) FROM Schedule WHERE Schedule_ID = " & r("Schedule_ID")).Rows(0)(0))
@@ -169,7 +169,7 @@ Public Class ScheduleTests
         ' The alarm is at the start, 15 to 75 seconds away, so the clock pops it after the refusals.
         Dim dat_Alarm = Now.AddSeconds(75)
         App.Ui(Sub() F.Form_Main.Button_NewSchedule.PerformClick())
-        SaveAs("i4 alarm", Sub(d)
+        SaveAs("sc alarm", Sub(d)
                                d.CheckBox_FusenSet.Checked = True
                                d.CheckBox_FusenReset.Checked = True
                                d.CheckBox_FusenSound.Checked = True
@@ -185,14 +185,14 @@ Public Class ScheduleTests
         Dim dlg_T = App.WaitForm(Of Dialog_EditToDo)()
         RefuseNoDay(dlg_T.CheckBox_Repeat, dlg_T.Button_OK)
         App.Ui(Sub() dlg_T.Button_Cancel.PerformClick())
-        Assert.DoesNotContain("i4 alarm", App.Notes().Select(Function(n) App.Ui(Function() n.TextBox1.Text)))
+        Assert.DoesNotContain("sc alarm", App.Notes().Select(Function(n) App.Ui(Function() n.TextBox1.Text)))
 
         Dim note As Form_Fusen = Nothing
         App.WaitFor(Function()
-                        note = App.Notes().FirstOrDefault(Function(n) App.Ui(Function() n.TextBox1.Text) = "i4 alarm")
+                        note = App.Notes().FirstOrDefault(Function(n) App.Ui(Function() n.TextBox1.Text) = "sc alarm")
                         Return note IsNot Nothing
                     End Function, 90000)
-        Dim r = Units("i4 alarm").Rows(0)
+        Dim r = Units("sc alarm").Rows(0)
         Assert.Equal(note.lng_G_Fusen_ID, CLng(r("Fusen_ID")))
         Assert.Equal(1L, CLng(r("FON")))
         Assert.Equal(1L, CLng(r("AlarmDone")))
@@ -201,47 +201,47 @@ Public Class ScheduleTests
         ' The clock at the end time closes it.
         App.Ui(Sub() Module1.TimeCheck(CDate(r("EndTime")).AddMinutes(1)))
         Assert.True(App.Ui(Function() note.IsDisposed))
-        Assert.Equal(1L, CLng(Units("i4 alarm").Rows(0)("FOFF")))
+        Assert.Equal(1L, CLng(Units("sc alarm").Rows(0)("FOFF")))
     End Sub
 
     <Fact>
     Public Sub New_schedule_from_a_double_click_on_the_main_window_and_on_the_viewer()
         App.Start()
-        NewAtFreeTime("i4 main double-click", Sub(d) Raise(F.Form_Main.PictureBox1, "MouseDoubleClick", Mouse(MainPoint(d))))
-        NewAtFreeTime("i4 viewer double-click", Sub(d) Raise(F.Form_Schedule.PictureBox_Gr, "MouseDoubleClick", Mouse(ViewerPoint(d))))
+        NewAtFreeTime("sc main double-click", Sub(d) Raise(F.Form_Main.PictureBox1, "MouseDoubleClick", Mouse(MainPoint(d))))
+        NewAtFreeTime("sc viewer double-click", Sub(d) Raise(F.Form_Schedule.PictureBox_Gr, "MouseDoubleClick", Mouse(ViewerPoint(d))))
     End Sub
 
     <Fact>
     Public Sub New_schedule_from_the_context_menu_of_the_main_window_and_of_the_viewer()
         App.Start()
         ' 編集 stays disabled where no schedule lies.
-        NewAtFreeTime("i4 main menu", Sub(d) Assert.False(PickMenu(F.Form_Main.PictureBox1, MainPoint(d), 0)))
-        NewAtFreeTime("i4 viewer menu", Sub(d) Assert.False(PickMenu(F.Form_Schedule.PictureBox_Gr, ViewerPoint(d), 0)))
+        NewAtFreeTime("sc main menu", Sub(d) Assert.False(PickMenu(F.Form_Main.PictureBox1, MainPoint(d), 0)))
+        NewAtFreeTime("sc viewer menu", Sub(d) Assert.False(PickMenu(F.Form_Schedule.PictureBox_Gr, ViewerPoint(d), 0)))
     End Sub
 
     <Fact>
     Public Sub Edit_and_delete_a_one_off_schedule()
         App.Start()
         Dim d = FreeTime()
-        Write(Schedule("i4 one-off", d))
+        Write(Schedule("sc one-off", d))
         App.Ui(Sub() Raise(F.Form_Main.PictureBox1, "MouseDoubleClick", Mouse(MainPoint(d.AddMinutes(10)))))
-        SaveAs("i4 one-off edited", Sub(dlg)
+        SaveAs("sc one-off edited", Sub(dlg)
                                         Assert.True(dlg.Button_Delete.Visible)
                                         dlg.ComboBox_EndHour.SelectedIndex = d.Hour + 2
                                     End Sub)
-        Dim r = Units("i4 one-off edited").Rows.Cast(Of DataRow)().Single()
+        Dim r = Units("sc one-off edited").Rows.Cast(Of DataRow)().Single()
         Assert.Equal(d, CDate(r("StartTime")))
         Assert.Equal(d.AddHours(2), CDate(r("EndTime")))
-        Assert.Equal(0, Units("i4 one-off").Rows.Count)
+        Assert.Equal(0, Units("sc one-off").Rows.Count)
 
         ' The viewer's menu: 編集 on the schedule, then 削除 in the editor.
         Assert.True(App.Ui(Function() PickMenu(F.Form_Schedule.PictureBox_Gr, ViewerPoint(d.AddMinutes(10)), 1)))
         Dim ed = App.WaitForm(Of Dialog_EditSchedule2)()
-        Assert.Equal("i4 one-off edited", App.Ui(Function() ed.TextBox_Memo.Text))
+        Assert.Equal("sc one-off edited", App.Ui(Function() ed.TextBox_Memo.Text))
         Dim ar = App.BeginUi(Sub() ed.Button_Delete.PerformClick())
         Assert.Equal("スケジュールを１件削除しますか？", App.AnswerMsgBox(DialogResult.OK))
         App.EndUi(ar)
-        Assert.Equal(0, Units("i4 one-off edited").Rows.Count)
+        Assert.Equal(0, Units("sc one-off edited").Rows.Count)
         Assert.Equal(0L, App.Query("SELECT COUNT(*) FROM Schedule WHERE Schedule_ID = " & r("Schedule_ID")).Rows(0)(0))
     End Sub
 
@@ -249,23 +249,23 @@ Public Class ScheduleTests
     Public Sub Repeating_schedules_from_the_editor_every_n_weeks_and_on_weekdays()
         App.Start()
         App.Ui(Sub() F.Form_Main.Button_NewSchedule.PerformClick())
-        SaveAs("i4 every 2 weeks", Sub(dlg)
+        SaveAs("sc every 2 weeks", Sub(dlg)
                                        Raise(dlg.CheckBox_ARepeat, "Click", EventArgs.Empty)
                                        dlg.TextBox_ARepeat.Text = "2"
                                        dlg.ComboBox_ARepeat.SelectedIndex = 1
                                        dlg.DateTimePicker_Repeat.Value = Today.AddDays(28)
                                    End Sub)
-        Dim t = Units("i4 every 2 weeks")
+        Dim t = Units("sc every 2 weeks")
         Dim dat_First = CDate(t.Rows(0)("StartTime"))
         Assert.Equal({0, 14, 28}, t.Rows.Cast(Of DataRow)().Select(Function(r) CInt((CDate(r("StartTime")) - dat_First).TotalDays)).ToArray())
         Assert.All(t.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(1L, r("SRepeatCheck")))
 
         App.Ui(Sub() F.Form_Main.Button_NewSchedule.PerformClick())
-        SaveAs("i4 mondays", Sub(dlg)
+        SaveAs("sc mondays", Sub(dlg)
                                  Raise(dlg.CheckBox_Mon0, "Click", EventArgs.Empty)
                                  dlg.DateTimePicker_Repeat.Value = Today.AddDays(27)
                              End Sub)
-        t = Units("i4 mondays")
+        t = Units("sc mondays")
         Assert.Equal(4, t.Rows.Count)
         Assert.All(t.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(DayOfWeek.Monday, CDate(r("StartTime")).DayOfWeek))
     End Sub
@@ -274,24 +274,24 @@ Public Class ScheduleTests
     Public Sub Edit_one_occurrence_the_whole_series_and_the_series_from_a_date_on()
         App.Start()
         Dim d = FreeTime()
-        Write(Schedule("i4 series", d, 1, 0, Today.AddDays(2)))
+        Write(Schedule("sc series", d, 1, 0, Today.AddDays(2)))
 
         OpenOccurrence(d, False)
-        SaveAs("i4 series today", Sub(dlg) Assert.False(dlg.Panel1.Visible))
-        Assert.Equal(d, CDate(Units("i4 series today").Rows.Cast(Of DataRow)().Single()("StartTime")))
-        Assert.Equal(2, Units("i4 series").Rows.Count)
+        SaveAs("sc series today", Sub(dlg) Assert.False(dlg.Panel1.Visible))
+        Assert.Equal(d, CDate(Units("sc series today").Rows.Cast(Of DataRow)().Single()("StartTime")))
+        Assert.Equal(2, Units("sc series").Rows.Count)
 
         OpenOccurrence(d, True)
-        SaveAs("i4 series all", Sub(dlg) dlg.CheckBox_Updatemethod.Checked = False)
-        Assert.Equal(3, Units("i4 series all").Rows.Count)
+        SaveAs("sc series all", Sub(dlg) dlg.CheckBox_Updatemethod.Checked = False)
+        Assert.Equal(3, Units("sc series all").Rows.Count)
 
         OpenOccurrence(d, True)
-        SaveAs("i4 series later", Sub(dlg)
+        SaveAs("sc series later", Sub(dlg)
                                       dlg.CheckBox_Updatemethod.Checked = True
                                       dlg.DateTimePicker_UpdateDate.Value = Today.AddDays(1)
                                   End Sub)
-        Assert.Equal(d, CDate(Units("i4 series all").Rows.Cast(Of DataRow)().Single()("StartTime")))
-        Assert.Equal({d.AddDays(1), d.AddDays(2)}, Units("i4 series later").Rows.Cast(Of DataRow)().Select(Function(r) CDate(r("StartTime"))).ToArray())
+        Assert.Equal(d, CDate(Units("sc series all").Rows.Cast(Of DataRow)().Single()("StartTime")))
+        Assert.Equal({d.AddDays(1), d.AddDays(2)}, Units("sc series later").Rows.Cast(Of DataRow)().Select(Function(r) CDate(r("StartTime"))).ToArray())
     End Sub
 
     <Fact>
@@ -321,12 +321,12 @@ Public Class ScheduleTests
                    drag("CursorEnd", 9, 3, 45)
                    drag("CursorBody0", 22, 1, 22)
                    Assert.Equal({9, 0, 1, 16, 0}, {dlg.ComboBox_StartHour.SelectedIndex, dlg.ComboBox_StartMinute.SelectedIndex, dlg.ComboBox_EndDay.SelectedIndex, dlg.ComboBox_EndHour.SelectedIndex, dlg.ComboBox_EndMinute.SelectedIndex})
-                   dlg.TextBox_Memo.Text = "i4 bar and calendar"
+                   dlg.TextBox_Memo.Text = "sc bar and calendar"
                    dlg.Button_OK.PerformClick()
                End Sub)
         Dim dat_Day = New Date(Today.Year, Today.Month, 1)
         dat_Day = dat_Day.AddDays(-dat_Day.DayOfWeek + 3 + 2 * 7)
-        Dim r = Units("i4 bar and calendar").Rows(0)
+        Dim r = Units("sc bar and calendar").Rows(0)
         Assert.Equal(dat_Day.AddHours(9), CDate(r("StartTime")))
         Assert.Equal(dat_Day.AddDays(1).AddHours(16), CDate(r("EndTime")))
     End Sub
@@ -335,8 +335,8 @@ Public Class ScheduleTests
     Public Sub The_schedule_list_shows_a_period_opens_and_deletes()
         App.Start()
         Dim d = Today.AddDays(400).AddHours(9)
-        Write(Schedule("i4 list", d))
-        Write(Schedule("i4 list later", d.AddDays(10)))
+        Write(Schedule("sc list", d))
+        Write(Schedule("sc list later", d.AddDays(10)))
         Dim ar1 = App.BeginUi(Sub() F.Form_Main.Button_Files.PerformClick())
         Dim files = App.WaitForm(Of Dialog_Files)()
         Dim ar2 = App.BeginUi(Sub() files.Button_Schedule_List.PerformClick())
@@ -348,22 +348,22 @@ Public Class ScheduleTests
                                  lst.DateTimePicker_End.Value = d.Date.AddDays(1)
                                  Raise(lst.DateTimePicker_End, "CloseUp", EventArgs.Empty)
                                  Dim str_Memo = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(x) CStr(x.Cells(14).Value)).ToList()
-                                 Assert.DoesNotContain("i4 list later", str_Memo)
-                                 Return str_Memo.IndexOf("i4 list")
+                                 Assert.DoesNotContain("sc list later", str_Memo)
+                                 Return str_Memo.IndexOf("sc list")
                              End Function)
         Assert.True(int_Row >= 0)
 
         App.Ui(Sub() Raise(grid, "CellMouseDoubleClick", New DataGridViewCellMouseEventArgs(14, int_Row, 5, 5, Mouse(New Point(5, 5)))))
         Dim ed = App.WaitForm(Of Dialog_EditSchedule2)()
-        Assert.Equal("i4 list", App.Ui(Function() ed.TextBox_Memo.Text))
+        Assert.Equal("sc list", App.Ui(Function() ed.TextBox_Memo.Text))
         App.Ui(Sub() ed.Button_Cancel.PerformClick())
 
         App.Ui(Sub() grid.Rows(int_Row).Cells(0).Value = "○")
         Dim ar3 = App.BeginUi(Sub() lst.Button_Schedule_Delete.PerformClick())
         Assert.Equal("選択したスケジュールを完全に削除しますか？", App.AnswerMsgBox(DialogResult.OK))
         App.EndUi(ar3)
-        Assert.Equal(0, Units("i4 list").Rows.Count)
-        Assert.Equal(1, Units("i4 list later").Rows.Count)
+        Assert.Equal(0, Units("sc list").Rows.Count)
+        Assert.Equal(1, Units("sc list later").Rows.Count)
         App.Ui(Sub() lst.Cancel_Button.PerformClick())
         App.EndUi(ar2)
         App.Ui(Sub() files.Cancel_Button.PerformClick())
@@ -398,7 +398,7 @@ Public Class ScheduleTests
     Public Sub The_editor_rejects_a_repeat_with_no_matching_day_or_over_3000_days()
         App.Start()
         Dim dlg = NewFromButton()
-        App.Ui(Sub() dlg.TextBox_Memo.Text = "i4 no day")
+        App.Ui(Sub() dlg.TextBox_Memo.Text = "sc no day")
         RefuseNoDay(dlg.CheckBox_Repeat, dlg.Button_OK)
         App.Ui(Sub()
                    Raise(dlg.CheckBox_ARepeat, "Click", EventArgs.Empty)
@@ -409,20 +409,20 @@ Public Class ScheduleTests
         App.EndUi(ar)
         Assert.True(App.Ui(Function() dlg.Visible))
         App.Ui(Sub() dlg.Button_Cancel.PerformClick())
-        Assert.Equal(0, Units("i4 no day").Rows.Count)
+        Assert.Equal(0, Units("sc no day").Rows.Count)
     End Sub
 
     <Fact>
     Public Sub Repeat_rules_every_n_days_weeks_months_and_years()
         App.Start()
-        Assert.Equal({"2030-01-01", "2030-01-04", "2030-01-07", "2030-01-10"}, Dates(Schedule("i4 rule days", #1/1/2030 9:00#, 3, 0, #1/10/2030#)))
-        Assert.Equal({"2030-03-01", "2030-03-15", "2030-03-29", "2030-04-12", "2030-04-26"}, Dates(Schedule("i4 rule weeks", #3/1/2030 9:00#, 2, 1, #4/26/2030#)))
+        Assert.Equal({"2030-01-01", "2030-01-04", "2030-01-07", "2030-01-10"}, Dates(Schedule("sc rule days", #1/1/2030 9:00#, 3, 0, #1/10/2030#)))
+        Assert.Equal({"2030-03-01", "2030-03-15", "2030-03-29", "2030-04-12", "2030-04-26"}, Dates(Schedule("sc rule weeks", #3/1/2030 9:00#, 2, 1, #4/26/2030#)))
         ' Months and years count from the first date, so month ends and 29 February come back.
-        Assert.Equal({"2031-01-31", "2031-02-28", "2031-03-31", "2031-04-30", "2031-05-31", "2031-06-30"}, Dates(Schedule("i4 rule months", #1/31/2031 9:00#, 1, 2, #6/30/2031#)))
-        Assert.Equal({"2028-02-29", "2029-02-28", "2030-02-28", "2031-02-28", "2032-02-29", "2033-02-28"}, Dates(Schedule("i4 rule years", #2/29/2028 9:00#, 1, 3, #2/28/2033#)))
+        Assert.Equal({"2031-01-31", "2031-02-28", "2031-03-31", "2031-04-30", "2031-05-31", "2031-06-30"}, Dates(Schedule("sc rule months", #1/31/2031 9:00#, 1, 2, #6/30/2031#)))
+        Assert.Equal({"2028-02-29", "2029-02-28", "2030-02-28", "2031-02-28", "2032-02-29", "2033-02-28"}, Dates(Schedule("sc rule years", #2/29/2028 9:00#, 1, 3, #2/28/2033#)))
         ' No repetition: the start day alone; repetition with no mode: no day at all.
-        Assert.Equal({"2030-07-01"}, Dates(Schedule("i4 rule once", #7/1/2030 9:00#, 0, 0, #6/1/2030#)))
-        Dim rs = Schedule("i4 rule no mode", #7/1/2030 9:00#, 1, 0, #7/31/2030#)
+        Assert.Equal({"2030-07-01"}, Dates(Schedule("sc rule once", #7/1/2030 9:00#, 0, 0, #6/1/2030#)))
+        Dim rs = Schedule("sc rule no mode", #7/1/2030 9:00#, 1, 0, #7/31/2030#)
         rs.ARepeatCheck = 0
         Assert.Equal(0L, Count(rs))
     End Sub
@@ -430,7 +430,7 @@ Public Class ScheduleTests
     <Fact>
     Public Sub Repeat_rules_nth_weekdays_of_chosen_months_keep_time_length_and_alarm()
         App.Start()
-        Dim rs = Schedule("i4 rule 2nd tuesday", #1/1/2030 23:30#, 0, 0, #12/31/2030#)
+        Dim rs = Schedule("sc rule 2nd tuesday", #1/1/2030 23:30#, 0, 0, #12/31/2030#)
         rs.SRepeatCheck = 1
         rs.WeekCheck = 1
         rs.WeekMonth = 4 Or 32
@@ -443,7 +443,7 @@ Public Class ScheduleTests
         Assert.Equal(#6/12/2030 1:00#, CDate(r("EndTime")))
         Assert.Equal(#6/11/2030 23:15#, CDate(r("AlarmTime1")))
 
-        rs = Schedule("i4 rule 5th friday", #1/1/2030 9:00#, 0, 0, #12/31/2030#)
+        rs = Schedule("sc rule 5th friday", #1/1/2030 9:00#, 0, 0, #12/31/2030#)
         rs.SRepeatCheck = 1
         rs.WeekCheck = 1
         rs.Fri = 16
@@ -453,13 +453,13 @@ Public Class ScheduleTests
     <Fact>
     Public Sub Repeat_rules_the_update_date_and_the_3000_limit()
         App.Start()
-        Dim rs = Schedule("i4 rule update", #5/1/2030 9:00#, 1, 0, #5/10/2030#)
+        Dim rs = Schedule("sc rule update", #5/1/2030 9:00#, 1, 0, #5/10/2030#)
         Assert.Equal(10L, Count(rs))
         ' From the update date's day on, whatever its time of day.
         Assert.Equal(6L, Count(rs, 1, #5/5/2030 15:00#))
 
         ' The count goes past the limit, so that the editor can refuse the series.
-        Assert.Equal(3001L, Count(Schedule("i4 rule limit", #1/1/2030 9:00#, 1, 0, #1/1/2030#.AddDays(3000))))
+        Assert.Equal(3001L, Count(Schedule("sc rule limit", #1/1/2030 9:00#, 1, 0, #1/1/2030#.AddDays(3000))))
     End Sub
 
 End Class

@@ -4,7 +4,7 @@ Imports P = SYVOTRO.My.MyProject
 Imports M = SYVOTRO.Module1
 
 ''' <summary>
-''' Issue 7: 設定、その他 (Dialog_Setting), holidays, the trial licence, help and home page.
+''' Settings: 設定、その他 (Dialog_Setting), holidays, the trial licence, help and home page.
 ''' </summary>
 Public Class SettingTests
 
@@ -64,7 +64,7 @@ Public Class SettingTests
         Return App.Ui(Function()
                           Dim ds As New DataSet
                           M.DB_Schedule_Unit_ScopeRead(#1/1/2099#, 1, ds)
-                          Return String.Join(",", ds.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("SName"))).Where(Function(s) s.StartsWith("i7-")))
+                          Return String.Join(",", ds.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("SName"))).Where(Function(s) s.StartsWith("st-")))
                       End Function)
     End Function
 
@@ -76,12 +76,12 @@ Public Class SettingTests
                    For Each int_P In {30, 10}
                        Dim rs As M.rs_Schedule
                        rs.Clear()
-                       rs.ToDo_Mode = 1 : rs.Name = "i7-" & int_P : rs.Priority = int_P
+                       rs.ToDo_Mode = 1 : rs.Name = "st-" & int_P : rs.Priority = int_P
                        rs.StartTime = #1/1/2099 9:00:00 AM# : rs.EndTime = rs.StartTime
                        M.DB_Schedule_Write(1, rs, 0)
                    Next
                End Sub)
-        Assert.Equal("i7-30,i7-10", ToDoOrder())
+        Assert.Equal("st-30,st-10", ToDoOrder())
         Try
             Setting(Sub(d)
                         d.ComboBox_Main_TimePitch.SelectedItem = "120"
@@ -98,7 +98,7 @@ Public Class SettingTests
                 Assert.Equal(Tran(Tran(M.col_BC(0))), App.Ui(Function() P.Forms.Dialog_EditSchedule2.TextBox_Memo.BackColor))
                 App.Ui(Sub() P.Forms.Dialog_EditSchedule2.Button_Cancel.PerformClick())
                 Assert.True(App.Ui(Function() P.Forms.Form_Main.PictureBox2.ContextMenuStrip Is P.Forms.Form_Main.ContextMenuStrip2 And P.Forms.Form_ToDo.PictureBox1.ContextMenuStrip Is P.Forms.Form_ToDo.ContextMenuStrip2))
-                Assert.Equal("i7-10,i7-30", ToDoOrder())
+                Assert.Equal("st-10,st-30", ToDoOrder())
                 Assert.Equal(New Size(260, 140), M.size_G_Fusen)
                 If int_Run = 0 Then App.Restart()
             Next

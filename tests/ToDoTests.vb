@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' ToDos (issue 5): the editor Dialog_EditToDo, the ToDo areas of the main window (Form_Main) and of
+''' ToDos: the editor Dialog_EditToDo, the ToDo areas of the main window (Form_Main) and of
 ''' the ToDo viewer (Form_ToDo), their menus and pickers, the carry-over and the ToDo list.
 ''' </summary>
 Public Class ToDoTests
@@ -21,7 +21,7 @@ Public Class ToDoTests
     End Function
 
     Private Shared Function Tag(str_Name As String) As String
-        Return "T5 " & str_Name & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Return "td " & str_Name & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
 
     Private Shared Function Mouse(int_X As Integer, int_Y As Integer, Optional int_Clicks As Integer = 1) As MouseEventArgs
@@ -207,7 +207,7 @@ Public Class ToDoTests
         Assert.False(Boxes(Viewer()).ContainsKey(CLng(row_New("Unit_ID"))))
     End Sub
 
-    ''' <summary>Needs Module1.DB_Schedule_Unit_RepeatWrite (the schedules issue).</summary>
+    ''' <summary>Needs Module1.DB_Schedule_Unit_RepeatWrite.</summary>
     <Fact>
     Public Sub Repeating_ToDo_then_one_occurrence_and_the_whole_series()
         App.Start()
