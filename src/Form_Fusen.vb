@@ -102,17 +102,17 @@ Public Class Form_Fusen
 
     Private Sub Form_Fusen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim spisub1_access1 As Long = 0
-        Dim spisub1_access2 As Long = 0
+        Dim lng_Paren_Open As Long = 0
+        Dim lng_Paren_Close As Long = 0
 
         ' The form name must carry the note number in parentheses. For "Form_Fusen(12)" the
         ' indexes are 10 and 13, so Mid takes 2 characters from position 12 and lng_FNum becomes
         ' 12.
-        spisub1_access1 = Name.IndexOf("(")
-        spisub1_access2 = Name.IndexOf(")")
+        lng_Paren_Open = Name.IndexOf("(")
+        lng_Paren_Close = Name.IndexOf(")")
         col_BackColor = BackColor
 
-        lng_FNum = Val(Mid(Me.Name, spisub1_access1 + 2, spisub1_access2 - spisub1_access1 - 1))
+        lng_FNum = Val(Mid(Me.Name, lng_Paren_Open + 2, lng_Paren_Close - lng_Paren_Open - 1))
         If bol_G_Trace Then zlog("Form_Fusen_Load No." & lng_FNum)
 
         Panel1.Visible = True
@@ -281,17 +281,17 @@ Public Class Form_Fusen
 
         Static int_Mode As Integer = 0
         Static bol_Resize As Integer = 0
-        Static Vos_x As Integer = 0
-        Static Vos_y As Integer = 0
-        Static Vpos_x As Integer = 0
-        Static Vpos_y As Integer = 0
-        Static Vos As Point
+        Static int_Press_X As Integer = 0
+        Static int_Press_Y As Integer = 0
+        Static int_Gap_Right As Integer = 0
+        Static int_Gap_Bottom As Integer = 0
+        Static MP_Press As Point
         Static int_Size_Width1 As Integer
         Static int_Size_Height1 As Integer
 
         Dim MP As Point
         Dim Pos As Point
-        Dim Vp As Point
+        Dim FSPoint As Point
 
         Dim int_Temp As Integer = 0
         int_Temp = 0
@@ -300,57 +300,57 @@ Public Class Form_Fusen
         If e.Button = Windows.Forms.MouseButtons.Left And int_Mode > 0 Then
             If bol_Resize = 0 Then
                 bol_Resize = 1
-                Vos = MP
+                MP_Press = MP
                 ' Distance from the cursor to the right and bottom edges at press, kept constant
                 ' while dragging. Pressing at e.X 197 on a 200 px note gives 3, so moving to e.X
                 ' 250 makes the width 253.
-                Vpos_x = Me.Width - e.X
-                Vpos_y = Me.Height - e.Y
-                Vos_x = e.X
-                Vos_y = e.Y
+                int_Gap_Right = Me.Width - e.X
+                int_Gap_Bottom = Me.Height - e.Y
+                int_Press_X = e.X
+                int_Press_Y = e.Y
                 int_Size_Width1 = Me.Width
                 int_Size_Height1 = Me.Height
             End If
 
             Select Case int_Mode
                 Case 2
-                    Vp.Y = Vos.Y - MP.Y + int_Size_Height1
-                    Vp.X = e.X + Vpos_x
-                    Me.Top = MP.Y - Vos_y
-                    Me.Size = Vp
+                    FSPoint.Y = MP_Press.Y - MP.Y + int_Size_Height1
+                    FSPoint.X = e.X + int_Gap_Right
+                    Me.Top = MP.Y - int_Press_Y
+                    Me.Size = FSPoint
                     ' Every height change made here is remembered as the height to restore after
                     ' collapsing.
-                    lng_G_PDY = Vp.Y
+                    lng_G_PDY = FSPoint.Y
                 Case 3
-                    Me.Width = e.X + Vpos_x
+                    Me.Width = e.X + int_Gap_Right
                 Case 4
-                    Vp.X = e.X + Vpos_x
-                    Vp.Y = e.Y + Vpos_y
-                    Me.Size = Vp
-                    lng_G_PDY = Vp.Y
+                    FSPoint.X = e.X + int_Gap_Right
+                    FSPoint.Y = e.Y + int_Gap_Bottom
+                    Me.Size = FSPoint
+                    lng_G_PDY = FSPoint.Y
                 Case 5
-                    Me.Height = e.Y + Vpos_y
-                    lng_G_PDY = e.Y + Vpos_y
+                    Me.Height = e.Y + int_Gap_Bottom
+                    lng_G_PDY = e.Y + int_Gap_Bottom
                 Case 6
                     ' Left-edge drags grow the width by how far the cursor moved left in screen
                     ' coordinates. A 30 px move left on a 200 px note gives 230, and Left follows
                     ' the cursor.
-                    Vp.X = Vos.X - MP.X + int_Size_Width1
-                    Vp.Y = e.Y + Vpos_y
-                    Me.Left = MP.X - Vos_x
-                    Me.Size = Vp
-                    lng_G_PDY = Vp.Y
+                    FSPoint.X = MP_Press.X - MP.X + int_Size_Width1
+                    FSPoint.Y = e.Y + int_Gap_Bottom
+                    Me.Left = MP.X - int_Press_X
+                    Me.Size = FSPoint
+                    lng_G_PDY = FSPoint.Y
                 Case 7
-                    Me.Left = MP.X - Vos_x
-                    Me.Width = Vos.X - MP.X + int_Size_Width1
+                    Me.Left = MP.X - int_Press_X
+                    Me.Width = MP_Press.X - MP.X + int_Size_Width1
                 Case 8
-                    Pos.X = MP.X - Vos_x
-                    Pos.Y = MP.Y - Vos_y
-                    Vp.X = Vos.X - MP.X + int_Size_Width1
-                    Vp.Y = Vos.Y - MP.Y + int_Size_Height1
+                    Pos.X = MP.X - int_Press_X
+                    Pos.Y = MP.Y - int_Press_Y
+                    FSPoint.X = MP_Press.X - MP.X + int_Size_Width1
+                    FSPoint.Y = MP_Press.Y - MP.Y + int_Size_Height1
                     Me.Location = Pos
-                    Me.Size = Vp
-                    lng_G_PDY = Vp.Y
+                    Me.Size = FSPoint
+                    lng_G_PDY = FSPoint.Y
             End Select
 
             ' The same working area limit that OnScreen applies.
