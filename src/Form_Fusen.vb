@@ -816,7 +816,7 @@ Timer1_Tick_False:
     Private Sub Draw_All()
 
 
-        Dim col_Forecolor As Color
+        Dim col_BackColor2 As Color
         Dim col_BackColor1 As Color
         Dim int_Height As Integer = 0
         Dim Font12_1 As New Font("MS UI Gothic", 12, FontStyle.Regular, GraphicsUnit.Pixel)
@@ -838,9 +838,9 @@ Timer1_Tick_False:
         newGraphics.Clear(Color.FromArgb(0, 255, 255, 255))
         col_BackColor1 = BackColor
         Color_Tran(col_BackColor1, col_BackColor1)
-        Color_Tran(col_BackColor1, col_Forecolor)
+        Color_Tran(col_BackColor1, col_BackColor2)
         rect0 = New Rectangle(0, 0, PBox1_imgG.Width, PBox1_imgG.Height)
-        brush0 = New LinearGradientBrush(rect0, col_Forecolor, col_BackColor1, LinearGradientMode.Vertical)
+        brush0 = New LinearGradientBrush(rect0, col_BackColor2, col_BackColor1, LinearGradientMode.Vertical)
         newGraphics.FillRectangle(brush0, 0, 0, PBox1_imgG.Width, PBox1_imgG.Height)
         brush0.Dispose()
         Dim Size0, SizeT As SizeF
