@@ -175,7 +175,6 @@ Public Class Form_Fusen
     ''' put in mode 0, while the other mode moves it to 1720.
     ''' </summary>
     Friend Sub OnScreen()
-        Dim int_Mode As Integer
 
         Dim Pos As Point = Location
 
@@ -292,9 +291,6 @@ Public Class Form_Fusen
         Dim MP As Point
         Dim Pos As Point
         Dim FSPoint As Point
-
-        Dim int_Temp As Integer = 0
-        int_Temp = 0
 
         MP = Cursor.Position
         If e.Button = Windows.Forms.MouseButtons.Left And int_Mode > 0 Then
@@ -451,7 +447,6 @@ Command1_Click_False:
         Static int_Count As Integer
 
         Dim now1 As Date
-        Dim int_Mode As Integer
 
         If Not bol_Debug Then On Error GoTo Timer1_Tick_False
 
@@ -685,10 +680,6 @@ Timer1_Tick_False:
 
         Static int_Mode As Integer = 0
         Static bol_Resize As Integer = 0
-        Static Vos_x As Integer = 0
-        Static Vos_y As Integer = 0
-        Static Vpos_x As Integer = 0
-        Static Vpos_y As Integer = 0
 
         Dim x As Integer = 0
         Dim y As Integer = 0
@@ -822,7 +813,6 @@ Timer1_Tick_False:
         Dim Font12_1 As New Font("MS UI Gothic", 12, FontStyle.Regular, GraphicsUnit.Pixel)
         Dim RectF1 As RectangleF
         Dim StrF1 As New StringFormat
-        Dim img1 As Bitmap
         Dim newGraphics As Graphics
         Dim brush0 As LinearGradientBrush
         Dim rect0 As Rectangle
@@ -900,13 +890,9 @@ Timer1_Tick_False:
 
         Dim col_BackColor00 As Color
         Dim col_BackColor01 As Color
-        Dim col_BackColor10 As Color
-        Dim col_BackColor11 As Color
-        Dim col_Forecolor As Color
-        Dim col_Forecolor2 As Color
         Dim Font12_1 As New Font("MS UI Gothic", 12, FontStyle.Regular, GraphicsUnit.Pixel)
         Dim RectF As RectangleF
-        Dim Size0, SizeT As SizeF
+        Dim SizeT As SizeF
         Dim newGraphics As Graphics
         Dim brush0 As LinearGradientBrush
         Dim brush1 As LinearGradientBrush
@@ -919,7 +905,6 @@ Timer1_Tick_False:
         newGraphics = Graphics.FromImage(img)
         newGraphics.Clear(Color.FromArgb(0, 255, 255, 255))
 
-        Size0 = New SizeF()
         If Me.Height <= int_Const_TopMinHeight Then
             int_G_PDown = 0
         Else
