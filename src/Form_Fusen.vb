@@ -1038,7 +1038,7 @@ Timer1_Tick_False:
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If Me.Width + int_Const_CloseButton_X <= e.X And e.X <= Me.Width + int_Const_CloseButton_X + int_Const_CloseButton_Size _
-            And 6 <= e.Y And e.Y <= 6 + int_Const_CloseButton_Size Then
+            And int_Const_CloseButton_Y <= e.Y And e.Y <= int_Const_CloseButton_Y + int_Const_CloseButton_Size Then
                 ' OK and Yes both delete, passing different second arguments to Fusen_Delete. Any
                 ' other result keeps the note.
                 Select Case Dialog_DeleteFusen.ShowDialog()
@@ -1050,7 +1050,7 @@ Timer1_Tick_False:
             End If
 
             If Me.Width + int_Const_PDownButton_X <= e.X And e.X <= Me.Width + int_Const_PDownButton_X + int_Const_PDownButton_Size _
-            And 5 <= e.Y And e.Y <= 6 + int_Const_CloseButton_Size Then
+            And int_Const_PDownButton_Y <= e.Y And e.Y <= int_Const_CloseButton_Y + int_Const_CloseButton_Size Then
                 ' Toggles collapse. Restoring uses lng_G_PDY when it is above 23, else 100,
                 ' clamped to the working area. Form_Fusen_Resize then updates int_G_PDown and the
                 ' arrow.
