@@ -49,8 +49,8 @@ Public Class Form_Start
         int_G_Gradation = reg_Sfusen.GetValue("Gradation", 0)
         int_G_IME_Mode = reg_Sfusen.GetValue("IME_Mode", 1)
         int_G_WebHelp = reg_Sfusen.GetValue("WebHelp", 0)
-        int_G_AutoBackUp_Days = reg_Sfusen.GetValue("AutoBackUp_Days", int_GConst_PriorityA)
-        int_G_AutoBackUp_Dirs = reg_Sfusen.GetValue("AutoBackUp_Dirs", int_GConst_PriorityBase)
+        int_G_AutoBackUp_Days = reg_Sfusen.GetValue("AutoBackUp_Days", 10)
+        int_G_AutoBackUp_Dirs = reg_Sfusen.GetValue("AutoBackUp_Dirs", 100)
         reg_Sfusen.Close()
 
         'ライセンス確認（DB_Read_Initより前）
