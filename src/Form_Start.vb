@@ -36,7 +36,7 @@ Public Class Form_Start
         IO.Directory.CreateDirectory(str_G_DataPath)
 
         '設定読込
-        reg_Sfusen = Registry.CurrentUser.CreateSubKey(str_G_Reg & CStr(lng_G_Ver))
+        reg_Sfusen = Registry.CurrentUser.CreateSubKey(str_G_Reg & lng_G_Ver)
         int_G_Fusen_UnDelete = reg_Sfusen.GetValue("Fusen_UnDelete", 0)
         int_G_ScheduleViewer_OnScreen = reg_Sfusen.GetValue("ScheduleViewer_OnScreen", 0)
         int_G_ToDoViewer_OnScreen = reg_Sfusen.GetValue("ToDoViewer_OnScreen", 0)
@@ -70,7 +70,7 @@ Public Class Form_Start
 
         '画面表示
         Form_Main.Show()
-        reg_Sfusen = Registry.CurrentUser.OpenSubKey(str_G_Reg & CStr(lng_G_Ver), False)
+        reg_Sfusen = Registry.CurrentUser.OpenSubKey(str_G_Reg & lng_G_Ver, False)
         If reg_Sfusen.GetValue("Schedule_Visible", 1) = 1 Then Form_Schedule.Show(Today)
         If reg_Sfusen.GetValue("ToDo_Visible", 1) = 1 Then Form_ToDo.Show(Today)
         reg_Sfusen.Close()
