@@ -16,8 +16,8 @@ Public Class Form_Fusen
     ''' </summary>
     Private sng_G_O As Single = 1.5
     ''' <summary>
-    ''' Last value written to Opacity, so Opacity is only assigned when it changes. The shown code
-    ''' never writes more than 0.99.
+    ''' Last value written to Opacity, so Opacity is only assigned when it changes. Opacity is
+    ''' never set above 0.99.
     ''' </summary>
     Private sng_G_Opacity As Single = 0.99
     Private lng_FNum As Long
