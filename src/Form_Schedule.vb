@@ -341,11 +341,11 @@ Partial Public Class Form_Schedule
 
         ' Keeps one hour before now in view. At 14:30 and pitch 90 the scroll value is 13.5 × 90 =
         ' 1215, and 14:30 sits 1365 − 1215 = 150 px from the picture's left edge.
-        Dim int_LoL As Integer = (dat_Now.Hour + dat_Now.Minute / 60 - 1) * int_G_TimePitch
-        If int_LoL < 0 Then int_LoL = 0
-        If int_LoL > int_MaxL Then int_LoL = int_MaxL
+        Dim int_Scroll As Integer = (dat_Now.Hour + dat_Now.Minute / 60 - 1) * int_G_TimePitch
+        If int_Scroll < 0 Then int_Scroll = 0
+        If int_Scroll > int_MaxL Then int_Scroll = int_MaxL
 
-        HScrollBar1.Value = int_LoL
+        HScrollBar1.Value = int_Scroll
 
         lng_PBox_OffsetX = 0 - HScrollBar1.Value
         PictureBox_Gr.Invalidate()
@@ -1254,7 +1254,7 @@ Err_Main_Timer:
 
     Private Sub PictureBox_Gr_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox_Gr.MouseWheel
         Dim int_MaxL As Integer
-        Dim int_LoL As Integer = HScrollBar1.Value
+        Dim int_Scroll As Integer = HScrollBar1.Value
 
         If bol_MousePictureBox_Gr Then
             int_MaxL = int_G_TimePitch * 24 + int_G_Offset_Left + 30 - PictureBox_Gr.Width
@@ -1264,14 +1264,14 @@ Err_Main_Timer:
             If e.Delta > 0 Then
                 ' Wheel up moves half an hour earlier and wheel down half an hour later. This
                 ' happens only while the pointer is over the picture.
-                int_LoL = int_LoL - (int_G_TimePitch / 2)
-                If int_LoL < 0 Then int_LoL = 0
+                int_Scroll = int_Scroll - (int_G_TimePitch / 2)
+                If int_Scroll < 0 Then int_Scroll = 0
             Else
-                int_LoL = int_LoL + (int_G_TimePitch / 2)
-                If int_LoL > int_MaxL Then int_LoL = int_MaxL
+                int_Scroll = int_Scroll + (int_G_TimePitch / 2)
+                If int_Scroll > int_MaxL Then int_Scroll = int_MaxL
             End If
 
-            HScrollBar1.Value = int_LoL
+            HScrollBar1.Value = int_Scroll
 
             lng_PBox_OffsetX = 0 - HScrollBar1.Value
             PictureBox_Gr.Invalidate()
