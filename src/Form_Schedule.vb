@@ -452,7 +452,7 @@ Partial Public Class Form_Schedule
         Dim lng_Ncount As Long = dSet.Tables("t_ScheduleScope").Rows.Count - 1
         Dim dat_St As Date = dat_P
 
-        Dim int_Svn As Integer = 0
+        Dim int_SCount As Integer = 0
         For lng_D = 1 To int_NDate
             For lng_N = 0 To lng_Ncount
                 Dim int_SCh As Integer = 0
@@ -464,21 +464,21 @@ Partial Public Class Form_Schedule
                     If dat_St < dat_Se And dat_Se <= dat_St.AddDays(1) Then int_SCh = 1
                     If dat_Sc < dat_St And dat_St.AddDays(1) < dat_Se Then int_SCh = 1
                 End If
-                int_Svn += int_SCh
+                int_SCount += int_SCh
             Next
             dat_St = dat_St.AddDays(1)
         Next
-        ' The first pass only counts matches so the arrays can be sized once. Initialize(int_Svn)
-        ' gives int_Svn + 1 slots, and the second pass fills 0 to int_Svn - 1. Both passes must
-        ' use the same test.
-        ScBox.Initialize(int_Svn)
+        ' The first pass only counts matches so the arrays can be sized once.
+        ' Initialize(int_SCount) gives int_SCount + 1 slots, and the second pass fills 0 to
+        ' int_SCount - 1. Both passes must use the same test.
+        ScBox.Initialize(int_SCount)
 
         Dim sng_SH As Single
         Dim sng_EH As Single
-        Dim sng_TimesPerDot As Single = int_G_TimePitch
+        Dim sng_DotsPerHour As Single = int_G_TimePitch
         Dim dat_StartOne As Date = dat_P
 
-        Dim int_Svn2 As Integer = 0
+        Dim int_SIdx As Integer = 0
         dat_St = dat_P
         For lng_D = 1 To int_NDate
             For lng_N = 0 To lng_Ncount
@@ -493,21 +493,21 @@ Partial Public Class Form_Schedule
                 End If
 
                 If int_SCh = 1 Then
-                    ScBox.lng_Schedule_ID(int_Svn2) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("Schedule_ID")
-                    ScBox.lng_Schedule_Unit_ID(int_Svn2) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("Unit_ID")
-                    ScBox.int_SRepeatCheck(int_Svn2) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("SRepeatCheck")
+                    ScBox.lng_Schedule_ID(int_SIdx) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("Schedule_ID")
+                    ScBox.lng_Schedule_Unit_ID(int_SIdx) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("Unit_ID")
+                    ScBox.int_SRepeatCheck(int_SIdx) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("SRepeatCheck")
 
-                    ScBox.dat_Date(int_Svn2) = dat_St
-                    ScBox.dat_Start(int_Svn2) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("StartTime")
-                    ScBox.dat_End(int_Svn2) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("EndTime")
-                    ScBox.str_Text(int_Svn2) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("SMemo")
-                    ScBox.col_Back(int_Svn2) = System.Drawing.ColorTranslator.FromWin32(dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("BackColor"))
+                    ScBox.dat_Date(int_SIdx) = dat_St
+                    ScBox.dat_Start(int_SIdx) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("StartTime")
+                    ScBox.dat_End(int_SIdx) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("EndTime")
+                    ScBox.str_Text(int_SIdx) = dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("SMemo")
+                    ScBox.col_Back(int_SIdx) = System.Drawing.ColorTranslator.FromWin32(dSet.Tables("t_ScheduleScope").Rows(lng_N).Item("BackColor"))
 
-                    ScBox.int_Pos(int_Svn2) = 1
-                    ScBox.int_Len(int_Svn2) = 1
-                    ScBox.int_Ovn(int_Svn2) = 1
+                    ScBox.int_Pos(int_SIdx) = 1
+                    ScBox.int_Len(int_SIdx) = 1
+                    ScBox.int_Ovn(int_SIdx) = 1
 
-                    int_Svn2 += 1
+                    int_SIdx += 1
                 End If
 
             Next
@@ -517,10 +517,10 @@ Partial Public Class Form_Schedule
         ReDim D1(100)
 
         int_SLines = 1
-        ' Index 0 keeps lane 1 from the fill pass. The loop runs to int_Svn, one slot past the
-        ' filled ones. That slot keeps its default date, so it matches no day below and stays 0
-        ' wide.
-        For lng_N = 1 To int_Svn
+        ' Index 0 keeps lane 1 from the fill pass. The loop runs to int_SCount, one slot past
+        ' the filled ones. That slot keeps its default date, so it matches no day below and stays
+        ' 0 wide.
+        For lng_N = 1 To int_SCount
             For int_P = 0 To 100
                 D1(int_P) = 0
             Next
@@ -567,7 +567,7 @@ Partial Public Class Form_Schedule
         Dim sng_S1 As Single
         dat_St = dat_P
         For lng_D = 1 To int_NDate
-            For lng_N = 0 To int_Svn
+            For lng_N = 0 To int_SCount
                 If dat_St = ScBox.dat_Date(lng_N) Then
                     ' A bar that started the day before is drawn from hour 0, and one that reaches
                     ' the next day runs to hour 24. Seconds are dropped.
@@ -584,8 +584,8 @@ Partial Public Class Form_Schedule
                     ' X is pitch times hour, plus the left offset, plus 10. At pitch 90, 9:30 to
                     ' 11:00 gives X1 = 915, X2 = 1050 and a width of 135. Lane 2 puts the top at
                     ' 20 + 26 = 46.
-                    X1 = sng_TimesPerDot * sng_S1 + int_G_Offset_Left + 10
-                    X2 = sng_TimesPerDot * sng_EH + int_G_Offset_Left + 10
+                    X1 = sng_DotsPerHour * sng_S1 + int_G_Offset_Left + 10
+                    X2 = sng_DotsPerHour * sng_EH + int_G_Offset_Left + 10
 
                     ScBox.int_X(lng_N) = X1
                     ScBox.int_Y(lng_N) = lng_G_ScaleHeight + int_G_Scell_Height * (ScBox.int_Pos(lng_N) - 1)
@@ -675,7 +675,7 @@ Partial Public Class Form_Schedule
         Dim sng_HPitch As Single = (int_Height - 20) / 24
 
         Dim font As New Font("MS UI Gothic", 12, FontStyle.Regular, GraphicsUnit.Pixel)
-        Dim strectangle As RectangleF
+        Dim rect_Text As RectangleF
         Dim StrForm As New System.Drawing.StringFormat()
         StrForm.Alignment = System.Drawing.StringAlignment.Near
 
@@ -771,8 +771,8 @@ Draw_noGra:
 
                 ' Text is drawn only when the bar is more than 6 px wide and tall, inset by 1 px.
                 If lng_PX1 > 6 And lng_H > 6 Then
-                    strectangle = New RectangleF(lng_PX0 + 1, lng_PY0 + 1, lng_PX1, lng_H - 2)
-                    g.DrawString(str_Text, font, Brushes.Black, strectangle, StrForm)
+                    rect_Text = New RectangleF(lng_PX0 + 1, lng_PY0 + 1, lng_PX1, lng_H - 2)
+                    g.DrawString(str_Text, font, Brushes.Black, rect_Text, StrForm)
                 End If
 
                 g.DrawRectangle(Pens.Gray, lng_PX0, lng_PY0, lng_PX1, lng_H)
