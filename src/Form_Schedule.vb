@@ -938,9 +938,9 @@ Draw_noGra:
         Dim int_Trg As Integer
         Dim lng_UID As Long
         Dim lng_S As Long
-        Dim int_SNum As Integer
         Dim int_SRepeat As Integer
-        Dim long_SID As Long
+        Dim int_Sub As Integer
+        Dim lng_Display_Order As Long
         Dim Text_P As Point = Me.Location
 
         ' The editor opens 200 px left of the click and 50 px below it, in screen coordinates.
@@ -952,16 +952,16 @@ Draw_noGra:
             ' Subtracting the offset, which is 0 or negative, turns the picture X into a timeline
             ' X.
             Dim int_X As Integer = e.X - lng_PBox_OffsetX
-            Unit_ID_Picker(int_X, e.Y, int_Date_N, lng_S, lng_UID, int_SNum, dat, ScheduleBox)
+            Unit_ID_Picker(int_X, e.Y, int_Date_N, lng_S, lng_UID, int_SRepeat, dat, ScheduleBox)
             ' Minutes are floored to a multiple of 10, so 9:47 becomes 9:40.
             dat = New Date(dat.Year, dat.Month, dat.Day, dat.Hour, Int(dat.Minute / 10) * 10, 0)
 
-            If int_SNum = 0 Then
+            If int_SRepeat = 0 Then
                 Dialog_EditSchedule2.ShowDialog(0, lng_S, dat, Text_P) '新規
             Else
                 Dim int_X0 As Integer = Me.Left + PictureBox_Gr.Left + e.X
                 Dim int_Y0 As Integer = Me.Top + PictureBox_Gr.Top + e.Y
-                Dialog_EditorSelect.ShowDialog(int_X0, int_Y0, lng_S, lng_UID, dat, 0, long_SID, int_SRepeat, dat_D)
+                Dialog_EditorSelect.ShowDialog(int_X0, int_Y0, lng_S, lng_UID, dat, 0, lng_Display_Order, int_Sub, dat_D)
             End If
         Else
             Dialog_License.ShowDialog()
@@ -973,14 +973,14 @@ Draw_noGra:
         ' the pointer has moved onto the menu.
         int_G_MouseMenuX = int_G_MouseX
         int_G_MouseMenuY = int_G_MouseY
-        Dim Date_G As Date
-        Dim Int_G As Integer
+        Dim dat As Date
+        Dim int_SRepeat As Integer
         Dim int_X As Integer = int_G_MouseX - lng_PBox_OffsetX
-        Dim lng_Uid As Long
-        Dim long_SID As Long
-        Unit_ID_Picker(int_X, int_G_MouseY, int_Date_N, lng_Uid, long_SID, Int_G, Date_G, ScheduleBox)
-        ' Item 1 is 編集. It is disabled when Unit_ID_Picker leaves long_SID at 0.
-        If long_SID = 0 Then
+        Dim lng_S As Long
+        Dim lng_UID As Long
+        Unit_ID_Picker(int_X, int_G_MouseY, int_Date_N, lng_S, lng_UID, int_SRepeat, dat, ScheduleBox)
+        ' Item 1 is 編集. It is disabled when Unit_ID_Picker leaves lng_UID at 0.
+        If lng_UID = 0 Then
             ContextMenuStrip1.Items.Item(1).Enabled = False
         Else
             ContextMenuStrip1.Items.Item(1).Enabled = True
@@ -996,17 +996,16 @@ Draw_noGra:
     End Sub
 
     Private Sub SceduleEdit(ByVal int_Mode As Integer)
-        Dim date_G As Date
+        Dim dat As Date
         Dim dat_D0 As Date = Today()
-        Dim Int_G As Integer
+        Dim int_Sub As Integer
         Dim int_License As Integer
         Dim int_E As Integer
         Dim int_Trg As Integer
         Dim lng_UID As Long
         Dim lng_S As Long
-        Dim int_SNum As Integer
         Dim int_SRepeat As Integer
-        Dim long_SID As Long
+        Dim lng_Display_Order As Long
 
         Dim Text_P As Point = Me.Location
         Text_P.X = Text_P.X + PictureBox_Gr.Left + int_G_MouseMenuX - 200
@@ -1014,22 +1013,22 @@ Draw_noGra:
         Call Check_License(int_License)
         If int_License = 1 Then
             Dim int_X As Integer = int_G_MouseMenuX - lng_PBox_OffsetX
-            Unit_ID_Picker(int_X, int_G_MouseMenuY, int_Date_N, lng_S, lng_UID, int_SNum, date_G, ScheduleBox)
-            date_G = New Date(date_G.Year, date_G.Month, date_G.Day, date_G.Hour, Int(date_G.Minute / 10) * 10, 0)
+            Unit_ID_Picker(int_X, int_G_MouseMenuY, int_Date_N, lng_S, lng_UID, int_SRepeat, dat, ScheduleBox)
+            dat = New Date(dat.Year, dat.Month, dat.Day, dat.Hour, Int(dat.Minute / 10) * 10, 0)
             ' 新規 ignores any entry under the pointer and always opens the new-entry editor at the
             ' clicked time.
             If int_Mode = 0 Then
                 int_Date_N = 1
                 lng_S = 0
                 lng_UID = 0
-                int_SNum = 0
+                int_SRepeat = 0
             End If
-            If int_SNum = 0 Then
-                Dialog_EditSchedule2.ShowDialog(0, lng_S, date_G, Text_P)
+            If int_SRepeat = 0 Then
+                Dialog_EditSchedule2.ShowDialog(0, lng_S, dat, Text_P)
             Else
                 Dim int_X0 As Integer = Me.Left + PictureBox_Gr.Left + int_G_MouseMenuX
                 Dim int_Y0 As Integer = Me.Top + PictureBox_Gr.Top + int_G_MouseMenuY
-                Dialog_EditorSelect.ShowDialog(int_X0, int_Y0, lng_S, lng_UID, date_G, 0, long_SID, Int_G, dat_D0)
+                Dialog_EditorSelect.ShowDialog(int_X0, int_Y0, lng_S, lng_UID, dat, 0, lng_Display_Order, int_Sub, dat_D0)
             End If
         Else
             Dialog_License.ShowDialog()
