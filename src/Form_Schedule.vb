@@ -820,7 +820,7 @@ Draw_noGra:
         Dim int_Y As Integer = 0
 
         Static int_G_MM_X0 As Point
-        Static int_G_MM_Y0 As Integer = 0
+        Static int_G_MM_Started As Integer = 0
         Static int_G_MM_W0 As Integer = 0
         Static int_G_MM_H0 As Integer = 0
         Static int_G_MM_L0 As Integer = 0
@@ -830,7 +830,7 @@ Draw_noGra:
 
         ' The top 20 px band never resizes. A left drag there moves the form, below.
         If e.Y < 20 Then
-            int_G_MM_Y0 = 0
+            int_G_MM_Started = 0
             int_G_MoveR = 0
             Me.Cursor = Cursors.Default
 
@@ -839,8 +839,8 @@ Draw_noGra:
             If e.Button = Windows.Forms.MouseButtons.Left And int_G_MoveR > 0 Then
                 ' The anchors are taken on the first move with the button down. They are cleared
                 ' when the button is up or the pointer is in the top 20 px.
-                If int_G_MM_Y0 = 0 Then
-                    int_G_MM_Y0 = 1
+                If int_G_MM_Started = 0 Then
+                    int_G_MM_Started = 1
                     int_G_MM_X0 = curMPos
                     int_G_MM_W0 = Me.Width - e.X
                     int_G_MM_H0 = Me.Height - e.Y
@@ -877,7 +877,7 @@ Draw_noGra:
                         Me.Cursor = Cursors.Default
                 End Select
 
-                int_G_MM_Y0 = 0
+                int_G_MM_Started = 0
             End If
         End If
         If e.Button = Windows.Forms.MouseButtons.Left And int_G_MoveR = 0 Then
