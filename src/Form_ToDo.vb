@@ -252,13 +252,14 @@ Public Class Form_ToDo
     End Sub
 
     ''' <summary>
-    ''' bol_Button holds the edge zone set by Form_Waku. The cases below treat 3 as right, 4 as
-    ''' bottom-right, 5 as bottom, 6 as bottom-left and 7 as left; 0 means no edge. The statics keep
-    ''' the zone and the anchor from the first move with the button held until st_dx is cleared.
+    ''' int_Waku_Dir holds the edge zone set by Form_Waku. The cases below treat 3 as right, 4
+    ''' as bottom-right, 5 as bottom, 6 as bottom-left and 7 as left; 0 means no edge. The statics
+    ''' keep the zone and the anchor from the first move with the button held until st_dx is
+    ''' cleared.
     ''' </summary>
     Private Sub Form_ToDo_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
-        Static bol_Button As Integer = 0
+        Static int_Waku_Dir As Integer = 0
 
         Dim p As Point
         Dim pt As Point
@@ -277,7 +278,7 @@ Public Class Form_ToDo
         ' The 20 px header strip never resizes. A left press there falls through to the window
         ' drag below.
         If e.Y < 20 Then
-            bol_Button = 0
+            int_Waku_Dir = 0
             st_dx = 0
             Me.Cursor = System.Windows.Forms.Cursors.Default
         Else
@@ -286,7 +287,7 @@ Public Class Form_ToDo
 
             ' The zone is not tested again while the button is held, so the pointer can leave the
             ' edge band without stopping the resize.
-            If e.Button = Windows.Forms.MouseButtons.Left And bol_Button > 0 Then
+            If e.Button = Windows.Forms.MouseButtons.Left And int_Waku_Dir > 0 Then
 
                 If st_dx = 0 Then
                     st_dx = 1
@@ -301,7 +302,7 @@ Public Class Form_ToDo
                     st_Height = Me.Height
                 End If
 
-                Select Case bol_Button
+                Select Case int_Waku_Dir
                     Case 3
                         Me.Width = e.X + rcDiff_x
                     Case 4
@@ -332,8 +333,8 @@ Public Class Form_ToDo
                 End If
 
             Else
-                Call Form_Waku(e.X, e.Y, Me.Width, Me.Height, 4, bol_Button, int_Pos_X, int_Pos_Y)
-                Select Case bol_Button
+                Call Form_Waku(e.X, e.Y, Me.Width, Me.Height, 4, int_Waku_Dir, int_Pos_X, int_Pos_Y)
+                Select Case int_Waku_Dir
                     Case 5
                         Me.Cursor = System.Windows.Forms.Cursors.SizeNS
                     Case 3, 7
@@ -351,7 +352,7 @@ Public Class Form_ToDo
 
         End If
 
-        If e.Button = Windows.Forms.MouseButtons.Left And bol_Button = 0 Then
+        If e.Button = Windows.Forms.MouseButtons.Left And int_Waku_Dir = 0 Then
 
             lng_Mouse = 1
             ' The form holds mouse capture from the button press; capture is released so the
@@ -719,9 +720,9 @@ Public Class Form_ToDo
         Width = PBox.Width
 
         Dim n2 As Long
-        Dim max_n2 As Long
+        Dim max_n1 As Long
 
-        max_n2 = dSet.Tables("t_ScheduleScope").Rows.Count - 1
+        max_n1 = dSet.Tables("t_ScheduleScope").Rows.Count - 1
 
         dat_P2 = dat_P.Date
 
@@ -730,7 +731,7 @@ Public Class Form_ToDo
 
         For n = 1 To int_NDate
 
-            For n1 = 0 To max_n2
+            For n1 = 0 To max_n1
 
                 int_Pos_Unit_Num = 0
 
@@ -764,7 +765,7 @@ Public Class Form_ToDo
 
         For n = 1 To int_NDate
 
-            For n1 = 0 To max_n2
+            For n1 = 0 To max_n1
 
                 int_Pos_Unit_Num = 0
 
@@ -1067,11 +1068,11 @@ Public Class Form_ToDo
         int_G_MouseY = e.Y
 
         '表示終点を越えないようにする。
-        Dim eY As Integer
-        ' eY is the furthest the image can scroll: image height minus view height, at least 0. For
-        ' example, 500 and 176 give 324, so the offset stays within -324..0.
-        eY = PBox2_img0.Height - PictureBox1.Height
-        If eY < 0 Then eY = 0
+        Dim int_MaxY As Integer
+        ' int_MaxY is the furthest the image can scroll: image height minus view height, at least
+        ' 0. For example, 500 and 176 give 324, so the offset stays within -324..0.
+        int_MaxY = PBox2_img0.Height - PictureBox1.Height
+        If int_MaxY < 0 Then int_MaxY = 0
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If bol_Drug = False Then
@@ -1081,7 +1082,7 @@ Public Class Form_ToDo
             End If
             lng_PBox2_OffsetY = lng_ST_Offset - (int_P_Y - e.Y)
             If lng_PBox2_OffsetY > 0 Then lng_PBox2_OffsetY = 0
-            If lng_PBox2_OffsetY < -eY Then lng_PBox2_OffsetY = -eY
+            If lng_PBox2_OffsetY < -int_MaxY Then lng_PBox2_OffsetY = -int_MaxY
             ' lng_PBox2_OffsetY is always kept equal to the negated VScrollBar1.Value.
             VScrollBar1.Value = -lng_PBox2_OffsetY
             PictureBox1.Invalidate()
@@ -1104,7 +1105,7 @@ Public Class Form_ToDo
     Private Sub PictureBox1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseWheel
 
         '表示終点を越えないようにする。
-        Dim eY As Integer
+        Dim int_MaxY As Integer
         Dim t As Integer
 
         t = VScrollBar1.Value
@@ -1113,8 +1114,8 @@ Public Class Form_ToDo
 
         If bol_MousePictureBox1 Then
 
-            eY = PBox2_img0.Height - PictureBox1.Height
-            If eY < 0 Then eY = 0
+            int_MaxY = PBox2_img0.Height - PictureBox1.Height
+            If int_MaxY < 0 Then int_MaxY = 0
 
             If e.Delta > 0 Then
                 ' Each wheel event moves 30 px (int_TimePitch / 2), whatever the size of Delta.
@@ -1122,7 +1123,7 @@ Public Class Form_ToDo
                 If t < 0 Then t = 0
             Else
                 t = t + int_TimePitch / 2
-                If t > eY Then t = eY
+                If t > int_MaxY Then t = int_MaxY
             End If
             VScrollBar1.Value = t
             lng_PBox2_OffsetY = -VScrollBar1.Value
