@@ -947,17 +947,17 @@ Public Class Form_ToDo
         Dim dat_P As Date
         Dim int_Licence As Integer
         Dim Check_Hit As Integer
-        Dim Priority_Hit As Integer
+        Dim ToDo_Check As Integer
 
         Dim dat_G_Now1 As Date
 
         Dim xd As Integer
         Dim yd As Integer
 
-        Dim Data_Hit_Num As Long
+        Dim Schedule_ID As Long
 
-        Dim Start_Next As Long
-        Dim CheckFlag As Integer
+        Dim Display_Order As Long
+        Dim SRepeat As Integer
 
         Dim Location As Point
         Location = Me.Location
@@ -978,19 +978,19 @@ Public Class Form_ToDo
             ' A double-click on the check box opens no dialog.
             If Check_Hit = 0 Then
 
-                Call ToDo_Unit_ID_Picker(e.X, yd, 1, Data_Hit_Num, Unit_ID, CheckFlag, dat_P, ToDoBox, Start_Next, Priority_Hit, dat_G_Now1)
+                Call ToDo_Unit_ID_Picker(e.X, yd, 1, Schedule_ID, Unit_ID, SRepeat, dat_P, ToDoBox, Display_Order, ToDo_Check, dat_G_Now1)
 
-                If CheckFlag = 0 Then
+                If SRepeat = 0 Then
 
                     '新規作成
-                    Dialog_EditToDo.ShowDialog(0, Data_Hit_Num, dat_P, Start_Next, Priority_Hit, dat_G_Now1, Location)
+                    Dialog_EditToDo.ShowDialog(0, Schedule_ID, dat_P, Display_Order, ToDo_Check, dat_G_Now1, Location)
 
                 Else
 
                     '新規編集削除
                     xd = Me.Left + PictureBox1.Left + e.X
                     yd = Me.Top + PictureBox1.Top + e.Y
-                    Dialog_EditorSelect.ShowDialog(xd, yd, Data_Hit_Num, Unit_ID, dat_P, 1, Start_Next, Priority_Hit, dat_G_Now1)
+                    Dialog_EditorSelect.ShowDialog(xd, yd, Schedule_ID, Unit_ID, dat_P, 1, Display_Order, ToDo_Check, dat_G_Now1)
 
                 End If
 
@@ -1321,10 +1321,10 @@ Public Class Form_ToDo
     Private Sub 先頭へ移動ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 先頭へ移動ToolStripMenuItem.Click, _
                                                                                                                        同一優先度内で先頭へ移動ToolStripMenuItem.Click
 
-        Dim Data_Hit_Num As Long
+        Dim Schedule_ID As Long
         Dim Unit_ID As Long
         Dim dat_P As Date
-        Dim Priority_Hit As Integer
+        Dim SRepeat As Integer
 
         Dim dat_G_Now1 As Date
         dat_G_Now1 = Today
@@ -1333,7 +1333,7 @@ Public Class Form_ToDo
 
         yd = int_G_MouseY - lng_PBox2_OffsetY
 
-        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Data_Hit_Num, Unit_ID, Priority_Hit, dat_P, ToDoBox, Nothing, Nothing, dat_G_Now1)
+        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Schedule_ID, Unit_ID, SRepeat, dat_P, ToDoBox, Nothing, Nothing, dat_G_Now1)
 
         ' Both menus' move-to-top items use mode 0 here; the move-up and move-to-end handlers use
         ' modes 1 and 2.
@@ -1346,10 +1346,10 @@ Public Class Form_ToDo
     Private Sub 行上へ移動ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 行上へ移動ToolStripMenuItem.Click, _
                                                                                                                        同一優先度内で１行上へ移動ToolStripMenuItem.Click
 
-        Dim Data_Hit_Num As Long
+        Dim Schedule_ID As Long
         Dim Unit_ID As Long
         Dim dat_P As Date
-        Dim Priority_Hit As Integer
+        Dim SRepeat As Integer
 
         Dim dat_G_Now1 As Date
         dat_G_Now1 = Today
@@ -1358,7 +1358,7 @@ Public Class Form_ToDo
 
         yd = int_G_MouseY - lng_PBox2_OffsetY
 
-        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Data_Hit_Num, Unit_ID, Priority_Hit, dat_P, ToDoBox, Nothing, Nothing, dat_G_Now1)
+        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Schedule_ID, Unit_ID, SRepeat, dat_P, ToDoBox, Nothing, Nothing, dat_G_Now1)
 
         Call ToDo_Replacement(1, dat_P, Unit_ID)
 
@@ -1369,10 +1369,10 @@ Public Class Form_ToDo
     Private Sub 末尾へ移動ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 末尾へ移動ToolStripMenuItem.Click, _
                                                                                                                        同一優先度内で末尾へ移動ToolStripMenuItem.Click
 
-        Dim Data_Hit_Num As Long
+        Dim Schedule_ID As Long
         Dim Unit_ID As Long
         Dim dat_P As Date
-        Dim Priority_Hit As Integer
+        Dim SRepeat As Integer
 
         Dim dat_G_Now1 As Date
         dat_G_Now1 = Today
@@ -1381,7 +1381,7 @@ Public Class Form_ToDo
 
         yd = int_G_MouseY - lng_PBox2_OffsetY
 
-        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Data_Hit_Num, Unit_ID, Priority_Hit, dat_P, ToDoBox, Nothing, Nothing, dat_G_Now1)
+        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Schedule_ID, Unit_ID, SRepeat, dat_P, ToDoBox, Nothing, Nothing, dat_G_Now1)
 
         Call ToDo_Replacement(2, dat_P, Unit_ID)
 
@@ -1395,8 +1395,8 @@ Public Class Form_ToDo
         dat_G_Now1 = Today
 
         Dim int_Licence As Integer
-        Dim Priority_Hit As Integer
-        Dim Unit_ID As Long
+        Dim ToDo_Check As Integer
+        Dim Display_Order As Long
 
         Dim Location As Point
 
@@ -1409,7 +1409,7 @@ Public Class Form_ToDo
         If int_Licence = 1 Then
             ' A new entry from the menu goes on the displayed day, whatever row is under the
             ' pointer.
-            Call Dialog_EditToDo.ShowDialog(0, 0, dat_G_P, Unit_ID, Priority_Hit, dat_G_Now1, Location)
+            Call Dialog_EditToDo.ShowDialog(0, 0, dat_G_P, Display_Order, ToDo_Check, dat_G_Now1, Location)
         Else
             Call Dialog_License.ShowDialog()
         End If
@@ -1419,12 +1419,12 @@ Public Class Form_ToDo
     Private Sub 編集ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 編集ToolStripMenuItem1.Click, _
                                                                                                                      編集ToolStripMenuItem.Click
 
-        Dim Data_Hit_Num As Long
+        Dim Schedule_ID As Long
         Dim Unit_ID As Long
         Dim dat_P As Date
-        Dim Check_Hit As Integer
-        Dim Start_Next As Long
-        Dim Priority_Hit As Integer
+        Dim SRepeat As Integer
+        Dim Display_Order As Long
+        Dim ToDo_Check As Integer
 
         Dim dat_G_Now1 As Date
         dat_G_Now1 = Today
@@ -1441,18 +1441,18 @@ Public Class Form_ToDo
 
         yd = int_G_MouseY - lng_PBox2_OffsetY
 
-        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Data_Hit_Num, Unit_ID, Check_Hit, dat_P, ToDoBox, Start_Next, Priority_Hit, dat_G_Now1)
+        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Schedule_ID, Unit_ID, SRepeat, dat_P, ToDoBox, Display_Order, ToDo_Check, dat_G_Now1)
 
-        ' Check_Hit receives the picker's sixth argument, the one the double-click handler calls
-        ' CheckFlag; 0 opens the new-entry dialog.
-        If Check_Hit = 0 Then
+        ' SRepeat is the row's SRepeatCheck, and 0 over empty space; as in the double-click
+        ' handler, 0 opens the new-entry dialog.
+        If SRepeat = 0 Then
             '新規作成
-            Dialog_EditToDo.ShowDialog(0, Data_Hit_Num, dat_P, Start_Next, Priority_Hit, dat_G_Now1, Location)
+            Dialog_EditToDo.ShowDialog(0, Schedule_ID, dat_P, Display_Order, ToDo_Check, dat_G_Now1, Location)
         Else
             '新規編集削除
             xd = Me.Left + PictureBox1.Left + int_G_MouseX
             yd = Me.Top + PictureBox1.Top + int_G_MouseY
-            Dialog_EditorSelect.ShowDialog(xd, yd, Data_Hit_Num, Unit_ID, dat_P, 1, Start_Next, Priority_Hit, dat_G_Now1)
+            Dialog_EditorSelect.ShowDialog(xd, yd, Schedule_ID, Unit_ID, dat_P, 1, Display_Order, ToDo_Check, dat_G_Now1)
         End If
 
     End Sub
@@ -1460,10 +1460,10 @@ Public Class Form_ToDo
     Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening, _
                                                                                                                                     ContextMenuStrip2.Opening
 
-        Dim Data_Hit_Num As Long
+        Dim Schedule_ID As Long
         Dim Unit_ID As Long
         Dim dat_P As Date
-        Dim Priority_Hit As Integer
+        Dim SRepeat As Integer
 
         Dim dat_G_Now1 As Date
         dat_G_Now1 = Today
@@ -1472,7 +1472,7 @@ Public Class Form_ToDo
 
 
         yd = int_G_MouseY - lng_PBox2_OffsetY
-        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Data_Hit_Num, Unit_ID, Priority_Hit, dat_P, ToDoBox, Nothing, Nothing, dat_G_Now1)
+        Call ToDo_Unit_ID_Picker(int_G_MouseX, yd, 1, Schedule_ID, Unit_ID, SRepeat, dat_P, ToDoBox, Nothing, Nothing, dat_G_Now1)
 
         ' The menu opens only over a row; Unit_ID 0 means the pointer was over empty space.
         If Unit_ID = 0 Then
