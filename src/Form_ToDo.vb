@@ -781,7 +781,7 @@ Public Class Form_ToDo
 
                 ' At most 301 entries (indices 0 to 300) are filled; later matches leave their
                 ' slots empty.
-                If int_Pos_Unit_Num = 1 And pn <= 300 Then
+                If int_Pos_Unit_Num = 1 And pn <= lng_GConst_ToDo_CnMax Then
 
                     ToDoBox.lng_Schedule_ID(pn) = dSet.Tables("t_ScheduleScope").Rows(n1).Item("Schedule_ID")
                     ToDoBox.lng_Schedule_Unit_ID(pn) = dSet.Tables("t_ScheduleScope").Rows(n1).Item("Unit_ID")
@@ -792,13 +792,13 @@ Public Class Form_ToDo
 
                     '優先度マーク
                     Select Case ToDoBox.int_SPriority(pn)
-                        Case 10
+                        Case int_GConst_PriorityA
                             v = "A "
-                        Case 20
+                        Case int_GConst_PriorityB
                             v = "B "
-                        Case 30
+                        Case int_GConst_PriorityC
                             v = "C "
-                        Case 40
+                        Case int_GConst_PriorityD
                             v = "D "
                         Case Else
                             v = "  "
