@@ -244,16 +244,16 @@ Partial Public Class Form_Main
 		Dim long_Width, long_Height As Integer
 		Dim long_W_ix, long_W_iy As Single
 
-		'安息日の変数と配列
-		Dim st_Seven_Sanctuary_IN() As String = {"日", "月", "火", "水", "木", "金", "土"}
+		'曜日の文字配列
+		Dim str_Week() As String = {"日", "月", "火", "水", "木", "金", "土"}
 		Dim int_W As Integer
 
 		Dim rec_W As Rectangle
 		Dim recF_W As RectangleF
 		Dim pb_W1 As Drawing2D.LinearGradientBrush
 		Dim pb_W2 As Drawing2D.LinearGradientBrush
-		Dim jsr2 As System.Drawing.StringFormat
-		Dim int_Business As Integer
+		Dim StrFormat As System.Drawing.StringFormat
+		Dim int_W_Draw_Flags As Integer
 		Dim col_W3 As Color
 		Dim col_W4 As Color
 
@@ -320,23 +320,23 @@ Partial Public Class Form_Main
 		int_W = 1
 		' int_W, set just above, numbers the cells 1 to 42 in row order from the leading Sunday.
 		' It is the first index into the *_BigCal schedule and to-do arrays.
-		jsr2 = New System.Drawing.StringFormat
-		jsr2.Alignment = System.Drawing.StringAlignment.Near
+		StrFormat = New System.Drawing.StringFormat
+		StrFormat.Alignment = System.Drawing.StringAlignment.Near
 		brs_W = New System.Drawing.SolidBrush(Color.FromArgb(255, 50, 50, 50))
 		' These are bit flags: 1 means schedules, 2 means to-dos, 3 means both, and 0 draws no
 		' entries.
-		int_Business = 0
-		If CheckBox_Cal_Schedule.Checked = True Then int_Business = 1
-		If CheckBox_Cal_ToDo.Checked = True Then int_Business += 2
+		int_W_Draw_Flags = 0
+		If CheckBox_Cal_Schedule.Checked = True Then int_W_Draw_Flags = 1
+		If CheckBox_Cal_ToDo.Checked = True Then int_W_Draw_Flags += 2
 
 		'---日付を書く---
 		For long_W_y = 1 To 6
 			' Each label is the day plus its weekday character. DayOfWeek runs from Sunday = 0 to
-			' Saturday = 6, matching the order of st_Seven_Sanctuary_IN.
+			' Saturday = 6, matching the order of str_Week.
 			For long_W_x = 0 To 6
 
 				'日付配列
-				str_W_D = dat_W1.Day & " (" & st_Seven_Sanctuary_IN(dat_W1.DayOfWeek) & ")"
+				str_W_D = dat_W1.Day & " (" & str_Week(dat_W1.DayOfWeek) & ")"
 				'文字のサイズを求める
 				size1 = objGr.MeasureString(str_W_D, font_W)
 				'表示位置計算(X方向 (枠の幅*曜日)+(枠の幅－文字長)/2)
@@ -424,9 +424,9 @@ Partial Public Class Form_Main
 					long_font_Ys = (long_W_y - 0.5) * long_W_iy + (long_W_i * 14)
 					recF_W = New RectangleF(long_font_Xs, long_font_Ys, long_W_ix - 3, 12)
 					'スタイル
-					Select Case int_Business
+					Select Case int_W_Draw_Flags
 						Case 1, 2 'スケジュールかToDoダケのとき
-							If int_Business = 1 Then
+							If int_W_Draw_Flags = 1 Then
 								str_W_D = str_Schedule_BigCal(int_W, i_W)
 								col_W3 = col_Schedule_BigCal(int_W, i_W)
 								Color_Tran(col_W3, col_W3)
@@ -443,13 +443,13 @@ Partial Public Class Form_Main
 								rec_W = New Rectangle(long_font_Xs - 1, long_font_Ys, long_W_ix - 2, 13)
 								pb_W1 = New Drawing2D.LinearGradientBrush(rec_W, col_W4, col_W3, Drawing2D.LinearGradientMode.Vertical)
 								objGr.FillRectangle(pb_W1, long_font_Xs - 1, long_font_Ys, long_W_ix - 2, 13)
-								objGr.DrawString(str_W_D, font_W_s, brs_W, recF_W, jsr2)
+								objGr.DrawString(str_W_D, font_W_s, brs_W, recF_W, StrFormat)
 								i_W += 1
 							End If
 							' On the last line, a red down arrow at the cell's right edge shows
 							' that at least one more entry did not fit.
 							If long_W_i = int_W_Int Then
-								If int_Business = 1 Then
+								If int_W_Draw_Flags = 1 Then
 									str_W_D = str_Schedule_BigCal(int_W, i_W)
 								Else
 									str_W_D = str_ToDo_BigCal(int_W, i_W)
@@ -475,7 +475,7 @@ Partial Public Class Form_Main
 									rec_W = New Rectangle(long_font_Xs - 1, long_font_Ys, long_W_ix - 2, 13)
 									pb_W1 = New Drawing2D.LinearGradientBrush(rec_W, col_W4, col_W3, Drawing2D.LinearGradientMode.Vertical)
 									objGr.FillRectangle(pb_W1, long_font_Xs - 1, long_font_Ys, long_W_ix - 2, 13)
-									objGr.DrawString(str_W_D, font_W_s, brs_W, recF_W, jsr2)
+									objGr.DrawString(str_W_D, font_W_s, brs_W, recF_W, StrFormat)
 									i_W += 1
 								Else
 									i_W2 = 1
@@ -505,7 +505,7 @@ Partial Public Class Form_Main
 									rec_W = New Rectangle(long_font_Xs - 1, long_font_Ys, long_W_ix - 2, 13)
 									pb_W1 = New Drawing2D.LinearGradientBrush(rec_W, col_W4, col_W3, Drawing2D.LinearGradientMode.Vertical)
 									objGr.FillRectangle(pb_W1, long_font_Xs - 1, long_font_Ys, long_W_ix - 2, 13)
-									objGr.DrawString(str_W_D, font_W_s, brs_W, recF_W, jsr2)
+									objGr.DrawString(str_W_D, font_W_s, brs_W, recF_W, StrFormat)
 									int_A += 1
 								End If
 								If long_W_i = int_W_Int Then
