@@ -12,15 +12,15 @@ Partial Public Class Form_Main
         Dim Unit_Dat As Date
 
         Dim sngDX As Single
-        Dim brushDay As Drawing2D.LinearGradientBrush
-        Dim brushNightC As Drawing2D.LinearGradientBrush
+        Dim brushUpper As Drawing2D.LinearGradientBrush
+        Dim brushLower As Drawing2D.LinearGradientBrush
         Dim tc As Color, tc2 As Color, tc3 As Color
         Dim MainFont As Font
         Dim i As Integer
         Dim str_Holiday_Title As String
 
         ' Indexed by DayOfWeek, so the order must follow that enum, starting with Sunday at 0.
-        Dim str_Holiday_Hit_Title() As String = _
+        Dim str_Week() As String = _
             New String() {"日", "月", "火", "水", "木", "金", "土"}
 
         Dim str_Week_AllTitle As String
@@ -73,7 +73,7 @@ Partial Public Class Form_Main
                     ' グラデーションのブラシを作成
                     rect = New Rectangle(DayTitleX, 0, CInt(sngDX), _
                                          DayTitleY)
-                    brushDay = New Drawing2D.LinearGradientBrush(rect, tc, tc2, _
+                    brushUpper = New Drawing2D.LinearGradientBrush(rect, tc, tc2, _
                                                                  Drawing2D.LinearGradientMode.Vertical)
 
                     ' The lower band starts one pixel inside the upper band so no seam shows. Its
@@ -82,11 +82,11 @@ Partial Public Class Form_Main
                     rect = New Rectangle(DayTitleX, DayTitleY - 1, _
                                          CInt(sngDX), _
                                          CInt(DayTitleHeight - DayTitleY + 1))
-                    brushNightC = New Drawing2D.LinearGradientBrush(rect, tc2, tc, _
+                    brushLower = New Drawing2D.LinearGradientBrush(rect, tc2, tc, _
                                                                  Drawing2D.LinearGradientMode.Vertical)
 
-                    g.FillRectangle(brushDay, DayTitleX, 0, sngDX, DayTitleY)
-                    g.FillRectangle(brushNightC, DayTitleX, DayTitleY - 1, sngDX, DayTitleHeight - DayTitleY + 1)
+                    g.FillRectangle(brushUpper, DayTitleX, 0, sngDX, DayTitleY)
+                    g.FillRectangle(brushLower, DayTitleX, DayTitleY - 1, sngDX, DayTitleHeight - DayTitleY + 1)
 
                 Else
                     Select Case Unit_Dat.DayOfWeek
@@ -97,18 +97,18 @@ Partial Public Class Form_Main
                             ' グラデーションのブラシを作成
                             rect = New Rectangle(DayTitleX, 0, CInt(sngDX), _
                                                  DayTitleY)
-                            brushDay = New Drawing2D.LinearGradientBrush(rect, tc, tc2, _
+                            brushUpper = New Drawing2D.LinearGradientBrush(rect, tc, tc2, _
                                                                          Drawing2D.LinearGradientMode.Vertical)
 
                             rect = New Rectangle(DayTitleX, DayTitleY - 1, _
                                                  CInt(sngDX), _
                                                  CInt(DayTitleHeight - DayTitleY + 1))
-                            brushNightC = New Drawing2D.LinearGradientBrush(rect, tc2, tc, _
+                            brushLower = New Drawing2D.LinearGradientBrush(rect, tc2, tc, _
                                                                          Drawing2D.LinearGradientMode.Vertical)
 
 
-                            g.FillRectangle(brushDay, DayTitleX, 0, sngDX, DayTitleY)
-                            g.FillRectangle(brushNightC, DayTitleX, DayTitleY - 1, sngDX, DayTitleHeight - DayTitleY + 1)
+                            g.FillRectangle(brushUpper, DayTitleX, 0, sngDX, DayTitleY)
+                            g.FillRectangle(brushLower, DayTitleX, DayTitleY - 1, sngDX, DayTitleHeight - DayTitleY + 1)
 
                         Case DayOfWeek.Saturday
                             '色の設定
@@ -116,18 +116,18 @@ Partial Public Class Form_Main
                             tc2 = Color.FromArgb(255, 200, 200, 255)
                             rect = New Rectangle(DayTitleX, 0, CInt(sngDX), _
                                                  DayTitleY)
-                            brushDay = New Drawing2D.LinearGradientBrush(rect, tc, tc2, _
+                            brushUpper = New Drawing2D.LinearGradientBrush(rect, tc, tc2, _
                                                                          Drawing2D.LinearGradientMode.Vertical)
 
                             rect = New Rectangle(DayTitleX, DayTitleY - 1, _
                                                  CInt(sngDX), _
                                                  CInt(DayTitleHeight - DayTitleY + 1))
-                            brushNightC = New Drawing2D.LinearGradientBrush(rect, tc2, tc, _
+                            brushLower = New Drawing2D.LinearGradientBrush(rect, tc2, tc, _
                                                                          Drawing2D.LinearGradientMode.Vertical)
 
 
-                            g.FillRectangle(brushDay, DayTitleX, 0, sngDX, DayTitleY)
-                            g.FillRectangle(brushNightC, DayTitleX, DayTitleY - 1, sngDX, DayTitleHeight - DayTitleY + 1)
+                            g.FillRectangle(brushUpper, DayTitleX, 0, sngDX, DayTitleY)
+                            g.FillRectangle(brushLower, DayTitleX, DayTitleY - 1, sngDX, DayTitleHeight - DayTitleY + 1)
 
                         Case Else
                             '色の設定
@@ -135,26 +135,26 @@ Partial Public Class Form_Main
                             tc2 = Color.FromArgb(255, 230, 255, 230)
                             rect = New Rectangle(DayTitleX, 0, CInt(sngDX), _
                                                  DayTitleY)
-                            brushDay = New Drawing2D.LinearGradientBrush(rect, tc, tc2, _
+                            brushUpper = New Drawing2D.LinearGradientBrush(rect, tc, tc2, _
                                                                          Drawing2D.LinearGradientMode.Vertical)
 
                             rect = New Rectangle(DayTitleX, DayTitleY - 1, _
                                                  CInt(sngDX), _
                                                  CInt(DayTitleHeight - DayTitleY + 1))
-                            brushNightC = New Drawing2D.LinearGradientBrush(rect, tc2, tc, _
+                            brushLower = New Drawing2D.LinearGradientBrush(rect, tc2, tc, _
                                                                          Drawing2D.LinearGradientMode.Vertical)
 
-                            g.FillRectangle(brushDay, DayTitleX, 0, sngDX, DayTitleY)
-                            g.FillRectangle(brushNightC, DayTitleX, DayTitleY - 1, sngDX, DayTitleHeight - DayTitleY + 1)
+                            g.FillRectangle(brushUpper, DayTitleX, 0, sngDX, DayTitleY)
+                            g.FillRectangle(brushLower, DayTitleX, DayTitleY - 1, sngDX, DayTitleHeight - DayTitleY + 1)
 
                     End Select
                 End If
-                brushDay.Dispose()
-                brushNightC.Dispose()
+                brushUpper.Dispose()
+                brushLower.Dispose()
 
                 str_Week_AllTitle = CStr(Unit_Dat.Month) & "/" & _
                                     CStr(Unit_Dat.Day) & " (" & _
-                                    str_Holiday_Hit_Title(Unit_Dat.DayOfWeek) & ")"
+                                    str_Week(Unit_Dat.DayOfWeek) & ")"
 
                 If int_G_DisplayMode = c_int_G_DisplayModeBoth Then
                     str_Week_AllTitle &= " のＴｏＤｏ"
@@ -200,7 +200,7 @@ Partial Public Class Form_Main
         Dim locate As Point
         Dim lng_J As Long
         Dim int_L As Integer
-        Dim int_Hit As Integer
+        Dim int_ESMode As Integer
 
         ' Form location plus control offset plus click position puts the dialog near the pointer.
         locate = Me.Location
@@ -219,7 +219,7 @@ Partial Public Class Form_Main
             ' position. With offset -200, a click at y 50 hits image row 250.
             intY = CInt(e.Y - lng_PBox1_OffsetY)
             Call Unit_ID_Picker(intX, intY, int_DateN, lng_Schedule_ID, lng_Schedule_Unit_ID, _
-                                int_Hit, dat_Start_Time, ScheduleBox)
+                                int_ESMode, dat_Start_Time, ScheduleBox)
 
             ' Round the start time down to a ten-minute step and drop the seconds: 9:47:30 becomes
             ' 9:40:00.
@@ -227,9 +227,10 @@ Partial Public Class Form_Main
                                       dat_Start_Time.Hour, _
                                       Int(dat_Start_Time.Minute / 10) * 10, 0)
 
-            ' int_Hit of zero means no entry lies under the point, so a new schedule is opened.
-            ' Otherwise the user chooses what to do with the existing entry.
-            If int_Hit = 0 Then
+            ' int_ESMode is the repeat flag of the entry under the point, and 0 when there is none.
+            ' Zero opens the schedule dialog, for a new schedule when nothing was hit. Otherwise
+            ' the user chooses what to do with the repeating entry.
+            If int_ESMode = 0 Then
                 '新規スケジュールダイヤログ呼び出し
                 Dialog_EditSchedule2.ShowDialog(c_int_G_Dialog_Mode_New, _
                                                lng_Schedule_ID, _
@@ -604,7 +605,7 @@ TimerErrGo:
         Dim int_Y As Integer
         Dim lng_Day_All_Schedule_ID As Long
         Dim lng_J As Long
-        Dim int_ToDoMode As Integer
+        Dim int_ESMode As Integer
         Dim locate As Point
 
         locate = Me.Location
@@ -627,11 +628,12 @@ TimerErrGo:
 
                 Call ToDo_Unit_ID_Picker(e.X, int_Y, int_DateN, _
                                          lng_Day_All_Schedule_ID, lng_Unit_ID, _
-                                         int_ToDoMode, dat_Start_Date, _
+                                         int_ESMode, dat_Start_Date, _
                                          ToDoBox, lng_J, int_Ti, dat_Day)
 
-                ' int_ToDoMode of zero means no to-do is under the point, so a new one is created.
-                If int_ToDoMode = 0 Then
+                ' int_ESMode is the repeat flag of the to-do under the point, and 0 when there is
+                ' none. Zero opens the to-do dialog, for a new to-do when nothing was hit.
+                If int_ESMode = 0 Then
                     '新規トゥードゥーダイヤログ呼び出し
                     Dialog_EditToDo.ShowDialog(c_int_G_Dialog_Mode_New, _
                                                lng_Day_All_Schedule_ID, _
@@ -665,10 +667,10 @@ TimerErrGo:
     '***************************************************
     Private Sub PictureBox2_MouseWheel(ByVal sender As Object, _
                                        ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseWheel
-        Dim lng_Junk As Long
+        Dim lng_Scroll As Long
         Dim lng_Max As Integer
 
-        lng_Junk = VScrollBar2.Value
+        lng_Scroll = VScrollBar2.Value
         If bol_MousePicture2 Then
             '現在のスクロールバーの位置から一定値までスクロールバーを動かす
             lng_Max = PBox2_img0.Height - PictureBox2.Height
@@ -676,13 +678,13 @@ TimerErrGo:
             If e.Delta < 0 Then
                 ' Each wheel notch scrolls half a time pitch whatever the size of Delta. Pitch 40
                 ' gives 20 pixels, clamped between 0 and the image overflow.
-                lng_Junk = CLng(lng_Junk + int_G_TimePitch / 2)
-                If lng_Junk > lng_Max Then lng_Junk = lng_Max
+                lng_Scroll = CLng(lng_Scroll + int_G_TimePitch / 2)
+                If lng_Scroll > lng_Max Then lng_Scroll = lng_Max
             Else
-                lng_Junk = CLng(lng_Junk - int_G_TimePitch / 2)
-                If lng_Junk < 0 Then lng_Junk = 0
+                lng_Scroll = CLng(lng_Scroll - int_G_TimePitch / 2)
+                If lng_Scroll < 0 Then lng_Scroll = 0
             End If
-            VScrollBar2.Value = lng_Junk
+            VScrollBar2.Value = lng_Scroll
             lng_PBox2_OffsetY = -VScrollBar2.Value
             PictureBox2.Invalidate()
         End If
@@ -731,7 +733,7 @@ TimerErrGo:
     '***************************************************
     Private Sub PictureBox1_MouseWheel(ByVal sender As Object, _
                                        ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseWheel
-        Dim lng_Junk As Integer
+        Dim int_Scroll As Integer
         Dim lng_Max As Integer
         Dim lng_Sp As Integer
 
@@ -748,17 +750,17 @@ TimerErrGo:
             ' Snap to the half-pitch grid that starts at 18. With pitch 40 the step is 20, so
             ' Value 130 gives Int(112 / 20) = 5 and 5 * 20 + 18 = 118. One notch down then gives
             ' 138.
-            lng_Junk = CInt(Int((VScrollBar1.Value - 18) / lng_Sp) * lng_Sp + 18)
+            int_Scroll = CInt(Int((VScrollBar1.Value - 18) / lng_Sp) * lng_Sp + 18)
 
             If e.Delta < 0 Then
-                lng_Junk += lng_Sp
-                If lng_Junk > lng_Max Then lng_Junk = lng_Max
+                int_Scroll += lng_Sp
+                If int_Scroll > lng_Max Then int_Scroll = lng_Max
             Else
-                lng_Junk = CInt(lng_Junk - lng_Sp)
-                If lng_Junk < 19 Then lng_Junk = 19
+                int_Scroll = CInt(int_Scroll - lng_Sp)
+                If int_Scroll < 19 Then int_Scroll = 19
             End If
 
-            VScrollBar1.Value = lng_Junk
+            VScrollBar1.Value = int_Scroll
             lng_PBox1_OffsetY = -VScrollBar1.Value
             PictureBox1.Invalidate()
 
