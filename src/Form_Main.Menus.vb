@@ -275,14 +275,14 @@ Partial Public Class Form_Main
         Dim long_Temp_Select_DayN As Long
         Dim long_Temp_Schedule_ID As Long
         Dim long_Temp_Display_Order As Long
+        Dim int_ESMode As Integer
         Dim int_Temp_Line As Integer
-        Dim int_Temp_Select_Hour As Integer
 
         Call ToDo_Unit_ID_Picker(int_G_MouseX, int_Y, _
                           int_DateN, _
                           long_Temp_Select_DayN, long_Temp_Schedule_ID, _
-                          int_Temp_Line, dat_Temp, ToDoBox, _
-                          long_Temp_Display_Order, int_Temp_Select_Hour, dat_Today)
+                          int_ESMode, dat_Temp, ToDoBox, _
+                          long_Temp_Display_Order, int_Temp_Line, dat_Today)
 
         ' Schedule ID 0 means nothing was hit, so no menu appears over an empty area.
         If long_Temp_Schedule_ID = 0 Then
@@ -441,7 +441,7 @@ Partial Public Class Form_Main
         Dim long_Temp_Select_DayN As Long
         Dim long_Temp_Schedule_ID As Long
         Dim long_Temp_Display_Order As Long
-        Dim int_Select_Hour As Integer
+        Dim int_ESMode As Integer
 
         Dim point1 As Point
         point1 = Me.Location
@@ -457,7 +457,7 @@ Partial Public Class Form_Main
             Call Unit_ID_Picker(int_G_MouseMenuX, int_Y, _
                               int_DateN, _
                               long_Temp_Select_DayN, long_Temp_Schedule_ID, _
-                              int_Select_Hour, dat_Temp, ScheduleBox)
+                              int_ESMode, dat_Temp, ScheduleBox)
 
             ' Rounds the picked time down to a 10-minute step and drops the seconds, e.g. 14:37:25
             ' becomes 14:30:00, since Int(37 / 10) * 10 = 30.
@@ -468,12 +468,12 @@ Partial Public Class Form_Main
                 int_DateN = 1
                 long_Temp_Select_DayN = 0
                 long_Temp_Schedule_ID = 0
-                int_Select_Hour = 0
+                int_ESMode = 0
             End If
 
-            ' int_Select_Hour acts as the mode flag here. 0 opens the new-entry dialog, anything
-            ' else opens the editor selector.
-            If int_Select_Hour = 0 Then  '新規入力モードもしくは編集モードへ
+            ' int_ESMode is the repeat flag of the entry picked, and 0 for a new entry. 0 opens
+            ' the schedule dialog, anything else opens the editor selector.
+            If int_ESMode = 0 Then  '新規入力モードもしくは編集モードへ
                 Dialog_EditSchedule2.ShowDialog(0, long_Temp_Select_DayN, dat_Temp, point1)
             Else
                 i = Me.Left + Panel1.Left + int_G_MouseMenuX
