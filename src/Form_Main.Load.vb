@@ -253,22 +253,21 @@ Partial Public Class Form_Main
         Dim dat_Start As Date
         Dim dat_End As Date
         Dim dat_Work As Date
-        ' This local shadows the form-level dat_G_Cal. It holds the first Sunday of the grid, and
-        ' the form's selected date is left untouched.
-        Dim dat_G_Cal As Date
+        ' The first Sunday of the grid.
+        Dim dat_Grid_Start As Date
         Dim dat_Disp As Date
         Dim int_Turn As Integer
         Dim int_Find As Integer
         Dim int_J As Integer
         Dim lng_Top As Long
 
-        dat_G_Cal = New Date(dat_PA.Year, dat_PA.Month, 1)
+        dat_Grid_Start = New Date(dat_PA.Year, dat_PA.Month, 1)
 
-        While dat_G_Cal.DayOfWeek <> DayOfWeek.Sunday
-            dat_G_Cal = dat_G_Cal.AddDays(-1)
+        While dat_Grid_Start.DayOfWeek <> DayOfWeek.Sunday
+            dat_Grid_Start = dat_Grid_Start.AddDays(-1)
         End While
 
-        dat_Disp = dat_G_Cal
+        dat_Disp = dat_Grid_Start
         ' With an empty table this is -1, so the inner loop is skipped and every cell stays
         ' cleared.
         lng_Top = dSet.Tables("t_ScheduleScope").Rows.Count - 1
@@ -364,16 +363,16 @@ Partial Public Class Form_Main
     '-------------------------------------------------------------------------------
     Private Sub PictureBox_Cal_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles PictureBox_Cal.MouseClick
 
-        Dim por As Integer
+        Dim int_BigMode As Integer
 
         ' Display mode 3 is the only one that passes 1 as the first argument.
         If int_G_DisplayMode = 3 Then
-            por = 1
+            int_BigMode = 1
         Else
-            por = 0
+            int_BigMode = 0
         End If
 
-        Call Cal_MouseClick(por, int_G_CalMode, 0, dat_G_Cal, PictureBox_Cal, PBoxCal_img0, e.X, e.Y)
+        Call Cal_MouseClick(int_BigMode, int_G_CalMode, 0, dat_G_Cal, PictureBox_Cal, PBoxCal_img0, e.X, e.Y)
 
         Call DateChanged(dat_G_Cal)
         ' Picking any date other than today turns auto-scroll off, so the time view is not pulled
