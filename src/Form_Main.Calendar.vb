@@ -604,15 +604,15 @@ Partial Public Class Form_Main
 		bol_G_ScreenSaverFusenPictureReDraw = False
 		Dim int_W_License As Integer
 		Dim long_W_Here As Long
-		Dim long_W_Here_Xtra As Long
+		Dim long_W_FNum As Long
 		Check_License(int_W_License)
 		' Only a licence result of 1 creates a note. Any other value shows the licence dialog and
 		' nothing is created.
 		If int_W_License = 1 Then
-			' The note is created first. Fusen_To_DB then stores it using the second ID that
+			' The note is created first. Fusen_To_DB then stores it using the note number that
 			' Fusen_Create returns.
-			Form_Start.Fusen_Create(long_W_Here, long_W_Here_Xtra, size_G_Fusen)		'＜Form_Start＞
-			Form_Start.Fusen_To_DB(long_W_Here_Xtra)												'＜Form_Start＞
+			Form_Start.Fusen_Create(long_W_Here, long_W_FNum, size_G_Fusen)		'＜Form_Start＞
+			Form_Start.Fusen_To_DB(long_W_FNum)												'＜Form_Start＞
 		Else
 			Dialog_License.ShowDialog()
 		End If
