@@ -8,7 +8,7 @@ Partial Public Class Form_Main
 	'---------------------------------------------------------------------
 	Private Sub RadioButton_Calendar_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RadioButton_Calendar.MouseClick
 		bol_G_ScreenSaverFusenPictureReDraw = False
-		int_G_DisplayMode = 3
+		int_G_DisplayMode = c_int_G_DisplayModeBigCal
 		' The calendar view needs a nonzero calendar mode. Mode 0, which the other views set, is
 		' replaced by 1.
 		If int_G_CalMode = 0 Then
@@ -62,7 +62,7 @@ Partial Public Class Form_Main
 		dat_G_Cal = dat_W3
 
 		RadioButton_Top.Checked = True
-		int_G_DisplayMode = 0
+		int_G_DisplayMode = c_int_G_DisplayModeBoth
 		int_G_CalMode = 0
 		int_DateN = 1
 
@@ -625,7 +625,7 @@ Partial Public Class Form_Main
 			dat_G_Cal = Today
 			' Display mode 3 is the calendar view, which keeps its calendar mode. Other views
 			' return to mode 0.
-			If int_G_DisplayMode < 3 Then
+			If int_G_DisplayMode < c_int_G_DisplayModeBigCal Then
 				int_G_CalMode = 0
 			End If
 			Draw_Cal_img(int_G_CalMode, 1, dat_G_Cal, PictureBox_Cal, PBoxCal_img0)		'＜Module1＞

@@ -733,7 +733,7 @@ Partial Public Class Form_Main
 
 				sstr = sstrD(0) & sstrD(1) & sstrD(2) & sstrD(3) & sstrD(4) & sstrD(5)
 
-				If int_G_DisplayMode = 0 Then
+				If int_G_DisplayMode = c_int_G_DisplayModeBoth Then
 					sstr = sstr & " のスケジュール"
 				End If
 				sizeA1 = GR.MeasureString(sstr, Font_Days)

@@ -68,13 +68,13 @@ Partial Public Class Form_Main
                     ' Priorities 10 to 40 become letters A to D. Any other value gets two spaces
                     ' so the memo text keeps the same indent.
                     Select Case int_P
-                        Case 10
+                        Case int_GConst_PriorityA
                             str_Pri = "A "
-                        Case 20
+                        Case int_GConst_PriorityB
                             str_Pri = "B "
-                        Case 30
+                        Case int_GConst_PriorityC
                             str_Pri = "C "
-                        Case 40
+                        Case int_GConst_PriorityD
                             str_Pri = "D "
                         Case Else
                             str_Pri = "  "
@@ -335,7 +335,7 @@ Partial Public Class Form_Main
         VScrollBar1.Value = int_new
         ' The offset is negative because the bitmap is drawn shifted up by the scroll value.
         lng_PBox1_OffsetY = -VScrollBar1.Value                                  'Top Y Offset を設定
-        If (int_G_DisplayMode = 0 Or int_G_DisplayMode = 1) Then
+        If (int_G_DisplayMode = c_int_G_DisplayModeBoth Or int_G_DisplayMode = c_int_G_DisplayModeSchedule) Then
             PictureBox1.Invalidate()
         End If
     End Sub

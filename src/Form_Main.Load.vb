@@ -124,7 +124,7 @@ Partial Public Class Form_Main
             CheckBox_ToDo.Checked = False
         End If
 
-        int_G_DisplayMode = 0
+        int_G_DisplayMode = c_int_G_DisplayModeBoth
         int_G_CalMode = 0
 
         Draw_Cal_img(int_G_CalMode, 1, dat_G_Cal, PictureBox_Cal, PBoxCal_img0)
@@ -366,7 +366,7 @@ Partial Public Class Form_Main
         Dim int_BigMode As Integer
 
         ' Display mode 3 is the only one that passes 1 as the first argument.
-        If int_G_DisplayMode = 3 Then
+        If int_G_DisplayMode = c_int_G_DisplayModeBigCal Then
             int_BigMode = 1
         Else
             int_BigMode = 0
@@ -438,7 +438,7 @@ Partial Public Class Form_Main
         Static int_WinStatePre As Integer = 0
         Dim int_ScrollBarWidth2 As Integer = 8
 
-        If int_WinStatePre = vbNormal And Me.WindowState = FormWindowState.Normal Then
+        If int_WinStatePre = FormWindowState.Normal And Me.WindowState = FormWindowState.Normal Then
             Call ReDraw()
         End If
         int_WinStatePre = Me.WindowState
@@ -456,7 +456,7 @@ Partial Public Class Form_Main
 
         Select Case int_G_DisplayMode      'スケジュールモードごとの処理
 
-            Case 0
+            Case c_int_G_DisplayModeBoth
 
                 int_DateN = 1
 
@@ -479,7 +479,7 @@ Partial Public Class Form_Main
                 Panel5.Width = Panel2.Width
                 Panel5.Visible = True
 
-            Case 1
+            Case c_int_G_DisplayModeSchedule
 
                 ' Modes 1 and 2 show seven days and mode 0 shows one. Mode 3 leaves int_DateN
                 ' unchanged.
@@ -496,7 +496,7 @@ Partial Public Class Form_Main
                 Panel4.Visible = True
                 Panel5.Visible = False
 
-            Case 2
+            Case c_int_G_DisplayModeToDo
 
                 int_DateN = 7
 
@@ -512,7 +512,7 @@ Partial Public Class Form_Main
                 Panel5.Width = Panel2.Width
                 Panel5.Visible = True
 
-            Case 3
+            Case c_int_G_DisplayModeBigCal
 
                 Panel1.Visible = False
                 Panel2.Visible = False

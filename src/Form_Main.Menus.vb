@@ -319,16 +319,16 @@ Partial Public Class Form_Main
         ' Redraws only the views shown in the current display mode, since the dialog may have
         ' changed what they show. Values other than 0 to 3 redraw nothing.
         Select Case int_G_DisplayMode
-            Case 0
+            Case c_int_G_DisplayModeBoth
                 Call Draw_Cal_img(int_G_CalMode, 1, dat_G_Cal, PictureBox_Cal, PBoxCal_img0)
                 Call Draw_DateScale(PBox4_img0, dat_G_Cal, PictureBox4, int_DateN, 0)
                 Call Draw_ToDo_DateScale(PBox5_img0, dat_G_Cal, PictureBox5, int_DateN, 0)
 
-            Case 1
+            Case c_int_G_DisplayModeSchedule
                 Call Draw_DateScale(PBox4_img0, dat_G_Cal, PictureBox4, int_DateN, 0)
-            Case 2
+            Case c_int_G_DisplayModeToDo
                 Call Draw_ToDo_DateScale(PBox5_img0, dat_G_Cal, PictureBox5, int_DateN, 0)
-            Case 3
+            Case c_int_G_DisplayModeBigCal
                 Call Draw_All_BigCal(PictureBox_BigCal, dat_G_Cal)
         End Select
 
@@ -353,7 +353,7 @@ Partial Public Class Form_Main
         ' last day of February.
         dat_G_Cal = dat_G_Cal.AddMonths(-1)
         ' Month buttons always switch to the monthly calendar view.
-        int_G_DisplayMode = 3
+        int_G_DisplayMode = c_int_G_DisplayModeBigCal
         ' Calendar mode 0 is bumped to 1 before drawing the month. Any other mode is kept.
         If int_G_CalMode = 0 Then int_G_CalMode = 1
         Call Draw_Cal_img(int_G_CalMode, 1, dat_G_Cal, PictureBox_Cal, PBoxCal_img0)
@@ -369,7 +369,7 @@ Partial Public Class Form_Main
         CheckBox_AutoScroll.Checked = False
         ' Same steps as Button_Prev, one month forward.
         dat_G_Cal = dat_G_Cal.AddMonths(1)
-        int_G_DisplayMode = 3
+        int_G_DisplayMode = c_int_G_DisplayModeBigCal
         If int_G_CalMode = 0 Then int_G_CalMode = 1
         Call Draw_Cal_img(int_G_CalMode, 1, dat_G_Cal, PictureBox_Cal, PBoxCal_img0)
         Call DateChanged(dat_G_Cal)
@@ -386,15 +386,15 @@ Partial Public Class Form_Main
         ' The file dialog may change the data, so the visible views are redrawn the same way as
         ' after the settings dialog.
         Select Case int_G_DisplayMode
-            Case 0
+            Case c_int_G_DisplayModeBoth
                 Call Draw_Cal_img(int_G_CalMode, 1, dat_G_Cal, PictureBox_Cal, PBoxCal_img0)
                 Call Draw_DateScale(PBox4_img0, dat_G_Cal, PictureBox4, int_DateN, 0)
                 Call Draw_ToDo_DateScale(PBox5_img0, dat_G_Cal, PictureBox5, int_DateN, 0)
-            Case 1
+            Case c_int_G_DisplayModeSchedule
                 Call Draw_DateScale(PBox4_img0, dat_G_Cal, PictureBox4, int_DateN, 0)
-            Case 2
+            Case c_int_G_DisplayModeToDo
                 Call Draw_ToDo_DateScale(PBox5_img0, dat_G_Cal, PictureBox5, int_DateN, 0)
-            Case 3
+            Case c_int_G_DisplayModeBigCal
                 Call Draw_All_BigCal(PictureBox_BigCal, dat_G_Cal)
         End Select
 
