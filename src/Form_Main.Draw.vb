@@ -377,13 +377,13 @@ Partial Public Class Form_Main
 			If DateTime.Compare(ScBox.dat_Start(l).Date, ScBox.dat_Date(l)) = 0 Then
 				str_Text0 = dat_Start.Hour & ":" & VB.Right("0" + CStr(dat_Start.Minute), 2)
 			Else
-				str_Text0 = CStr(dat_Start.Month) & "/" & VB.Right("0" + CStr(dat_Start.Day), 2) & " " & CStr(dat_Start.Hour) & ":" & VB.Right("0" + CStr(dat_Start.Minute), 2)
+				str_Text0 = dat_Start.Month & "/" & VB.Right("0" + CStr(dat_Start.Day), 2) & " " & dat_Start.Hour & ":" & VB.Right("0" + CStr(dat_Start.Minute), 2)
 			End If
 			str_Text = str_Text0 & " " & str_Text
 			If DateTime.Compare(ScBox.dat_End(l).Date, ScBox.dat_Date(l)) = 0 Then
 				str_Text1 = dat_End.Hour & ":" & VB.Right("0" + CStr(dat_End.Minute), 2)
 			Else
-				str_Text1 = CStr(dat_End.Month) & "/" & VB.Right("0" + CStr(dat_End.Day), 2) & " " & CStr(dat_End.Hour) & ":" & VB.Right("0" + CStr(dat_End.Minute), 2)
+				str_Text1 = dat_End.Month & "/" & VB.Right("0" + CStr(dat_End.Day), 2) & " " & dat_End.Hour & ":" & VB.Right("0" + CStr(dat_End.Minute), 2)
 			End If
 
 			s_Time = (dat_Start.Hour + (dat_Start.Minute / 60))
@@ -538,7 +538,7 @@ Partial Public Class Form_Main
 		LG.FillRectangle(Brushes.LightYellow, 0, 0, lng_G_ScaleWidth, y_max)
 		'	時間
 		For i = 0 To 24
-			sstr = CStr(i) & ":00"
+			sstr = i & ":00"
 			y = i * s_DY + 18
 			LG.DrawLine(New Pen(Color.Gray), 0, y, x_max, y)
 			'	間隔

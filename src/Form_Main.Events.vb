@@ -43,7 +43,7 @@ Partial Public Class Form_Main
         g.Clear(Color.FromArgb(0, 255, 255, 255))
 
         ' 1列のX軸サイズ
-        sngDX = CSng((img.Width - 16) / int_Dat_N)
+        sngDX = (img.Width - 16) / int_Dat_N
 
         '基本文字フォント
         MainFont = New Font("MS UI Gothic", 12, FontStyle.Regular, _
@@ -51,13 +51,13 @@ Partial Public Class Form_Main
 
         ' 列の高さ
         DayTitleHeight = 19
-        ' CInt rounds 9.5 to the even number 10, so the upper band is 10 pixels tall.
-        DayTitleY = CInt(DayTitleHeight / 2)
+        ' 9.5 rounds to the even number 10, so the upper band is 10 pixels tall.
+        DayTitleY = DayTitleHeight / 2
 
         ' Day行を塗る
         For i = 0 To int_Dat_N
 
-            DayTitleX = CInt(sngDX * i)
+            DayTitleX = sngDX * i
             If i < int_Dat_N Then
 
                 Unit_Dat = dat_P.AddDays(i)
@@ -152,8 +152,8 @@ Partial Public Class Form_Main
                 brushUpper.Dispose()
                 brushLower.Dispose()
 
-                str_Week_AllTitle = CStr(Unit_Dat.Month) & "/" & _
-                                    CStr(Unit_Dat.Day) & " (" & _
+                str_Week_AllTitle = Unit_Dat.Month & "/" & _
+                                    Unit_Dat.Day & " (" & _
                                     str_Week(Unit_Dat.DayOfWeek) & ")"
 
                 If int_G_DisplayMode = c_int_G_DisplayModeBoth Then
@@ -164,8 +164,8 @@ Partial Public Class Form_Main
                 DayTitleMesW0 = g.MeasureString(str_Week_AllTitle, MainFont)
                 ' Centre the title in its column. For a 100-pixel column with a 60-pixel title in
                 ' column 2, X = 200 + 20 = 220.
-                X = CInt(i * sngDX + (sngDX - DayTitleMesW0.Width) / 2)
-                Y = CInt((DayTitleHeight - DayTitleMesW0.Height) / 2)
+                X = i * sngDX + (sngDX - DayTitleMesW0.Width) / 2
+                Y = (DayTitleHeight - DayTitleMesW0.Height) / 2
                 g.DrawString(str_Week_AllTitle, MainFont, _
                              Brushes.Black, X, Y)
             End If
@@ -217,7 +217,7 @@ Partial Public Class Form_Main
             intX = e.X
             ' The offset is zero or negative, so subtracting it turns a box position into an image
             ' position. With offset -200, a click at y 50 hits image row 250.
-            intY = CInt(e.Y - lng_PBox1_OffsetY)
+            intY = e.Y - lng_PBox1_OffsetY
             Call Unit_ID_Picker(intX, intY, int_DateN, lng_Schedule_ID, lng_Schedule_Unit_ID, _
                                 int_ESMode, dat_Start_Time, ScheduleBox)
 
@@ -281,7 +281,7 @@ Partial Public Class Form_Main
             If bol_Drag = False Then
                 int_Drag_StartY = e.Y
                 int_Drag_StartX = e.X
-                int_Drag_StartOffsetY = CInt(lng_PBox1_OffsetY)
+                int_Drag_StartOffsetY = lng_PBox1_OffsetY
                 bol_Drag = True
             End If
 
@@ -296,7 +296,7 @@ Partial Public Class Form_Main
             If lng_PBox1_OffsetY < -lng_Max Then lng_PBox1_OffsetY = -lng_Max
             ' The scroll bar shows the offset as a positive number and must stay within its
             ' Minimum to Maximum, or the assignment throws.
-            VScrollBar1.Value = CInt(-lng_PBox1_OffsetY)
+            VScrollBar1.Value = -lng_PBox1_OffsetY
 
             PictureBox1.Invalidate()
         Else
@@ -370,7 +370,7 @@ Partial Public Class Form_Main
             lng_PBox1_OffsetY = -(PBox1_img0.Height - PictureBox1.Height)
             ' Never let the schedule image scroll above -19, even when it is shorter than the box.
             If lng_PBox1_OffsetY > -19 Then lng_PBox1_OffsetY = -19
-            VScrollBar1.Value = CInt(-lng_PBox1_OffsetY)
+            VScrollBar1.Value = -lng_PBox1_OffsetY
             PictureBox1.Invalidate()
         End If
 
@@ -555,7 +555,7 @@ TimerErrGo:
 
         bol_G_ScreenSaverFusenPictureReDraw = False
 
-        int_Y = CInt(e.Y - lng_PBox2_OffsetY)
+        int_Y = e.Y - lng_PBox2_OffsetY
 
         If e.Button = MouseButtons.Left Then
             ' This flag blocks re-entry while a tick is being toggled and written back. A second
@@ -617,7 +617,7 @@ TimerErrGo:
 
         If intDay = 1 Then
 
-            int_Y = CInt(e.Y - lng_PBox2_OffsetY)
+            int_Y = e.Y - lng_PBox2_OffsetY
 
             ' クリックした場所にトゥドゥーがある場合
             Call ToDo_Check_Picker(e.X, int_Y, 1, lng_Unit_ID, int_Check_Hit, ToDoBox)
@@ -678,10 +678,10 @@ TimerErrGo:
             If e.Delta < 0 Then
                 ' Each wheel notch scrolls half a time pitch whatever the size of Delta. Pitch 40
                 ' gives 20 pixels, clamped between 0 and the image overflow.
-                lng_Scroll = CLng(lng_Scroll + int_G_TimePitch / 2)
+                lng_Scroll = lng_Scroll + int_G_TimePitch / 2
                 If lng_Scroll > lng_Max Then lng_Scroll = lng_Max
             Else
-                lng_Scroll = CLng(lng_Scroll - int_G_TimePitch / 2)
+                lng_Scroll = lng_Scroll - int_G_TimePitch / 2
                 If lng_Scroll < 0 Then lng_Scroll = 0
             End If
             VScrollBar2.Value = lng_Scroll
@@ -722,7 +722,7 @@ TimerErrGo:
             lng_PBox2_OffsetY = -(PBox2_img0.Height - PictureBox2.Height)
             ' The to-do view may scroll to 0, unlike the schedule view, which stops at -19.
             If lng_PBox2_OffsetY > 0 Then lng_PBox2_OffsetY = 0
-            VScrollBar2.Value = CInt(-lng_PBox2_OffsetY)
+            VScrollBar2.Value = -lng_PBox2_OffsetY
             PictureBox2.Invalidate()
         End If
 
@@ -745,18 +745,18 @@ TimerErrGo:
             lng_Max = (int_G_TimePitch * 24) + 18 - PictureBox1.Height
             If lng_Max < 0 Then lng_Max = 0
 
-            lng_Sp = CInt(int_G_TimePitch / 2)
+            lng_Sp = int_G_TimePitch / 2
 
             ' Snap to the half-pitch grid that starts at 18. With pitch 40 the step is 20, so
             ' Value 130 gives Int(112 / 20) = 5 and 5 * 20 + 18 = 118. One notch down then gives
             ' 138.
-            int_Scroll = CInt(Int((VScrollBar1.Value - 18) / lng_Sp) * lng_Sp + 18)
+            int_Scroll = Int((VScrollBar1.Value - 18) / lng_Sp) * lng_Sp + 18
 
             If e.Delta < 0 Then
                 int_Scroll += lng_Sp
                 If int_Scroll > lng_Max Then int_Scroll = lng_Max
             Else
-                int_Scroll = CInt(int_Scroll - lng_Sp)
+                int_Scroll = int_Scroll - lng_Sp
                 If int_Scroll < 19 Then int_Scroll = 19
             End If
 
@@ -799,9 +799,9 @@ TimerErrGo:
             Form_Schedule.Close()
 
             '次回のスタート時のために位置を記憶
-            Reg = Registry.CurrentUser.OpenSubKey(str_G_Reg & CStr(lng_G_Ver), True)
+            Reg = Registry.CurrentUser.OpenSubKey(str_G_Reg & lng_G_Ver, True)
             ' OpenSubKey returns Nothing when the key does not exist yet, so the key is created.
-            If Reg Is Nothing Then Reg = Registry.CurrentUser.CreateSubKey(str_G_Reg & CStr(lng_G_Ver))
+            If Reg Is Nothing Then Reg = Registry.CurrentUser.CreateSubKey(str_G_Reg & lng_G_Ver)
             Reg.SetValue("Schedule_Visible", 0)
             Reg.Close()
         End If
@@ -819,8 +819,8 @@ TimerErrGo:
             Form_ToDo.Close()
 
             '次回のスタート時のために位置を記憶
-            Reg = Registry.CurrentUser.OpenSubKey(str_G_Reg & CStr(lng_G_Ver), True)
-            If Reg Is Nothing Then Reg = Registry.CurrentUser.CreateSubKey(str_G_Reg & CStr(lng_G_Ver))
+            Reg = Registry.CurrentUser.OpenSubKey(str_G_Reg & lng_G_Ver, True)
+            If Reg Is Nothing Then Reg = Registry.CurrentUser.CreateSubKey(str_G_Reg & lng_G_Ver)
             Reg.SetValue("ToDo_Visible", 0)
             Reg.Close()
         End If

@@ -252,9 +252,9 @@ Partial Public Class Form_Main
                         flt_EH = ScBox.dat_End(lng_I).Hour + ScBox.dat_End(lng_I).Minute / 60
                     End If
                     ' 18 is the top margin of the timeline bitmap. With pitch 19, 9:30 gives 19 *
-                    ' 9.5 + 18 = 198.5, which CLng rounds to 198.
-                    lng_Y = CLng(flt_Unit * flt_SH + 18)                        '19px + Px * 19
-                    lng_YE = CLng(flt_Unit * flt_EH + 18)
+                    ' 9.5 + 18 = 198.5, which rounds to 198.
+                    lng_Y = flt_Unit * flt_SH + 18                              '19px + Px * 19
+                    lng_YE = flt_Unit * flt_EH + 18
                     flt_XP = flt_W / ScBox.int_Ovn(lng_I)                       'flt_XP px / Ovn
                     ' X = scale width + column slot + day offset. For example, a day width of
                     ' 107.1 with three columns gives 35.7 px slots, so column 2 on the second day
@@ -264,7 +264,7 @@ Partial Public Class Form_Main
                     'X 位置
                     ScBox.int_Y(lng_I) = lng_Y
                     'Y 位置
-                    ScBox.int_DX(lng_I) = CInt(flt_XP * ScBox.int_Len(lng_I))   'X 幅
+                    ScBox.int_DX(lng_I) = flt_XP * ScBox.int_Len(lng_I)         'X 幅
                     'Y 幅
                     ScBox.int_DY(lng_I) = lng_YE - lng_Y
                 End If
@@ -326,7 +326,7 @@ Partial Public Class Form_Main
         ' This scrolls so the view begins two hours before the given time. For example, pitch 19
         ' and 10:15 give 19 * 8.25 = 156.75, rounded to 157.
         flt_Hour = dat_P.Hour + dat_P.Minute / 60 - 2                           '２時間前に移動 ( 1013 )
-        int_new = CInt(int_G_TimePitch * flt_Hour)                              'Scroll Barの位置を計算
+        int_new = int_G_TimePitch * flt_Hour                                    'Scroll Barの位置を計算
         If int_new < 19 Then int_new = 19                                       '19px + Px * 19 
         If int_new > int_WH Then int_new = int_WH                               'Scroll Barの位置を再設定
         ' Setting Value above Maximum throws, so the value is also clamped to the scroll bar's own
