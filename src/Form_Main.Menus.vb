@@ -104,9 +104,9 @@ Partial Public Class Form_Main
         Dim dat_Temp As Date
         Dim dat_Today As Date = Today
         Dim int_ESMode As Integer
-        Dim int_Temp_Line As Integer
-        Dim long_Temp_Select_DayN As Long
+        Dim int_Temp_ToDo_Check As Integer
         Dim long_Temp_Schedule_ID As Long
+        Dim long_Temp_Unit_ID As Long
         Dim long_Temp_Display_Order As Long
 
         Dim point1 As Point
@@ -126,25 +126,25 @@ Partial Public Class Form_Main
             int_Y = int_G_MouseY - lng_PBox2_OffsetY
             Call ToDo_Unit_ID_Picker(int_G_MouseX, int_Y, _
                               int_DateN, _
-                              long_Temp_Select_DayN, long_Temp_Schedule_ID, _
+                              long_Temp_Schedule_ID, long_Temp_Unit_ID, _
                               int_ESMode, dat_Temp, ToDoBox, _
-                              long_Temp_Display_Order, int_Temp_Line, dat_Today)
+                              long_Temp_Display_Order, int_Temp_ToDo_Check, dat_Today)
 
             '新規の場合ESMode = 0
             If int_Mode = 0 Then
                 ' A new entry resets the form-wide int_DateN to 1. Later redraws pass int_DateN
                 ' on, so the view keeps this value after the dialog closes.
                 int_DateN = 1
-                long_Temp_Select_DayN = 0
                 long_Temp_Schedule_ID = 0
+                long_Temp_Unit_ID = 0
                 int_ESMode = 0
             End If
 
             ' ESMode 0 opens the to-do editor directly. Any other value lets the user choose via
             ' the selector at the cursor.
             If int_ESMode = 0 Then  '新規入力モードもしくは編集モードへ
-                Dialog_EditToDo.ShowDialog(0, long_Temp_Select_DayN, _
-                dat_Temp, long_Temp_Display_Order, int_Temp_Line, dat_Today, point1)
+                Dialog_EditToDo.ShowDialog(0, long_Temp_Schedule_ID, _
+                dat_Temp, long_Temp_Display_Order, int_Temp_ToDo_Check, dat_Today, point1)
 
             Else
                 ' i is reused here. It held the licence result above and now holds the screen
@@ -155,7 +155,7 @@ Partial Public Class Form_Main
                 int_Y = i
 
                 ' The argument 1 marks a to-do; SceduleEdit passes 0 for a schedule.
-                Dialog_EditorSelect.ShowDialog(int_X, int_Y, long_Temp_Select_DayN, long_Temp_Schedule_ID, dat_Temp, 1, long_Temp_Display_Order, int_Temp_Line, dat_Today)
+                Dialog_EditorSelect.ShowDialog(int_X, int_Y, long_Temp_Schedule_ID, long_Temp_Unit_ID, dat_Temp, 1, long_Temp_Display_Order, int_Temp_ToDo_Check, dat_Today)
             End If
         Else
             Dialog_License.ShowDialog()
@@ -171,9 +171,9 @@ Partial Public Class Form_Main
         Dim i As Integer
         Dim int_Y As Integer
         Dim int_ESMode As Integer
-        Dim int_Temp_Line As Integer
-        Dim long_Temp_Select_DayN As Long
+        Dim int_Temp_ToDo_Check As Integer
         Dim long_Temp_Schedule_ID As Long
+        Dim long_Temp_Unit_ID As Long
         Dim long_Temp_Display_Order As Long
 
         'ライセンスの確認
@@ -183,14 +183,14 @@ Partial Public Class Form_Main
             int_Y = int_G_MouseY - lng_PBox2_OffsetY
             Call ToDo_Unit_ID_Picker(int_G_MouseX, int_Y, _
                               int_DateN, _
-                              long_Temp_Select_DayN, long_Temp_Schedule_ID, _
+                              long_Temp_Schedule_ID, long_Temp_Unit_ID, _
                               int_ESMode, dat_Temp, ToDoBox, _
-                              long_Temp_Display_Order, int_Temp_Line, dat_Today)
+                              long_Temp_Display_Order, int_Temp_ToDo_Check, dat_Today)
 
             ' Mode 0 moves the item to the top, 1 moves it one line up, 2 moves it to the end. The
             ' mode is the only difference between the three handlers, and both menu items bound to
             ' each handler run the same code.
-            Call ToDo_Replacement(0, dat_Temp, long_Temp_Schedule_ID) 'データの入れ替え
+            Call ToDo_Replacement(0, dat_Temp, long_Temp_Unit_ID) 'データの入れ替え
             ' Redraws after the swap so the new order appears at once.
             Call All_ReDraw() 'スケジュール再描画
         Else
@@ -207,9 +207,9 @@ Partial Public Class Form_Main
         Dim i As Integer
         Dim int_Y As Integer
         Dim int_ESMode As Integer
-        Dim int_Temp_Line As Integer
-        Dim long_Temp_Select_DayN As Long
+        Dim int_Temp_ToDo_Check As Integer
         Dim long_Temp_Schedule_ID As Long
+        Dim long_Temp_Unit_ID As Long
         Dim long_Temp_Display_Order As Long
 
         'ライセンスの確認
@@ -218,11 +218,11 @@ Partial Public Class Form_Main
             int_Y = int_G_MouseY - lng_PBox2_OffsetY
             Call ToDo_Unit_ID_Picker(int_G_MouseX, int_Y, _
                               int_DateN, _
-                              long_Temp_Select_DayN, long_Temp_Schedule_ID, _
+                              long_Temp_Schedule_ID, long_Temp_Unit_ID, _
                               int_ESMode, dat_Temp, ToDoBox, _
-                              long_Temp_Display_Order, int_Temp_Line, dat_Today)
+                              long_Temp_Display_Order, int_Temp_ToDo_Check, dat_Today)
 
-            Call ToDo_Replacement(1, dat_Temp, long_Temp_Schedule_ID) 'データの入れ替え
+            Call ToDo_Replacement(1, dat_Temp, long_Temp_Unit_ID) 'データの入れ替え
             Call All_ReDraw() 'スケジュール再描画
         Else
             Dialog_License.ShowDialog()
@@ -238,9 +238,9 @@ Partial Public Class Form_Main
         Dim i As Integer
         Dim int_Y As Integer
         Dim int_ESMode As Integer
-        Dim int_Temp_Line As Integer
-        Dim long_Temp_Select_DayN As Long
+        Dim int_Temp_ToDo_Check As Integer
         Dim long_Temp_Schedule_ID As Long
+        Dim long_Temp_Unit_ID As Long
         Dim long_Temp_Display_Order As Long
 
         'ライセンスの確認
@@ -249,11 +249,11 @@ Partial Public Class Form_Main
             int_Y = int_G_MouseY - lng_PBox2_OffsetY
             Call ToDo_Unit_ID_Picker(int_G_MouseX, int_Y, _
                                   int_DateN, _
-                                  long_Temp_Select_DayN, long_Temp_Schedule_ID, _
+                                  long_Temp_Schedule_ID, long_Temp_Unit_ID, _
                                   int_ESMode, dat_Temp, ToDoBox, _
-                                  long_Temp_Display_Order, int_Temp_Line, dat_Today)
+                                  long_Temp_Display_Order, int_Temp_ToDo_Check, dat_Today)
 
-            Call ToDo_Replacement(2, dat_Temp, long_Temp_Schedule_ID) 'データの入れ替え
+            Call ToDo_Replacement(2, dat_Temp, long_Temp_Unit_ID) 'データの入れ替え
             Call All_ReDraw() 'スケジュール再描画
         Else
             Dialog_License.ShowDialog()
@@ -272,20 +272,20 @@ Partial Public Class Form_Main
         Dim int_Y As Integer
         int_Y = int_G_MouseY - lng_PBox2_OffsetY
 
-        Dim long_Temp_Select_DayN As Long
         Dim long_Temp_Schedule_ID As Long
+        Dim long_Temp_Unit_ID As Long
         Dim long_Temp_Display_Order As Long
         Dim int_ESMode As Integer
-        Dim int_Temp_Line As Integer
+        Dim int_Temp_ToDo_Check As Integer
 
         Call ToDo_Unit_ID_Picker(int_G_MouseX, int_Y, _
                           int_DateN, _
-                          long_Temp_Select_DayN, long_Temp_Schedule_ID, _
+                          long_Temp_Schedule_ID, long_Temp_Unit_ID, _
                           int_ESMode, dat_Temp, ToDoBox, _
-                          long_Temp_Display_Order, int_Temp_Line, dat_Today)
+                          long_Temp_Display_Order, int_Temp_ToDo_Check, dat_Today)
 
-        ' Schedule ID 0 means nothing was hit, so no menu appears over an empty area.
-        If long_Temp_Schedule_ID = 0 Then
+        ' Unit ID 0 means nothing was hit, so no menu appears over an empty area.
+        If long_Temp_Unit_ID = 0 Then
             e.Cancel = True
         End If
 
@@ -412,17 +412,17 @@ Partial Public Class Form_Main
         Dim int_Y As Integer
         int_Y = int_G_MouseY - lng_PBox1_OffsetY
 
-        Dim long_Temp_Select_DayN As Long
         Dim long_Temp_Schedule_ID As Long
+        Dim long_Temp_Unit_ID As Long
 
         Call Unit_ID_Picker(int_G_MouseX, int_Y, _
                           int_DateN, _
-                          long_Temp_Select_DayN, long_Temp_Schedule_ID, _
+                          long_Temp_Schedule_ID, long_Temp_Unit_ID, _
                           i, dat_Temp, ScheduleBox)
 
         ' Only Items(1) depends on whether an entry lies under the cursor, so the item order in
         ' this menu must not change. The other items stay enabled on empty space.
-        If long_Temp_Schedule_ID = 0 Then
+        If long_Temp_Unit_ID = 0 Then
             ContextMenuStrip_Schedule.Items(1).Enabled = False
         Else
             ContextMenuStrip_Schedule.Items(1).Enabled = True
@@ -437,9 +437,9 @@ Partial Public Class Form_Main
         Dim int_Y As Integer
         Dim dat_Temp As Date
         Dim dat_Today As Date = Today
-        Dim int_Temp_Line As Integer
-        Dim long_Temp_Select_DayN As Long
+        Dim int_Temp_ToDo_Check As Integer
         Dim long_Temp_Schedule_ID As Long
+        Dim long_Temp_Unit_ID As Long
         Dim long_Temp_Display_Order As Long
         Dim int_ESMode As Integer
 
@@ -456,7 +456,7 @@ Partial Public Class Form_Main
             int_Y = int_G_MouseMenuY - lng_PBox1_OffsetY
             Call Unit_ID_Picker(int_G_MouseMenuX, int_Y, _
                               int_DateN, _
-                              long_Temp_Select_DayN, long_Temp_Schedule_ID, _
+                              long_Temp_Schedule_ID, long_Temp_Unit_ID, _
                               int_ESMode, dat_Temp, ScheduleBox)
 
             ' Rounds the picked time down to a 10-minute step and drops the seconds, e.g. 14:37:25
@@ -466,22 +466,22 @@ Partial Public Class Form_Main
             '新規の場合ESMode = 0
             If int_Mode = 0 Then
                 int_DateN = 1
-                long_Temp_Select_DayN = 0
                 long_Temp_Schedule_ID = 0
+                long_Temp_Unit_ID = 0
                 int_ESMode = 0
             End If
 
             ' int_ESMode is the repeat flag of the entry picked, and 0 for a new entry. 0 opens
             ' the schedule dialog, anything else opens the editor selector.
             If int_ESMode = 0 Then  '新規入力モードもしくは編集モードへ
-                Dialog_EditSchedule2.ShowDialog(0, long_Temp_Select_DayN, dat_Temp, point1)
+                Dialog_EditSchedule2.ShowDialog(0, long_Temp_Schedule_ID, dat_Temp, point1)
             Else
                 i = Me.Left + Panel1.Left + int_G_MouseMenuX
                 int_X = i
                 i = Me.Top + Panel1.Top + int_G_MouseMenuY
                 int_Y = i
 
-                Dialog_EditorSelect.ShowDialog(int_X, int_Y, long_Temp_Select_DayN, long_Temp_Schedule_ID, dat_Temp, 0, long_Temp_Display_Order, int_Temp_Line, dat_Today)
+                Dialog_EditorSelect.ShowDialog(int_X, int_Y, long_Temp_Schedule_ID, long_Temp_Unit_ID, dat_Temp, 0, long_Temp_Display_Order, int_Temp_ToDo_Check, dat_Today)
             End If
         Else
             Dialog_License.ShowDialog()
