@@ -648,7 +648,7 @@ Partial Public Class Form_Main
 		Static int_W_offsetY_Start As Integer
 		Dim int_W_max As Integer
 		Dim long_W_ID As Long
-		Dim int_W_Kind As Integer
+		Dim int_W_Check_Hit As Integer
 
 		int_G_MouseX = e.X
 		int_G_MouseY = e.Y
@@ -680,10 +680,11 @@ Partial Public Class Form_Main
 
 		' The hit test works in image coordinates: with offset -150, a pointer at y = 20 tests y =
 		' 170.
-		ToDo_Check_Picker(e.X, e.Y - lng_PBox2_OffsetY, 1, long_W_ID, int_W_Kind, ToDoBox)
+		ToDo_Check_Picker(e.X, e.Y - lng_PBox2_OffsetY, 1, long_W_ID, int_W_Check_Hit, ToDoBox)
 
-		' The hand cursor shows only when the hit test returns both a kind and an ID above zero.
-		If int_W_Kind > 0 And long_W_ID > 0 Then
+		' The hand cursor shows only when the hit test returns both a tick-box hit and an ID
+		' above zero.
+		If int_W_Check_Hit > 0 And long_W_ID > 0 Then
 			Me.Cursor = Cursors.Hand
 		Else
 			Me.Cursor = Cursors.Default
