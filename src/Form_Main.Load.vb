@@ -448,7 +448,7 @@ Partial Public Class Form_Main
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
 
         ' The scroll bar allowance is 16 when sng_G_WinVer is 6 or higher, and 12 otherwise.
-        If sng_G_WinVer >= 6 Then
+        If sng_G_WinVer >= sng_G_Vista Then
             int_ScrollBarWidth2 = 16
         Else
             int_ScrollBarWidth2 = 12
