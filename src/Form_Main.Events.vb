@@ -352,15 +352,13 @@ Partial Public Class Form_Main
     End Sub
 
     Private Sub PictureBox1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Resize
-        Dim dat_A As Date
         Dim lng_Max As Integer
 
         'スケジュールピクチャーリサイズ
         If bol_Loading Then Exit Sub
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
 
-        dat_A = dat_G_Cal
-        Call Set_ScheduleBox(dat_A, dSet_SS, ScheduleBox, PictureBox1, int_DateN)
+        Call Set_ScheduleBox(dat_G_Cal, dSet_SS, ScheduleBox, PictureBox1, int_DateN)
         Call Draw_All(PictureBox1, VScrollBar1, int_DateN)
 
         ' This relies on Draw_All having just rebuilt PBox1_img0 for the new size.
@@ -387,11 +385,9 @@ Partial Public Class Form_Main
     End Sub
 
     Private Sub Panel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
-        Dim dat_A As Date
 
-        dat_A = dat_G_Cal
         ' Every paint of the panel rebuilds the layout and redraws the schedule image.
-        Call Set_ScheduleBox(dat_A, dSet_SS, ScheduleBox, PictureBox1, int_DateN)
+        Call Set_ScheduleBox(dat_G_Cal, dSet_SS, ScheduleBox, PictureBox1, int_DateN)
         Call Draw_All(PictureBox1, VScrollBar1, int_DateN)
 
     End Sub
@@ -705,14 +701,12 @@ TimerErrGo:
     End Sub
 
     Private Sub PictureBox2_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox2.Resize
-        Dim dat_A As Date
         Dim lng_Max As Integer
 
         If bol_Loading Then Exit Sub
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
 
-        dat_A = dat_G_Cal
-        Call Set_ToDoBox(dat_A, dSet_SS, ToDoBox, PictureBox2, int_DateN)
+        Call Set_ToDoBox(dat_G_Cal, dSet_SS, ToDoBox, PictureBox2, int_DateN)
         Call Draw_ToDo_All(PictureBox2, VScrollBar2, int_DateN)
 
         lng_Max = PBox2_img0.Height - PictureBox2.Height
