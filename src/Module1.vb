@@ -136,8 +136,8 @@ Module Module1
             ' AlarmDone back to 0 for units whose AlarmTime1 is still ahead and whose AlarmSound1
             ' is above 0.
             AlarmDone = 1
-            ' Same as int_GConst_PriorityBase, the value Priority_Set writes to every unit.
-            Priority = 100
+            ' Priority_Set writes the same value to every unit.
+            Priority = int_GConst_PriorityBase
 
             SRepeatCheck = 0
             RepeatEndDate = dat_Today.Date
@@ -317,9 +317,9 @@ Module Module1
     Public int_G_ToDo_Sort_Priority As Integer = 0
     Public int_G_ToDo_Sort_Checked As Integer = 0
     ''' <summary>
-    ''' These constants are also used outside sorting. PriorityA is the 10-pixel arrow offset in
-    ''' Draw_Cal_img and the default backup days; PriorityB is the digit offset in LicenseKey_Check;
-    ''' PriorityBase is the default backup folder count. Changing one value changes those uses too.
+    ''' These constants are also used outside sorting. Form_Start reads PriorityA as the default
+    ''' backup days and PriorityBase as the default backup folder count; PriorityB is the digit
+    ''' offset in LicenseKey_Check. Changing one value changes those uses too.
     ''' </summary>
     Public Const int_GConst_PriorityBase As Integer = 100
     Public Const int_GConst_PriorityA As Integer = 10
@@ -335,13 +335,12 @@ Module Module1
     Public bol_G_ScreenSaverFusenPictureReDraw As Boolean = False
 
     Public int_G_Fusen_UnDelete As Integer 'v1.12
-    Public int_G_AutoBackUp_Days As Integer = int_GConst_PriorityA
-    Public int_G_AutoBackUp_Dirs As Integer = int_GConst_PriorityBase
+    Public int_G_AutoBackUp_Days As Integer = 10
+    Public int_G_AutoBackUp_Dirs As Integer = 100
 
     Public str_G_DataPath As String
     ''' <summary>
-    ''' TimeCheck stops creating notes after 30 per pass using the literal 30, which equals this
-    ''' constant.
+    ''' TimeCheck stops creating notes after this many per pass.
     ''' </summary>
     Public Const lng_GConst_AlarmFusenMax As Integer = 30 'v3.08
     Public int_G_ScheduleViewer_OnScreen As Integer
@@ -1519,7 +1518,7 @@ L_END:
         bol_G_DataFileBusy = True
         For lng_D = 0 To dSet.Tables("t_Schedule_Unit").Rows.Count - 1
 
-            If dSet.Tables("t_Schedule_Unit").Rows(lng_D).Item("ToDo_Mode") = 0 And lng_AlarmCn < 30 Then
+            If dSet.Tables("t_Schedule_Unit").Rows(lng_D).Item("ToDo_Mode") = 0 And lng_AlarmCn < lng_GConst_AlarmFusenMax Then
                 bol_Delete = False
                 AlarmFusenFlag = False
                 ' A null AlarmDone is treated as not yet alarmed.
@@ -2072,9 +2071,9 @@ L_END:
             ' Previous and next month arrows, drawn 16 to 26 pixels in from each side in day view
             ' only. Cal_MouseClick treats header columns 0-1 and 5-6 as these arrows.
             g.DrawLine(Pens.Blue, 26, lng_Y + 2, 16, lng_Y + 6)
-            g.DrawLine(Pens.Blue, 16, lng_Y + 6, 26, lng_Y + int_GConst_PriorityA)
+            g.DrawLine(Pens.Blue, 16, lng_Y + 6, 26, lng_Y + 10)
             g.DrawLine(Pens.Blue, (lng_iW - 26), lng_Y + 2, (lng_iW - 16), lng_Y + 6)
-            g.DrawLine(Pens.Blue, (lng_iW - 16), lng_Y + 6, (lng_iW - 26), lng_Y + int_GConst_PriorityA)
+            g.DrawLine(Pens.Blue, (lng_iW - 16), lng_Y + 6, (lng_iW - 26), lng_Y + 10)
         End If
 
         'Cal
@@ -2455,7 +2454,7 @@ L_END:
             int_Cn = 1
             Exit Sub
         End If
-        While (lng_Point1 > 0 And lng_P <= 50)
+        While (lng_Point1 > 0 And lng_P <= lng_GConst_CSVN)
             lng_L = lng_Point1 - lng_Point2
             str_S(lng_P) = Mid(str_Line, lng_Point2, lng_L)
             lng_Point2 = lng_Point1 + 1 'v3.1 ,の次が"かどうか
