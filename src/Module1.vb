@@ -258,7 +258,7 @@ Module Module1
     ''' The manual link follows the program version lng_G_Ver. The data file version is
     ''' lng_G_DataVer, stored in Management.Ver.
     ''' </summary>
-    Public str_G_HelpPage As String = "http://www.vendor.example/sfusen/manual/" & CStr(lng_G_Ver) & "/"
+    Public str_G_HelpPage As String = "http://www.vendor.example/sfusen/manual/" & lng_G_Ver & "/"
     Public str_G_PCHelpPage As String = "manual\index.html"
     Public str_G_HomePage As String = "http://www.vendor.example/sfusen/"
     Public str_G_AppName As String = "付箋紙スケジューラ２"
@@ -704,10 +704,9 @@ L0:     lng_D = 0  'Errorならfalseを返す。
         bol_G_DataFileBusy = True
 
         Dim adCmdBilder As System.Data.OleDb.OleDbCommandBuilder
-        Dim lng_D1 As Long = 0
         Dim lng_P As Long
 
-        For lng_P = lng_D1 To dSet_Schedule_Unit.Tables("t_Schedule_Unit").Rows.Count - 1
+        For lng_P = 0 To dSet_Schedule_Unit.Tables("t_Schedule_Unit").Rows.Count - 1
             If (dSet_Schedule_Unit.Tables("t_Schedule_Unit").Rows(lng_P).Item("AlarmTime1") >= dat_Now) AndAlso (dSet_Schedule_Unit.Tables("t_Schedule_Unit").Rows(lng_P).Item("AlarmSound1") > 0) Then
                 ' The null case is handled first, so the numeric test below never sees DBNull.
                 If dSet_Schedule_Unit.Tables("t_Schedule_Unit").Rows(lng_P).Item("AlarmDone") Is System.DBNull.Value Then
@@ -747,11 +746,9 @@ L0:     lng_D = 0  'Errorならfalseを返す。
         dSet = dSet_Schedule_Unit
         adapter = dAdp_Schedule_Unit
         Dim lng_J As Long
-        Dim lng_D1 As Long = 0
-        Dim lng_D2 As Long = dSet.Tables("t_Schedule_Unit").Rows.Count - 1
 
         'v2.300 Schedule_Unit [To_Do_Check]データクリア
-        For lng_J = lng_D1 To lng_D2
+        For lng_J = 0 To dSet.Tables("t_Schedule_Unit").Rows.Count - 1
             dSet.Tables("t_Schedule_Unit").Rows(lng_J).Item("CheckedTime") = #1/1/1900#
             int_Flag = True
         Next
@@ -776,7 +773,7 @@ L0:     lng_D = 0  'Errorならfalseを返す。
         While int_Sec = Now.Second And lng_Limit < 100000000
             lng_Limit = lng_Limit + 1
         End While
-        If bol_G_Trace Then zlog("Synchronization_Second " & CStr(lng_Limit))
+        If bol_G_Trace Then zlog("Synchronization_Second " & lng_Limit)
     End Sub
 
     ''' <summary>
@@ -1445,8 +1442,7 @@ L_END:
         Dim lng_D1 As Long = -1
 
         bol_G_DataFileBusy = True
-        Dim lng_N2 As Long = 0
-        For lng_N = lng_N2 To dSet_Holiday.Tables("t_Holiday").Rows.Count - 1
+        For lng_N = 0 To dSet_Holiday.Tables("t_Holiday").Rows.Count - 1
             If dat_P = dSet_Holiday.Tables("t_Holiday").Rows(lng_N).Item("Holiday_Date") Then
                 lng_D1 = lng_N
             End If
@@ -1570,9 +1566,9 @@ L_END:
                                 lng_AlarmCn = lng_AlarmCn + 1
 
                                 '以下v3.16
-                                If bol_G_Trace Then zlog("Fusen_Create2 (" & CStr(lng_SE_Cn) & ")")
+                                If bol_G_Trace Then zlog("Fusen_Create2 (" & lng_SE_Cn & ")")
                                 Form_Start.Fusen_Create2(0, PGroup_ID, PUnit_ID, PSchedule_ID, PFusen_ID, lng_SE_Cn, str_Time, str_Schedule_Memo, BackColor, int_Point_XY, int_Point_DXY, True, int_G_Schedule_Fusen_TopMost) 'v3.15
-                                If bol_G_Trace Then zlog("Fusen_To_DB (" & CStr(lng_SE_Cn) & ")")
+                                If bol_G_Trace Then zlog("Fusen_To_DB (" & lng_SE_Cn & ")")
                                 Form_Start.Fusen_To_DB(lng_SE_Cn)
 
                                 bol_Delete = True
@@ -2137,7 +2133,7 @@ L_END:
                     For lng_Cn = 0 To 3
                         int_M = lng_W * 4 + lng_Cn + 1
 
-                        str_R = CStr(int_M) & "月"
+                        str_R = int_M & "月"
                         sf = g.MeasureString(str_R, fnt_red)
                         lng_X = sng_OneM * lng_Cn + (sng_OneM / 2 - sf.Width / 2)
                         lng_Y = (sng_OneH * (lng_W + 1) * 2 + (sng_OneH - sf.Height / 2))
@@ -2157,7 +2153,7 @@ L_END:
                         ' at index 4, in the second row, middle column, and Cal_MouseClick's "- 4"
                         ' must match.
                         int_Y = lng_W * 3 + lng_Cn + dat_C.Year - 4
-                        str_R = CStr(int_Y) & "年"
+                        str_R = int_Y & "年"
                         sf = g.MeasureString(str_R, fnt_red)
                         lng_X = sng_OneC * lng_Cn + (sng_OneC / 2 - sf.Width / 2)
                         lng_Y = (sng_OneH * (lng_W + 2) + (sng_OneH / 2 - sf.Height / 2))
