@@ -1505,7 +1505,7 @@ L_END:
         Dim int_Point_XY As Point 'v3.3
         Dim int_Point_DXY As Point 'v3.3
 
-        Dim lng_SE_Cn As Long = 0 'v3.16
+        Dim lng_FNum As Long = 0 'v3.16
         Dim str_Time As String
 
         dSet = dSet_Schedule_Unit
@@ -1566,10 +1566,10 @@ L_END:
                                 lng_AlarmCn = lng_AlarmCn + 1
 
                                 '以下v3.16
-                                If bol_G_Trace Then zlog("Fusen_Create2 (" & lng_SE_Cn & ")")
-                                Form_Start.Fusen_Create2(0, PGroup_ID, PUnit_ID, PSchedule_ID, PFusen_ID, lng_SE_Cn, str_Time, str_Schedule_Memo, BackColor, int_Point_XY, int_Point_DXY, True, int_G_Schedule_Fusen_TopMost) 'v3.15
-                                If bol_G_Trace Then zlog("Fusen_To_DB (" & lng_SE_Cn & ")")
-                                Form_Start.Fusen_To_DB(lng_SE_Cn)
+                                If bol_G_Trace Then zlog("Fusen_Create2 (" & lng_FNum & ")")
+                                Form_Start.Fusen_Create2(0, PGroup_ID, PUnit_ID, PSchedule_ID, PFusen_ID, lng_FNum, str_Time, str_Schedule_Memo, BackColor, int_Point_XY, int_Point_DXY, True, int_G_Schedule_Fusen_TopMost) 'v3.15
+                                If bol_G_Trace Then zlog("Fusen_To_DB (" & lng_FNum & ")")
+                                Form_Start.Fusen_To_DB(lng_FNum)
 
                                 bol_Delete = True
                             End If
@@ -2030,8 +2030,8 @@ L_END:
         Dim str_R As String
         Dim int_Y As Integer, int_M As Integer
 
-        Dim fnt_red As Font = New Font("MS UI Gothic", 12, FontStyle.Regular, GraphicsUnit.Pixel)
-        Dim fnt_red_bold As Font = New Font("MS UI Gothic", 12, FontStyle.Bold, GraphicsUnit.Pixel)
+        Dim fnt_Cal As Font = New Font("MS UI Gothic", 12, FontStyle.Regular, GraphicsUnit.Pixel)
+        Dim fnt_Cal_Bold As Font = New Font("MS UI Gothic", 12, FontStyle.Bold, GraphicsUnit.Pixel)
         Dim sf As SizeF = Nothing
         Dim lng_Cn As Integer = 0
         Dim lng_W As Integer = 0
@@ -2057,10 +2057,10 @@ L_END:
         'Header
         '月
         str_R = CStr(dat_C.Year) + "年" + CStr(dat_C.Month) + "月"
-        sf = g.MeasureString(str_R, fnt_red)
+        sf = g.MeasureString(str_R, fnt_Cal)
         lng_X = lng_iW / 2 - sf.Width / 2
         lng_Y = (sng_OneH / 2 - sf.Height / 2)
-        g.DrawString(str_R, fnt_red, Brushes.Black, lng_X + 1, lng_Y + 1)
+        g.DrawString(str_R, fnt_Cal, Brushes.Black, lng_X + 1, lng_Y + 1)
 
         '前後月
         If int_Mode = 0 Then
@@ -2076,11 +2076,11 @@ L_END:
         Select Case int_Mode
             Case 0
                 '曜日
-                sf = g.MeasureString(str_wday(lng_Cn), fnt_red)
+                sf = g.MeasureString(str_wday(lng_Cn), fnt_Cal)
                 lng_Y = (sng_OneH + (sng_OneH / 2 - sf.Height / 2))
                 For lng_Cn = 0 To 6
                     lng_X = sng_OneW * lng_Cn + (sng_OneW / 2 - sf.Width / 2)
-                    g.DrawString(str_wday(lng_Cn), fnt_red, Brushes.Black, lng_X + 1, lng_Y)
+                    g.DrawString(str_wday(lng_Cn), fnt_Cal, Brushes.Black, lng_X + 1, lng_Y)
                 Next
 
                 ' The grid starts on the Sunday on or before the 1st. Six weeks are 42 days,
@@ -2093,7 +2093,7 @@ L_END:
                 For lng_Cn = 2 To 7
                     For lng_W = 0 To 6
                         str_R = CStr(dat_T.Day)
-                        sf = g.MeasureString(str_R, fnt_red)
+                        sf = g.MeasureString(str_R, fnt_Cal)
                         lng_X = sng_OneW * lng_W + (sng_OneW / 2 - sf.Width / 2)
                         lng_Y = (sng_OneH * lng_Cn + (sng_OneH / 2 - sf.Height / 2))
 
@@ -2111,19 +2111,19 @@ L_END:
                         If dat_T.Month = dat_C.Month Then
                             Call Holiday_Check(dat_T, int_Y, str_Holiday, Color_Back)
                             If int_Y > 0 Then
-                                g.DrawString(str_R, fnt_red_bold, Brushes.Red, lng_X + 1, lng_Y + 2)
+                                g.DrawString(str_R, fnt_Cal_Bold, Brushes.Red, lng_X + 1, lng_Y + 2)
                             Else
                                 Select Case dat_T.DayOfWeek
                                     Case DayOfWeek.Sunday
-                                        g.DrawString(str_R, fnt_red, Brushes.Red, lng_X + 1, lng_Y + 2)
+                                        g.DrawString(str_R, fnt_Cal, Brushes.Red, lng_X + 1, lng_Y + 2)
                                     Case DayOfWeek.Saturday
-                                        g.DrawString(str_R, fnt_red, Brushes.Blue, lng_X + 1, lng_Y + 2)
+                                        g.DrawString(str_R, fnt_Cal, Brushes.Blue, lng_X + 1, lng_Y + 2)
                                     Case Else
-                                        g.DrawString(str_R, fnt_red, Brushes.Black, lng_X + 1, lng_Y + 2)
+                                        g.DrawString(str_R, fnt_Cal, Brushes.Black, lng_X + 1, lng_Y + 2)
                                 End Select
                             End If
                         Else
-                            g.DrawString(str_R, fnt_red, Brushes.Gray, lng_X + 1, lng_Y + 2)
+                            g.DrawString(str_R, fnt_Cal, Brushes.Gray, lng_X + 1, lng_Y + 2)
                         End If
                         dat_T = dat_T.AddDays(1)
                     Next
@@ -2134,7 +2134,7 @@ L_END:
                         int_M = lng_W * 4 + lng_Cn + 1
 
                         str_R = int_M & "月"
-                        sf = g.MeasureString(str_R, fnt_red)
+                        sf = g.MeasureString(str_R, fnt_Cal)
                         lng_X = sng_OneM * lng_Cn + (sng_OneM / 2 - sf.Width / 2)
                         lng_Y = (sng_OneH * (lng_W + 1) * 2 + (sng_OneH - sf.Height / 2))
 
@@ -2142,7 +2142,7 @@ L_END:
                             g.FillRectangle(New SolidBrush(Color.FromArgb(255, 200, 200, 255)), sng_OneM * lng_Cn + 4, sng_OneH * (lng_W + 1) * 2 + 4, sng_OneM - 8, sng_OneH * 2 - 8)
                         End If
 
-                        g.DrawString(str_R, fnt_red, Brushes.Black, lng_X + 1, lng_Y + 2)
+                        g.DrawString(str_R, fnt_Cal, Brushes.Black, lng_X + 1, lng_Y + 2)
 
                     Next
                 Next
@@ -2154,7 +2154,7 @@ L_END:
                         ' must match.
                         int_Y = lng_W * 3 + lng_Cn + dat_C.Year - 4
                         str_R = int_Y & "年"
-                        sf = g.MeasureString(str_R, fnt_red)
+                        sf = g.MeasureString(str_R, fnt_Cal)
                         lng_X = sng_OneC * lng_Cn + (sng_OneC / 2 - sf.Width / 2)
                         lng_Y = (sng_OneH * (lng_W + 2) + (sng_OneH / 2 - sf.Height / 2))
 
@@ -2162,7 +2162,7 @@ L_END:
                             g.FillRectangle(New SolidBrush(Color.FromArgb(255, 200, 200, 255)), sng_OneC * lng_Cn + 1, sng_OneH * (lng_W + 2) + 1, sng_OneC - 2, sng_OneH - 2)
                         End If
 
-                        g.DrawString(str_R, fnt_red, Brushes.Black, lng_X + 1, lng_Y + 2)
+                        g.DrawString(str_R, fnt_Cal, Brushes.Black, lng_X + 1, lng_Y + 2)
 
                     Next
                 Next
@@ -2171,20 +2171,20 @@ L_END:
         '今日
         Dim str_Today() As String = {"今日: ", CStr(dat_Today.Year), "/", CStr(dat_Today.Month), "/", CStr(dat_Today.Day)}
         str_R = String.Concat(str_Today)
-        sf = g.MeasureString(str_R, fnt_red)
+        sf = g.MeasureString(str_R, fnt_Cal)
         lng_X = (lng_iW / 2 - sf.Width / 2)
         lng_Y = (sng_OneH * 8) + (sng_OneH / 2 - sf.Height / 2)
-        g.DrawString(str_R, fnt_red, Brushes.Black, lng_X, lng_Y)
+        g.DrawString(str_R, fnt_Cal, Brushes.Black, lng_X, lng_Y)
 
         'Square
         str_R = "□"
-        sf = g.MeasureString(str_R, fnt_red)
+        sf = g.MeasureString(str_R, fnt_Cal)
 
-        g.DrawString(str_R, fnt_red, Brushes.Red, lng_X - sf.Width, lng_Y)
+        g.DrawString(str_R, fnt_Cal, Brushes.Red, lng_X - sf.Width, lng_Y)
 
         g.Dispose()
-        fnt_red.Dispose()
-        fnt_red_bold.Dispose()
+        fnt_Cal.Dispose()
+        fnt_Cal_Bold.Dispose()
         If int_Draw > 0 Then PBox.Invalidate()
     End Sub
 
