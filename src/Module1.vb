@@ -317,9 +317,8 @@ Module Module1
     Public int_G_ToDo_Sort_Priority As Integer = 0
     Public int_G_ToDo_Sort_Checked As Integer = 0
     ''' <summary>
-    ''' These constants are also used outside sorting. Form_Start reads PriorityA as the default
-    ''' backup days and PriorityBase as the default backup folder count; PriorityB is the digit
-    ''' offset in LicenseKey_Check. Changing one value changes those uses too.
+    ''' These constants are also used outside sorting: PriorityB is the digit offset in
+    ''' LicenseKey_Check. Changing its value changes that use too.
     ''' </summary>
     Public Const int_GConst_PriorityBase As Integer = 100
     Public Const int_GConst_PriorityA As Integer = 10
