@@ -19,97 +19,97 @@ Partial Public Class Dialog_EditSchedule2
         ComboBox_ARepeat.SelectedIndex = rs.Unit
 
         If rs.WeekCheck > 0 Then CheckBox_Week.Checked = True Else CheckBox_Week.Checked = False
-        Dim ec1, ec2, ec3, ec4, ec5, ec6, ec7 As Long
+        Dim lng_Month, lng_Sun, lng_Mon, lng_Tue, lng_Wed, lng_Thu, lng_Fri, lng_Sat As Long
 
-        ec1 = rs.WeekMonth
-        If (ec1 And 1) > 0 Then CheckBox_M1.Checked = True
-        If (ec1 And 2) > 0 Then CheckBox_M2.Checked = True
-        If (ec1 And 4) > 0 Then CheckBox_M3.Checked = True
-        If (ec1 And 8) > 0 Then CheckBox_M4.Checked = True
-        If (ec1 And 16) > 0 Then CheckBox_M5.Checked = True
-        If (ec1 And 32) > 0 Then CheckBox_M6.Checked = True
-        If (ec1 And 64) > 0 Then CheckBox_M7.Checked = True
-        If (ec1 And 128) > 0 Then CheckBox_M8.Checked = True
-        If (ec1 And 256) > 0 Then CheckBox_M9.Checked = True
-        If (ec1 And 512) > 0 Then CheckBox_M10.Checked = True
-        If (ec1 And 1024) > 0 Then CheckBox_M11.Checked = True
-        If (ec1 And 2048) > 0 Then CheckBox_M12.Checked = True
+        lng_Month = rs.WeekMonth
+        If (lng_Month And 1) > 0 Then CheckBox_M1.Checked = True
+        If (lng_Month And 2) > 0 Then CheckBox_M2.Checked = True
+        If (lng_Month And 4) > 0 Then CheckBox_M3.Checked = True
+        If (lng_Month And 8) > 0 Then CheckBox_M4.Checked = True
+        If (lng_Month And 16) > 0 Then CheckBox_M5.Checked = True
+        If (lng_Month And 32) > 0 Then CheckBox_M6.Checked = True
+        If (lng_Month And 64) > 0 Then CheckBox_M7.Checked = True
+        If (lng_Month And 128) > 0 Then CheckBox_M8.Checked = True
+        If (lng_Month And 256) > 0 Then CheckBox_M9.Checked = True
+        If (lng_Month And 512) > 0 Then CheckBox_M10.Checked = True
+        If (lng_Month And 1024) > 0 Then CheckBox_M11.Checked = True
+        If (lng_Month And 2048) > 0 Then CheckBox_M12.Checked = True
         ' 4095 means all 12 month bits are set (1 + 2 + ... + 2048). For example, WeekMonth 5
         ' checks M1 and M3 only.
-        If ec1 = 4095 Then CheckBox_M0.Checked = True
+        If lng_Month = 4095 Then CheckBox_M0.Checked = True
 
-        ec7 = rs.Sun
-        If (ec7 And 1) > 0 Then CheckBox_Sun1.Checked = True
-        If (ec7 And 2) > 0 Then CheckBox_Sun2.Checked = True
-        If (ec7 And 4) > 0 Then CheckBox_Sun3.Checked = True
-        If (ec7 And 8) > 0 Then CheckBox_Sun4.Checked = True
-        If (ec7 And 16) > 0 Then CheckBox_Sun5.Checked = True
+        lng_Sun = rs.Sun
+        If (lng_Sun And 1) > 0 Then CheckBox_Sun1.Checked = True
+        If (lng_Sun And 2) > 0 Then CheckBox_Sun2.Checked = True
+        If (lng_Sun And 4) > 0 Then CheckBox_Sun3.Checked = True
+        If (lng_Sun And 8) > 0 Then CheckBox_Sun4.Checked = True
+        If (lng_Sun And 16) > 0 Then CheckBox_Sun5.Checked = True
         ' 31 means all five week bits are set. Each weekday value holds one bit per week of the
         ' month, with bit 1 for the first week.
-        If (ec7) = 31 Then CheckBox_Sun0.Checked = True
+        If (lng_Sun) = 31 Then CheckBox_Sun0.Checked = True
 
-        ec2 = rs.Mon
-        If (ec2 And 1) > 0 Then CheckBox_Mon1.Checked = True
-        If (ec2 And 2) > 0 Then CheckBox_Mon2.Checked = True
-        If (ec2 And 4) > 0 Then CheckBox_Mon3.Checked = True
-        If (ec2 And 8) > 0 Then CheckBox_Mon4.Checked = True
-        If (ec2 And 16) > 0 Then CheckBox_Mon5.Checked = True
-        If (ec2) = 31 Then CheckBox_Mon0.Checked = True
+        lng_Mon = rs.Mon
+        If (lng_Mon And 1) > 0 Then CheckBox_Mon1.Checked = True
+        If (lng_Mon And 2) > 0 Then CheckBox_Mon2.Checked = True
+        If (lng_Mon And 4) > 0 Then CheckBox_Mon3.Checked = True
+        If (lng_Mon And 8) > 0 Then CheckBox_Mon4.Checked = True
+        If (lng_Mon And 16) > 0 Then CheckBox_Mon5.Checked = True
+        If (lng_Mon) = 31 Then CheckBox_Mon0.Checked = True
 
-        ec3 = rs.Tue
-        If (ec3 And 1) > 0 Then CheckBox_Tue1.Checked = True
-        If (ec3 And 2) > 0 Then CheckBox_Tue2.Checked = True
-        If (ec3 And 4) > 0 Then CheckBox_Tue3.Checked = True
-        If (ec3 And 8) > 0 Then CheckBox_Tue4.Checked = True
-        If (ec3 And 16) > 0 Then CheckBox_Tue5.Checked = True
-        If (ec3) = 31 Then CheckBox_Tue0.Checked = True
+        lng_Tue = rs.Tue
+        If (lng_Tue And 1) > 0 Then CheckBox_Tue1.Checked = True
+        If (lng_Tue And 2) > 0 Then CheckBox_Tue2.Checked = True
+        If (lng_Tue And 4) > 0 Then CheckBox_Tue3.Checked = True
+        If (lng_Tue And 8) > 0 Then CheckBox_Tue4.Checked = True
+        If (lng_Tue And 16) > 0 Then CheckBox_Tue5.Checked = True
+        If (lng_Tue) = 31 Then CheckBox_Tue0.Checked = True
 
-        ec4 = rs.Wed
-        If (ec4 And 1) > 0 Then CheckBox_Wed1.Checked = True
-        If (ec4 And 2) > 0 Then CheckBox_Wed2.Checked = True
-        If (ec4 And 4) > 0 Then CheckBox_Wed3.Checked = True
-        If (ec4 And 8) > 0 Then CheckBox_Wed4.Checked = True
-        If (ec4 And 16) > 0 Then CheckBox_Wed5.Checked = True
-        If (ec4) = 31 Then CheckBox_Wed0.Checked = True
+        lng_Wed = rs.Wed
+        If (lng_Wed And 1) > 0 Then CheckBox_Wed1.Checked = True
+        If (lng_Wed And 2) > 0 Then CheckBox_Wed2.Checked = True
+        If (lng_Wed And 4) > 0 Then CheckBox_Wed3.Checked = True
+        If (lng_Wed And 8) > 0 Then CheckBox_Wed4.Checked = True
+        If (lng_Wed And 16) > 0 Then CheckBox_Wed5.Checked = True
+        If (lng_Wed) = 31 Then CheckBox_Wed0.Checked = True
 
-        ec5 = rs.Thu
-        If (ec5 And 1) > 0 Then CheckBox_Thu1.Checked = True
-        If (ec5 And 2) > 0 Then CheckBox_Thu2.Checked = True
-        If (ec5 And 4) > 0 Then CheckBox_Thu3.Checked = True
-        If (ec5 And 8) > 0 Then CheckBox_Thu4.Checked = True
-        If (ec5 And 16) > 0 Then CheckBox_Thu5.Checked = True
-        If (ec5) = 31 Then CheckBox_Thu0.Checked = True
+        lng_Thu = rs.Thu
+        If (lng_Thu And 1) > 0 Then CheckBox_Thu1.Checked = True
+        If (lng_Thu And 2) > 0 Then CheckBox_Thu2.Checked = True
+        If (lng_Thu And 4) > 0 Then CheckBox_Thu3.Checked = True
+        If (lng_Thu And 8) > 0 Then CheckBox_Thu4.Checked = True
+        If (lng_Thu And 16) > 0 Then CheckBox_Thu5.Checked = True
+        If (lng_Thu) = 31 Then CheckBox_Thu0.Checked = True
 
-        ec6 = rs.Fri
-        If (ec6 And 1) > 0 Then CheckBox_Fri1.Checked = True
-        If (ec6 And 2) > 0 Then CheckBox_Fri2.Checked = True
-        If (ec6 And 4) > 0 Then CheckBox_Fri3.Checked = True
-        If (ec6 And 8) > 0 Then CheckBox_Fri4.Checked = True
-        If (ec6 And 16) > 0 Then CheckBox_Fri5.Checked = True
-        If (ec6) = 31 Then CheckBox_Fri0.Checked = True
+        lng_Fri = rs.Fri
+        If (lng_Fri And 1) > 0 Then CheckBox_Fri1.Checked = True
+        If (lng_Fri And 2) > 0 Then CheckBox_Fri2.Checked = True
+        If (lng_Fri And 4) > 0 Then CheckBox_Fri3.Checked = True
+        If (lng_Fri And 8) > 0 Then CheckBox_Fri4.Checked = True
+        If (lng_Fri And 16) > 0 Then CheckBox_Fri5.Checked = True
+        If (lng_Fri) = 31 Then CheckBox_Fri0.Checked = True
 
-        ec7 = rs.Sat
-        If (ec7 And 1) > 0 Then CheckBox_Sat1.Checked = True
-        If (ec7 And 2) > 0 Then CheckBox_Sat2.Checked = True
-        If (ec7 And 4) > 0 Then CheckBox_Sat3.Checked = True
-        If (ec7 And 8) > 0 Then CheckBox_Sat4.Checked = True
-        If (ec7 And 16) > 0 Then CheckBox_Sat5.Checked = True
-        If (ec7) = 31 Then CheckBox_Sat0.Checked = True
+        lng_Sat = rs.Sat
+        If (lng_Sat And 1) > 0 Then CheckBox_Sat1.Checked = True
+        If (lng_Sat And 2) > 0 Then CheckBox_Sat2.Checked = True
+        If (lng_Sat And 4) > 0 Then CheckBox_Sat3.Checked = True
+        If (lng_Sat And 8) > 0 Then CheckBox_Sat4.Checked = True
+        If (lng_Sat And 16) > 0 Then CheckBox_Sat5.Checked = True
+        If (lng_Sat) = 31 Then CheckBox_Sat0.Checked = True
 
         '----------------------------------------------------------------------------
     End Sub
 
     Private Sub Repeat_CheckBox_To_RS(ByRef rs As rs_Schedule)
         Dim num As Integer
-        Dim ec1, ec2, ec3, ec4, ec5, ec6, ec7, ec8 As Long
-        ec1 = 0
-        ec2 = 0
-        ec5 = 0
-        ec6 = 0
-        ec7 = 0
-        ec3 = 0
-        ec4 = 0
-        ec8 = 0
+        Dim lng_Month, lng_Sun, lng_Mon, lng_Tue, lng_Wed, lng_Thu, lng_Fri, lng_Sat As Long
+        lng_Month = 0
+        lng_Mon = 0
+        lng_Thu = 0
+        lng_Fri = 0
+        lng_Sun = 0
+        lng_Tue = 0
+        lng_Wed = 0
+        lng_Sat = 0
         '繰り返し・基準日-------------------------------------------------------------
         If CheckBox_Repeat.Checked = True Then
             rs.SRepeatCheck = 1
@@ -139,69 +139,69 @@ Partial Public Class Dialog_EditSchedule2
         ' Each box adds its own power of two, so the sum equals a bitwise OR. For example, M1, M2
         ' and M12 give 2051. The M0 and weekday 0 boxes are not read here, so the stored value
         ' comes only from the individual boxes.
-        If CheckBox_M1.Checked = True Then ec1 = 1
-        If CheckBox_M2.Checked = True Then ec1 = ec1 + 2
-        If CheckBox_M3.Checked = True Then ec1 = ec1 + 4
-        If CheckBox_M4.Checked = True Then ec1 = ec1 + 8
-        If CheckBox_M5.Checked = True Then ec1 = ec1 + 16
-        If CheckBox_M6.Checked = True Then ec1 = ec1 + 32
-        If CheckBox_M7.Checked = True Then ec1 = ec1 + 64
-        If CheckBox_M8.Checked = True Then ec1 = ec1 + 128
-        If CheckBox_M9.Checked = True Then ec1 = ec1 + 256
-        If CheckBox_M10.Checked = True Then ec1 = ec1 + 512
-        If CheckBox_M11.Checked = True Then ec1 = ec1 + 1024
-        If CheckBox_M12.Checked = True Then ec1 = ec1 + 2048
-        rs.WeekMonth = ec1
+        If CheckBox_M1.Checked = True Then lng_Month = 1
+        If CheckBox_M2.Checked = True Then lng_Month = lng_Month + 2
+        If CheckBox_M3.Checked = True Then lng_Month = lng_Month + 4
+        If CheckBox_M4.Checked = True Then lng_Month = lng_Month + 8
+        If CheckBox_M5.Checked = True Then lng_Month = lng_Month + 16
+        If CheckBox_M6.Checked = True Then lng_Month = lng_Month + 32
+        If CheckBox_M7.Checked = True Then lng_Month = lng_Month + 64
+        If CheckBox_M8.Checked = True Then lng_Month = lng_Month + 128
+        If CheckBox_M9.Checked = True Then lng_Month = lng_Month + 256
+        If CheckBox_M10.Checked = True Then lng_Month = lng_Month + 512
+        If CheckBox_M11.Checked = True Then lng_Month = lng_Month + 1024
+        If CheckBox_M12.Checked = True Then lng_Month = lng_Month + 2048
+        rs.WeekMonth = lng_Month
 
 
-        If CheckBox_Sun1.Checked = True Then ec7 = 1
-        If CheckBox_Sun2.Checked = True Then ec7 = ec7 + 2
-        If CheckBox_Sun3.Checked = True Then ec7 = ec7 + 4
-        If CheckBox_Sun4.Checked = True Then ec7 = ec7 + 8
-        If CheckBox_Sun5.Checked = True Then ec7 = ec7 + 16
-        rs.Sun = ec7
+        If CheckBox_Sun1.Checked = True Then lng_Sun = 1
+        If CheckBox_Sun2.Checked = True Then lng_Sun = lng_Sun + 2
+        If CheckBox_Sun3.Checked = True Then lng_Sun = lng_Sun + 4
+        If CheckBox_Sun4.Checked = True Then lng_Sun = lng_Sun + 8
+        If CheckBox_Sun5.Checked = True Then lng_Sun = lng_Sun + 16
+        rs.Sun = lng_Sun
 
-        If CheckBox_Mon1.Checked = True Then ec2 = 1
-        If CheckBox_Mon2.Checked = True Then ec2 = ec2 + 2
-        If CheckBox_Mon3.Checked = True Then ec2 = ec2 + 4
-        If CheckBox_Mon4.Checked = True Then ec2 = ec2 + 8
-        If CheckBox_Mon5.Checked = True Then ec2 = ec2 + 16
-        rs.Mon = ec2
+        If CheckBox_Mon1.Checked = True Then lng_Mon = 1
+        If CheckBox_Mon2.Checked = True Then lng_Mon = lng_Mon + 2
+        If CheckBox_Mon3.Checked = True Then lng_Mon = lng_Mon + 4
+        If CheckBox_Mon4.Checked = True Then lng_Mon = lng_Mon + 8
+        If CheckBox_Mon5.Checked = True Then lng_Mon = lng_Mon + 16
+        rs.Mon = lng_Mon
 
-        If CheckBox_Tue1.Checked = True Then ec3 = 1
-        If CheckBox_Tue2.Checked = True Then ec3 = ec3 + 2
-        If CheckBox_Tue3.Checked = True Then ec3 = ec3 + 4
-        If CheckBox_Tue4.Checked = True Then ec3 = ec3 + 8
-        If CheckBox_Tue5.Checked = True Then ec3 = ec3 + 16
-        rs.Tue = ec3
+        If CheckBox_Tue1.Checked = True Then lng_Tue = 1
+        If CheckBox_Tue2.Checked = True Then lng_Tue = lng_Tue + 2
+        If CheckBox_Tue3.Checked = True Then lng_Tue = lng_Tue + 4
+        If CheckBox_Tue4.Checked = True Then lng_Tue = lng_Tue + 8
+        If CheckBox_Tue5.Checked = True Then lng_Tue = lng_Tue + 16
+        rs.Tue = lng_Tue
 
-        If CheckBox_Wed1.Checked = True Then ec4 = 1
-        If CheckBox_Wed2.Checked = True Then ec4 = ec4 + 2
-        If CheckBox_Wed3.Checked = True Then ec4 = ec4 + 4
-        If CheckBox_Wed4.Checked = True Then ec4 = ec4 + 8
-        If CheckBox_Wed5.Checked = True Then ec4 = ec4 + 16
-        rs.Wed = ec4
+        If CheckBox_Wed1.Checked = True Then lng_Wed = 1
+        If CheckBox_Wed2.Checked = True Then lng_Wed = lng_Wed + 2
+        If CheckBox_Wed3.Checked = True Then lng_Wed = lng_Wed + 4
+        If CheckBox_Wed4.Checked = True Then lng_Wed = lng_Wed + 8
+        If CheckBox_Wed5.Checked = True Then lng_Wed = lng_Wed + 16
+        rs.Wed = lng_Wed
 
-        If CheckBox_Thu1.Checked = True Then ec5 = 1
-        If CheckBox_Thu2.Checked = True Then ec5 = ec5 + 2
-        If CheckBox_Thu3.Checked = True Then ec5 = ec5 + 4
-        If CheckBox_Thu4.Checked = True Then ec5 = ec5 + 8
-        If CheckBox_Thu5.Checked = True Then ec5 = ec5 + 16
-        rs.Thu = ec5
+        If CheckBox_Thu1.Checked = True Then lng_Thu = 1
+        If CheckBox_Thu2.Checked = True Then lng_Thu = lng_Thu + 2
+        If CheckBox_Thu3.Checked = True Then lng_Thu = lng_Thu + 4
+        If CheckBox_Thu4.Checked = True Then lng_Thu = lng_Thu + 8
+        If CheckBox_Thu5.Checked = True Then lng_Thu = lng_Thu + 16
+        rs.Thu = lng_Thu
 
-        If CheckBox_Fri1.Checked = True Then ec6 = 1
-        If CheckBox_Fri2.Checked = True Then ec6 = ec6 + 2
-        If CheckBox_Fri3.Checked = True Then ec6 = ec6 + 4
-        If CheckBox_Fri4.Checked = True Then ec6 = ec6 + 8
-        If CheckBox_Fri5.Checked = True Then ec6 = ec6 + 16
-        rs.Fri = ec6
+        If CheckBox_Fri1.Checked = True Then lng_Fri = 1
+        If CheckBox_Fri2.Checked = True Then lng_Fri = lng_Fri + 2
+        If CheckBox_Fri3.Checked = True Then lng_Fri = lng_Fri + 4
+        If CheckBox_Fri4.Checked = True Then lng_Fri = lng_Fri + 8
+        If CheckBox_Fri5.Checked = True Then lng_Fri = lng_Fri + 16
+        rs.Fri = lng_Fri
 
-        If CheckBox_Sat1.Checked = True Then ec8 = 1
-        If CheckBox_Sat2.Checked = True Then ec8 = ec8 + 2
-        If CheckBox_Sat3.Checked = True Then ec8 = ec8 + 4
-        If CheckBox_Sat4.Checked = True Then ec8 = ec8 + 8
-        If CheckBox_Sat5.Checked = True Then ec8 = ec8 + 16
-        rs.Sat = ec8
+        If CheckBox_Sat1.Checked = True Then lng_Sat = 1
+        If CheckBox_Sat2.Checked = True Then lng_Sat = lng_Sat + 2
+        If CheckBox_Sat3.Checked = True Then lng_Sat = lng_Sat + 4
+        If CheckBox_Sat4.Checked = True Then lng_Sat = lng_Sat + 8
+        If CheckBox_Sat5.Checked = True Then lng_Sat = lng_Sat + 16
+        rs.Sat = lng_Sat
 
         '----------------------------------------------------------------------------
     End Sub

@@ -5,7 +5,7 @@ Partial Public Class Dialog_EditToDo
 #Region " 各コントロールから、くり返し設定データへ 代入 "
     Private Sub Repeat_CheckBox_To_RS(ByRef rs As rs_Schedule)
         Dim int_nAR1 As Integer
-        Dim lng_Temp1 As Long
+        Dim lng_Month As Long
         ' Each weekday mask holds one bit per week box: box 1 is bit 0, up to box 5 at bit 4.
         ' Boxes 1 and 3 give 1 + 4 = 5, and all five give 31.
         Dim lng_Sun As Long = 0
@@ -43,22 +43,22 @@ Partial Public Class Dialog_EditToDo
             rs.WeekCheck = 0
         End If
         ' Month mask: CheckBox_M1 is bit 0, up to CheckBox_M12 at bit 11. M1 and M3 give 1 + 4 =
-        ' 5, and all twelve give 4095. lng_Temp1 starts at 0 on each call, so an unchecked M1
+        ' 5, and all twelve give 4095. lng_Month starts at 0 on each call, so an unchecked M1
         ' leaves bit 0 clear.
-        If CheckBox_M1.Checked Then lng_Temp1 = 1
-        If CheckBox_M2.Checked Then lng_Temp1 = lng_Temp1 + 2
-        If CheckBox_M3.Checked Then lng_Temp1 = lng_Temp1 + 4
-        If CheckBox_M4.Checked Then lng_Temp1 = lng_Temp1 + 8
-        If CheckBox_M5.Checked Then lng_Temp1 = lng_Temp1 + 16
-        If CheckBox_M6.Checked Then lng_Temp1 = lng_Temp1 + 32
-        If CheckBox_M7.Checked Then lng_Temp1 = lng_Temp1 + 64
-        If CheckBox_M8.Checked Then lng_Temp1 = lng_Temp1 + 128
-        If CheckBox_M9.Checked Then lng_Temp1 = lng_Temp1 + 256
-        If CheckBox_M10.Checked Then lng_Temp1 = lng_Temp1 + 512
-        If CheckBox_M11.Checked Then lng_Temp1 = lng_Temp1 + 1024
-        If CheckBox_M12.Checked Then lng_Temp1 = lng_Temp1 + 2048
+        If CheckBox_M1.Checked Then lng_Month = 1
+        If CheckBox_M2.Checked Then lng_Month = lng_Month + 2
+        If CheckBox_M3.Checked Then lng_Month = lng_Month + 4
+        If CheckBox_M4.Checked Then lng_Month = lng_Month + 8
+        If CheckBox_M5.Checked Then lng_Month = lng_Month + 16
+        If CheckBox_M6.Checked Then lng_Month = lng_Month + 32
+        If CheckBox_M7.Checked Then lng_Month = lng_Month + 64
+        If CheckBox_M8.Checked Then lng_Month = lng_Month + 128
+        If CheckBox_M9.Checked Then lng_Month = lng_Month + 256
+        If CheckBox_M10.Checked Then lng_Month = lng_Month + 512
+        If CheckBox_M11.Checked Then lng_Month = lng_Month + 1024
+        If CheckBox_M12.Checked Then lng_Month = lng_Month + 2048
         ' WeekMonth and the weekday masks are stored whatever CheckBox_Week shows.
-        rs.WeekMonth = lng_Temp1
+        rs.WeekMonth = lng_Month
         '
         If CheckBox_Sun1.Checked Then lng_Sun = 1
         If CheckBox_Sun2.Checked Then lng_Sun = lng_Sun + 2

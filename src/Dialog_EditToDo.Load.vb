@@ -239,7 +239,8 @@ Partial Public Class Dialog_EditToDo
     ''' whatever state it already has.
     ''' </summary>
     Private Sub Repeat_CheckBox_Set(ByVal rs As rs_Schedule)
-        Dim W_Week As Long
+        Dim W_Month As Long
+        Dim W_Sun As Long
         Dim W_Mon As Long
         Dim W_Tue As Long
         Dim W_Wed As Long
@@ -273,66 +274,66 @@ Partial Public Class Dialog_EditToDo
 
 
         '月
-        W_Week = rs.WeekMonth
+        W_Month = rs.WeekMonth
         ' A nonzero And result converts to True, so any set bit checks the box.
-        If W_Week And 1 Then
+        If W_Month And 1 Then
             CheckBox_M1.Checked = True
         End If
-        If W_Week And 2 Then
+        If W_Month And 2 Then
             CheckBox_M2.Checked = True
         End If
-        If W_Week And 4 Then
+        If W_Month And 4 Then
             CheckBox_M3.Checked = True
         End If
-        If W_Week And 8 Then
+        If W_Month And 8 Then
             CheckBox_M4.Checked = True
         End If
-        If W_Week And 16 Then
+        If W_Month And 16 Then
             CheckBox_M5.Checked = True
         End If
-        If W_Week And 32 Then
+        If W_Month And 32 Then
             CheckBox_M6.Checked = True
         End If
-        If W_Week And 64 Then
+        If W_Month And 64 Then
             CheckBox_M7.Checked = True
         End If
-        If W_Week And 128 Then
+        If W_Month And 128 Then
             CheckBox_M8.Checked = True
         End If
-        If W_Week And 256 Then
+        If W_Month And 256 Then
             CheckBox_M9.Checked = True
         End If
-        If W_Week And 512 Then
+        If W_Month And 512 Then
             CheckBox_M10.Checked = True
         End If
-        If W_Week And 1024 Then
+        If W_Month And 1024 Then
             CheckBox_M11.Checked = True
         End If
-        If W_Week And 2048 Then
+        If W_Month And 2048 Then
             CheckBox_M12.Checked = True
         End If
-        If W_Week = 4095 Then
+        If W_Month = 4095 Then
             CheckBox_M0.Checked = True
         End If
 
         '曜日
-        W_Week = rs.Sun
-        If W_Week And 1 Then
+        W_Sun = rs.Sun
+        If W_Sun And 1 Then
             CheckBox_Sun1.Checked = True
         End If
-        If W_Week And 2 Then
+        If W_Sun And 2 Then
             CheckBox_Sun2.Checked = True
         End If
-        If W_Week And 4 Then
+        If W_Sun And 4 Then
             CheckBox_Sun3.Checked = True
         End If
-        If W_Week And 8 Then
+        If W_Sun And 8 Then
             CheckBox_Sun4.Checked = True
         End If
-        If W_Week And 16 Then
+        If W_Sun And 16 Then
             CheckBox_Sun5.Checked = True
         End If
-        If W_Week = 31 Then
+        If W_Sun = 31 Then
             CheckBox_Sun0.Checked = True
         End If
 
