@@ -4,7 +4,7 @@ Partial Public Class Dialog_EditToDo
     Inherits System.Windows.Forms.Form
 #Region " 各コントロールから、くり返し設定データへ 代入 "
     Private Sub Repeat_CheckBox_To_RS(ByRef rs As rs_Schedule)
-        Dim int_nAR1 As Integer
+        Dim int_Cycle As Integer
         Dim lng_Month As Long
         ' Each weekday mask holds one bit per week box: box 1 is bit 0, up to box 5 at bit 4.
         ' Boxes 1 and 3 give 1 + 4 = 5, and all five give 31.
@@ -31,9 +31,9 @@ Partial Public Class Dialog_EditToDo
         End If
         ' Val gives 0 for empty or non-numeric text, so the cycle falls back to 1. The stored
         ' cycle is never below 1.
-        int_nAR1 = Val(TextBox_ARepeat.Text)
-        If int_nAR1 < 1 Then int_nAR1 = 1
-        rs.Cycle = int_nAR1
+        int_Cycle = Val(TextBox_ARepeat.Text)
+        If int_Cycle < 1 Then int_Cycle = 1
+        rs.Cycle = int_Cycle
         ' SelectedIndex is stored as it is, which is -1 when no unit is selected.
         rs.Unit = ComboBox_ARepeat.SelectedIndex
         '
