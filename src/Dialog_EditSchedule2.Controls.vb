@@ -295,10 +295,10 @@ Partial Public Class Dialog_EditSchedule2
         x0 = CursorStart.DX
         y0 = CursorStart.DY + 4
         ' The bar leaves room for both marker boxes plus a 4 px margin. For example, a 604 px box
-        ' with DX 60 for each marker gives w1 480 and tw1 20 px per hour.
+        ' with DX 60 for each marker gives w1 480 and sng_HourWidth 20 px per hour.
         w1 = PBox_img.Width - CursorStart.DX - CursorEnd.DX - 4
         h0 = 10
-        Dim tw1 As Single = w1 / 24
+        Dim sng_HourWidth As Single = w1 / 24
         g.FillRectangle(Brushes.LightGreen, x0, y0, w1, h0)
         g.FillRectangle(Brushes.LightGreen, x0, y0 + h0 + 14, w1, h0)
         '枠の日付
@@ -309,7 +309,7 @@ Partial Public Class Dialog_EditSchedule2
         g.DrawString(str2, ft, Brushes.Black, 4, y0 + h0 + 14)
         '目盛
         For i = 0 To 24
-            xw = tw1 * i + x0
+            xw = sng_HourWidth * i + x0
             g.DrawString(CStr(i), ft, Brushes.Black, xw, y0 + h0 + 2)
         Next
         '------------------------------------
@@ -317,12 +317,13 @@ Partial Public Class Dialog_EditSchedule2
         minute = rs_S.StartTime.Minute
         ' CursorStart.X has no x0 added because the start marker box is DX wide and its right edge
         ' at X + DX, where DX equals x0, is the start time. The end marker box starts at its time
-        ' instead. For example, with DX 60 and tw1 20, 09:30 gives X 190 and a time line at 250.
-        CursorStart.X = (hour + minute / 60) * tw1
+        ' instead. For example, with DX 60 and sng_HourWidth 20, 09:30 gives X 190 and a time
+        ' line at 250.
+        CursorStart.X = (hour + minute / 60) * sng_HourWidth
         CursorStart.str_Time = Strings.Right("0" & dat_P.Day, 2) & "日 " & Strings.Right("0" & hour, 2) & ":" & Strings.Right("0" & minute, 2)
         hour = rs_S.EndTime.Hour
         minute = rs_S.EndTime.Minute
-        CursorEnd.X = (hour + minute / 60) * tw1 + x0
+        CursorEnd.X = (hour + minute / 60) * sng_HourWidth + x0
         If rs_S.StartTime.Date < (rs_S.EndTime.Date) Then
             ' An end on any later date puts the end marker below the second row. With the
             ' Cursor_Init sizes this is 2 + 20 + 28 + 4 = 54, while row two spans 42 to 52. The
@@ -367,7 +368,7 @@ Partial Public Class Dialog_EditSchedule2
         g.DrawRectangle(Pens.Gray, x0, y0 + h0 + 14, w1, h0)
         '破線
         For i = 0 To 24
-            xw = tw1 * i + x0
+            xw = sng_HourWidth * i + x0
             g.DrawLine(Pens.Gray, xw, y0, xw, y0 + h0 * 2 + 14)
         Next
 
