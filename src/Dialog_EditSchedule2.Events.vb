@@ -10,12 +10,12 @@ Partial Public Class Dialog_EditSchedule2
     End Structure
 
     Private Sub Button_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_OK.Click
-        Dim lng_ID As Long
+        Dim lng_MaxRecCnt As Long
         Dim dat_Up As Date
         Dim lng_C As Long = 0
         ' Val gives 0 for empty or non-numeric text. The value is a number of minutes before
         ' StartTime; negative values are clamped to 0 below.
-        Dim lng_Repeat As Integer = Val(TextBox_Fusen.Text)
+        Dim int_AlarmLead As Integer = Val(TextBox_Fusen.Text)
         Dim int_F As Integer = 0
 
         ' Timer handling is held off while the entry is saved. It is switched back on, and
@@ -45,7 +45,7 @@ Partial Public Class Dialog_EditSchedule2
         ' Only the date part is kept; the picker's time of day is dropped.
         dat_Up = CDate(DateTimePicker_UpdateDate.Value).Date
 
-        If lng_Repeat < 0 Then lng_Repeat = 0
+        If int_AlarmLead < 0 Then int_AlarmLead = 0
 
         rs_S.Memo = Trim(TextBox_Memo.Text)
         rs_S.ToDoBaseDate = rs_S.StartTime.Date
@@ -86,7 +86,7 @@ Partial Public Class Dialog_EditSchedule2
         rs_S.FBackColor = rs_S.BackColor '付箋色は背景色と同じにする(20110517)
         ' This uses the value after clamping. For example, a start of 10:00 with "15" in
         ' TextBox_Fusen gives an alarm at 9:45, and "-5" gives 10:00.
-        rs_S.AlarmTime1 = rs_S.StartTime.AddMinutes(-lng_Repeat)
+        rs_S.AlarmTime1 = rs_S.StartTime.AddMinutes(-int_AlarmLead)
 
         ' The note's position and size are read into rs_S before the note is deleted, so the
         ' rewritten entry keeps them. This delete passes 0, while Cancel and Delete pass
@@ -100,16 +100,16 @@ Partial Public Class Dialog_EditSchedule2
         ' the stored units are still in place.
         If Me.int_G_Kind = 0 Then
             If rs_S.SRepeatCheck > 0 Then
-                ' This first call passes 1. Here it is used for the count it leaves in lng_ID: 0
-                ' aborts, 1 asks for confirmation, and more than 3000 aborts.
-                Call DB_Schedule_Unit_RepeatWrite(1, lng_ID, rs_S, int_F, dat_Up)
-                If lng_ID = 0 Then
+                ' This first call passes 1. Here it is used for the count it leaves in
+                ' lng_MaxRecCnt: 0 aborts, 1 asks for confirmation, and more than 3000 aborts.
+                Call DB_Schedule_Unit_RepeatWrite(1, lng_MaxRecCnt, rs_S, int_F, dat_Up)
+                If lng_MaxRecCnt = 0 Then
                     Call MsgBox("くり返し期間内に、くり返し条件に該当する日が１日もありません。", MsgBoxStyle.Exclamation, Me.Text)
                     bol_G_TimerAck = True
                     Exit Sub
                 End If
                 ' The single-day confirmation is skipped when CheckBox_Updatemethod is checked.
-                If lng_ID = 1 And CheckBox_Updatemethod.Checked = False Then
+                If lng_MaxRecCnt = 1 And CheckBox_Updatemethod.Checked = False Then
                     If MessageBox.Show("くり返し期間内に、くり返し条件に該当する日が１日しかありません。" & vbCrLf & _
                                        "このスケジュールを設定しますか？", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) _
                                        = Windows.Forms.DialogResult.Cancel Then
@@ -117,8 +117,8 @@ Partial Public Class Dialog_EditSchedule2
                         Exit Sub
                     End If
                 End If
-                If lng_ID > 3000 Then
-                    Call MsgBox("くり返し数が " & lng_ID & "個となっています。　くり返し数を" & 3000 & "個以下にしてください。", MsgBoxStyle.Exclamation, Me.Text)
+                If lng_MaxRecCnt > 3000 Then
+                    Call MsgBox("くり返し数が " & lng_MaxRecCnt & "個となっています。　くり返し数を" & 3000 & "個以下にしてください。", MsgBoxStyle.Exclamation, Me.Text)
                     bol_G_TimerAck = True
                     Exit Sub
                 End If
@@ -127,7 +127,7 @@ Partial Public Class Dialog_EditSchedule2
             ' are written again with mode 0. int_F and dat_Up are passed to both unit calls.
             Call DB_Schedule_Unit_AllDelete(rs_S.Schedule_ID, int_F, dat_Up, lng_C)
             Call DB_Schedule_Write(0, rs_S, 0)
-            Call DB_Schedule_Unit_RepeatWrite(0, lng_ID, rs_S, int_F, dat_Up)
+            Call DB_Schedule_Unit_RepeatWrite(0, lng_MaxRecCnt, rs_S, int_F, dat_Up)
         Else
             Call DB_Schedule_Write(1, rs_S, 0)
         End If
@@ -607,21 +607,21 @@ Partial Public Class Dialog_EditSchedule2
                 Call Form_Start.Fusen_Delete(lng_G_Fusen_ID, int_G_Fusen_UnDelete, 0)
             End If
             If Me.int_G_Kind = 0 Then
-                Dim lng_ID As Long
+                Dim lng_MaxRecCnt As Long
 
-                ' The schedule row itself is deleted only when the call leaves lng_ID at 0.
-                Call DB_Schedule_Unit_AllDelete(rs_S.Schedule_ID, int_F, dat_Up, lng_ID)
-                If lng_ID = 0 Then
+                ' The schedule row itself is deleted only when the call leaves lng_MaxRecCnt at 0.
+                Call DB_Schedule_Unit_AllDelete(rs_S.Schedule_ID, int_F, dat_Up, lng_MaxRecCnt)
+                If lng_MaxRecCnt = 0 Then
                     Call DB_Schedule_Delete(rs_S.Schedule_ID)
                 End If
             Else
-                Dim lng_ID As Long
+                Dim lng_UnitCount As Long
 
                 ' One unit is removed, and the schedule row is dropped once the remaining unit
                 ' count reaches 0.
                 Call DB_Schedule_Unit_Delete(rs_S.Unit_ID)
-                Call DB_Schedule_Unit_Count(rs_S.Schedule_ID, lng_ID)
-                If lng_ID = 0 Then
+                Call DB_Schedule_Unit_Count(rs_S.Schedule_ID, lng_UnitCount)
+                If lng_UnitCount = 0 Then
                     Call DB_Schedule_Delete(rs_S.Schedule_ID)
                 End If
             End If

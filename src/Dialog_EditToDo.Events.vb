@@ -454,7 +454,7 @@ Partial Public Class Dialog_EditToDo
     Private Sub Button_Delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Delete.Click
         Dim int_Ret As Integer
         Dim dat_UpdateDate As Date
-        Dim lng_Temp1 As Long
+        Dim lng_UnitCount As Long
         Dim lng_MaxRecCnt As Long
         Dim int_Temp1 As Integer
         '
@@ -491,8 +491,8 @@ Partial Public Class Dialog_EditToDo
                 End If
             Else
                 Call DB_Schedule_Unit_Delete(rs_T.Unit_ID)              'スケジュールテーブルの、指定ユニットデータを 削除
-                Call DB_Schedule_Unit_Count(rs_T.Schedule_ID, lng_Temp1)
-                If lng_Temp1 = 0 Then
+                Call DB_Schedule_Unit_Count(rs_T.Schedule_ID, lng_UnitCount)
+                If lng_UnitCount = 0 Then
                     Call DB_Schedule_Delete(rs_T.Schedule_ID)                    'スケジュールテーブルを、指定IDで削除
                 End If
             End If
