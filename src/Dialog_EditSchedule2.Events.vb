@@ -101,7 +101,8 @@ Partial Public Class Dialog_EditSchedule2
         If Me.int_G_Kind = 0 Then
             If rs_S.SRepeatCheck > 0 Then
                 ' This first call passes 1. Here it is used for the count it leaves in
-                ' lng_MaxRecCnt: 0 aborts, 1 asks for confirmation, and more than 3000 aborts.
+                ' lng_MaxRecCnt: 0 aborts, 1 asks for confirmation, and more than lng_G_RepeatLimit
+                ' aborts.
                 Call DB_Schedule_Unit_RepeatWrite(1, lng_MaxRecCnt, rs_S, int_F, dat_Up)
                 If lng_MaxRecCnt = 0 Then
                     Call MsgBox("くり返し期間内に、くり返し条件に該当する日が１日もありません。", MsgBoxStyle.Exclamation, Me.Text)
@@ -117,8 +118,8 @@ Partial Public Class Dialog_EditSchedule2
                         Exit Sub
                     End If
                 End If
-                If lng_MaxRecCnt > 3000 Then
-                    Call MsgBox("くり返し数が " & lng_MaxRecCnt & "個となっています。　くり返し数を" & 3000 & "個以下にしてください。", MsgBoxStyle.Exclamation, Me.Text)
+                If lng_MaxRecCnt > lng_G_RepeatLimit Then
+                    Call MsgBox("くり返し数が " & lng_MaxRecCnt & "個となっています。　くり返し数を" & lng_G_RepeatLimit & "個以下にしてください。", MsgBoxStyle.Exclamation, Me.Text)
                     bol_G_TimerAck = True
                     Exit Sub
                 End If

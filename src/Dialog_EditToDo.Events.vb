@@ -396,9 +396,9 @@ Partial Public Class Dialog_EditToDo
                         bol_G_TimerAck = True
                         Exit Sub
                     End If
-                ElseIf lng_MaxRecCnt > 3000 Then   'スケジュール作成数が多すぎる時
+                ElseIf lng_MaxRecCnt > lng_G_RepeatLimit Then   'スケジュール作成数が多すぎる時
                     Call MsgBox("くり返し数が " & lng_MaxRecCnt & "個となっています。　くり返し数を" & _
-                                3000 & "個以下にしてください。", MsgBoxStyle.Exclamation, Me.Text)
+                                lng_G_RepeatLimit & "個以下にしてください。", MsgBoxStyle.Exclamation, Me.Text)
                     bol_G_TimerAck = True
                     Exit Sub
                 End If
