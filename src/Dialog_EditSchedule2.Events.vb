@@ -43,7 +43,7 @@ Partial Public Class Dialog_EditSchedule2
         End If
 
         ' Only the date part is kept; the picker's time of day is dropped.
-        dat_Up = CDate(DateTimePicker_UpdateDate.Value).Date
+        dat_Up = DateTimePicker_UpdateDate.Value.Date
 
         If int_AlarmLead < 0 Then int_AlarmLead = 0
 
@@ -580,13 +580,13 @@ Partial Public Class Dialog_EditSchedule2
         ' The prompt warns that every repeated occurrence goes only for int_G_Kind 0 with
         ' repetition checked.
         If Me.int_G_Kind = 0 And Me.CheckBox_Repeat.Checked Then
-            int_S = CInt(MsgBox("スケジュールを削除しますか？" & vbCrLf & vbCrLf & "※くり返し設定されていたスケジュール全てが削除されます", MsgBoxStyle.OkCancel, "スケジュールの削除"))
+            int_S = MsgBox("スケジュールを削除しますか？" & vbCrLf & vbCrLf & "※くり返し設定されていたスケジュール全てが削除されます", MsgBoxStyle.OkCancel, "スケジュールの削除")
         Else
-            int_S = CInt(MsgBox("スケジュールを１件削除しますか？", MsgBoxStyle.OkCancel, "スケジュールの削除"))
+            int_S = MsgBox("スケジュールを１件削除しますか？", MsgBoxStyle.OkCancel, "スケジュールの削除")
         End If
-        dat_Up = CDate(DateTimePicker_UpdateDate.Value).Date
-        ' MsgBox returns 1 for OK; Cancel leaves everything unchanged.
-        If int_S = 1 Then
+        dat_Up = DateTimePicker_UpdateDate.Value.Date
+        ' Cancel leaves everything unchanged.
+        If int_S = MsgBoxResult.Ok Then
             ' The update method is stored the same way as in Button_OK_Click, before anything is
             ' deleted.
             If CheckBox_Updatemethod.Visible Then '繰り返し用スケジュール更新[20131121]

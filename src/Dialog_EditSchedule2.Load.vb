@@ -25,19 +25,19 @@ Partial Public Class Dialog_EditSchedule2
         ' always have a key and fall back to their defaults.
         cc = Registry.CurrentUser.OpenSubKey(str_G_Reg & lng_G_Ver, True)
         If cc Is Nothing Then cc = Registry.CurrentUser.CreateSubKey(str_G_Reg & lng_G_Ver)
-        lng_Color = CLng(cc.GetValue("Schedule_Color", (System.Drawing.ColorTranslator.ToWin32(col_BC(5)))))
+        lng_Color = cc.GetValue("Schedule_Color", (System.Drawing.ColorTranslator.ToWin32(col_BC(5))))
         ' Only values from 0 to &HFFFFFF are used as a colour. Anything else keeps the default
         ' col_BC(5).
         If (&H0& <= lng_Color And lng_Color <= &HFFFFFF) Then
-            col = System.Drawing.ColorTranslator.FromWin32(CInt(lng_Color))
+            col = System.Drawing.ColorTranslator.FromWin32(lng_Color)
         End If
-        int_G_Updatemethod = CInt(cc.GetValue("Updatemethod", 0))
+        int_G_Updatemethod = cc.GetValue("Updatemethod", 0)
         cc.Close()
         int_G_Kind = int_Kind
         lng_G_ID = lng_ID
         ' Rounds the minute down to a ten-minute step and drops the seconds. For example, 14:37:25
         ' gives Int(3.7) * 10 = 30, so the result is 14:30:00.
-        int_Min = CInt(Int(dat_PickUp.Minute / 10) * 10)
+        int_Min = Int(dat_PickUp.Minute / 10) * 10
         dat_PickUp = New Date(dat_PickUp.Year, dat_PickUp.Month, dat_PickUp.Day, dat_PickUp.Hour, int_Min, 0)
         ' The date part only. It later becomes DateTimePicker_UpdateDate.Value, so it must hold a
         ' real date and not a cleared value.

@@ -463,7 +463,7 @@ Partial Public Class Dialog_EditToDo
         Dim cc As RegistryKey
         cc = Registry.CurrentUser.OpenSubKey(str_G_Reg & lng_G_Ver, True)
         If cc Is Nothing Then cc = Registry.CurrentUser.CreateSubKey(str_G_Reg & lng_G_Ver)
-        int_G_Updatemethod = CInt(cc.GetValue("Updatemethod", 0))
+        int_G_Updatemethod = cc.GetValue("Updatemethod", 0)
         cc.Close()
         int_G_Kind = int_Kind
         lng_G_ID = lng_ID
