@@ -127,13 +127,13 @@ Partial Public Class Dialog_EditToDo
     Private Sub ComboBox_Priority_Set(ByVal lng_Prioritey As Long)
 
         Select Case lng_Prioritey
-            Case 10
+            Case int_GConst_PriorityA
                 ComboBox_Priority.SelectedIndex = 0
-            Case 20
+            Case int_GConst_PriorityB
                 ComboBox_Priority.SelectedIndex = 1
-            Case 30
+            Case int_GConst_PriorityC
                 ComboBox_Priority.SelectedIndex = 2
-            Case 40
+            Case int_GConst_PriorityD
                 ComboBox_Priority.SelectedIndex = 3
             Case Else
                 ComboBox_Priority.SelectedIndex = 4
@@ -145,20 +145,18 @@ Partial Public Class Dialog_EditToDo
     ''' unchanged.
     ''' </summary>
     Private Sub Priority_Set(ByRef lng_Prioritey As Long)
-        Dim int_W As Integer
 
-        int_W = ComboBox_Priority.SelectedIndex
-        Select Case int_W
+        Select Case ComboBox_Priority.SelectedIndex
             Case 0
-                lng_Prioritey = 10
+                lng_Prioritey = int_GConst_PriorityA
             Case 1
-                lng_Prioritey = 20
+                lng_Prioritey = int_GConst_PriorityB
             Case 2
-                lng_Prioritey = 30
+                lng_Prioritey = int_GConst_PriorityC
             Case 3
-                lng_Prioritey = 40
+                lng_Prioritey = int_GConst_PriorityD
             Case 4
-                lng_Prioritey = 100
+                lng_Prioritey = int_GConst_PriorityBase
         End Select
 
     End Sub
