@@ -509,24 +509,24 @@ Partial Public Class Dialog_EditToDo
         '終パレットインデックス番号を 取得
         Dim col1 As Color
         Dim int1 As Integer
-        Dim reciX As Single
-        Dim reciY As Single
-        Dim recX_Val As Integer
-        Dim recY_Val As Integer
+        Dim W_Width As Single
+        Dim W_Height As Single
+        Dim int_Col As Integer
+        Dim int_Row As Integer
         '
-        reciX = (PBox_Color_img.Width - 4) / 5
-        reciY = (PBox_Color_img.Height - 4) / 2
-        recX_Val = Int(e.X / reciX)
-        recY_Val = Int(e.Y / reciY)
+        W_Width = (PBox_Color_img.Width - 4) / 5
+        W_Height = (PBox_Color_img.Height - 4) / 2
+        int_Col = Int(e.X / W_Width)
+        int_Row = Int(e.Y / W_Height)
         ' Points in the margin or past the last cell are clamped into the grid. For example, e.X =
         ' 102 gives column 5, which is kept as 4.
-        If recX_Val < 0 Then recX_Val = 0
-        If recX_Val > 4 Then recX_Val = 4
-        If recY_Val < 0 Then recY_Val = 0
-        If recY_Val > 1 Then recY_Val = 1
+        If int_Col < 0 Then int_Col = 0
+        If int_Col > 4 Then int_Col = 4
+        If int_Row < 0 Then int_Row = 0
+        If int_Row > 1 Then int_Row = 1
         ' The index runs 0 to 9, row by row: column 2 in row 1 gives 2 + 1 * 5 = 7, which selects
         ' an entry of col_BC.
-        int1 = recX_Val + recY_Val * 5
+        int1 = int_Col + int_Row * 5
         rs_T.BackColor = col_BC(int1)
         Call Color_Tran(col_BC(int1), col1)
         Call Color_Tran(col1, col1)
@@ -540,20 +540,20 @@ Partial Public Class Dialog_EditToDo
     End Sub
     Private Sub PictureBox_Color_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox_Color.MouseMove
         Dim int1 As Integer
-        Dim reciX As Single
-        Dim reciY As Single
-        Dim recX_Val As Integer
-        Dim recY_Val As Integer
+        Dim W_Width As Single
+        Dim W_Height As Single
+        Dim int_Col As Integer
+        Dim int_Row As Integer
         '
-        reciX = (PBox_Color_img.Width - 4) / 5
-        reciY = (PBox_Color_img.Height - 4) / 2
-        recX_Val = Int(e.X / reciX)
-        recY_Val = Int(e.Y / reciY)
-        If recX_Val < 0 Then recX_Val = 0
-        If recX_Val > 4 Then recX_Val = 4
-        If recY_Val < 0 Then recY_Val = 0
-        If recY_Val > 1 Then recY_Val = 1
-        int1 = recX_Val + recY_Val * 5
+        W_Width = (PBox_Color_img.Width - 4) / 5
+        W_Height = (PBox_Color_img.Height - 4) / 2
+        int_Col = Int(e.X / W_Width)
+        int_Row = Int(e.Y / W_Height)
+        If int_Col < 0 Then int_Col = 0
+        If int_Col > 4 Then int_Col = 4
+        If int_Row < 0 Then int_Row = 0
+        If int_Row > 1 Then int_Row = 1
+        int1 = int_Col + int_Row * 5
         Call Draw_ColorPalet(PictureBox_Color, rs_T.BackColor, int1)
     End Sub
     Private Sub PictureBox_Color_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox_Color.Paint
