@@ -120,10 +120,10 @@ Partial Public Class Dialog_EditSchedule2
             Call Repeat_CheckBox_Set(rs_S)
         Else
             Me.Panel1.Visible = False
-            Me.Height = (Me.PictureBox_TrackBar.Top + Me.PictureBox_TrackBar.Height) + 7 * 10
-            Me.Button_OK.Top = (Me.PictureBox_TrackBar.Top + Me.PictureBox_TrackBar.Height) + 1 * 10
-            Me.Button_Cancel.Top = (Me.PictureBox_TrackBar.Top + Me.PictureBox_TrackBar.Height) + 1 * 10
-            Me.Button_Delete.Top = (Me.PictureBox_TrackBar.Top + Me.PictureBox_TrackBar.Height) + 1 * 10
+            Me.Height = (Me.PictureBox_TrackBar.Top + Me.PictureBox_TrackBar.Height) + 70
+            Me.Button_OK.Top = (Me.PictureBox_TrackBar.Top + Me.PictureBox_TrackBar.Height) + 10
+            Me.Button_Cancel.Top = (Me.PictureBox_TrackBar.Top + Me.PictureBox_TrackBar.Height) + 10
+            Me.Button_Delete.Top = (Me.PictureBox_TrackBar.Top + Me.PictureBox_TrackBar.Height) + 10
             Me.Button_Delete.Left = Me.Button_OK.Left - Me.Button_Delete.Width - 20
         End If
         dat_G_Cal = rs_S.StartTime.Date
