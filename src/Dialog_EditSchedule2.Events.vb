@@ -16,7 +16,7 @@ Partial Public Class Dialog_EditSchedule2
         ' Val gives 0 for empty or non-numeric text. The value is a number of minutes before
         ' StartTime; negative values are clamped to 0 below.
         Dim int_AlarmLead As Integer = Val(TextBox_Fusen.Text)
-        Dim int_F As Integer = 0
+        Dim int_UpdateMode As Integer = 0
 
         ' Timer handling is held off while the entry is saved. It is switched back on, and
         ' TimeCheck is run for the current time, after the redraw at the end; a refused entry
@@ -24,8 +24,8 @@ Partial Public Class Dialog_EditSchedule2
         bol_G_TimerAck = False
         If bol_G_Trace Then zlog("Dialog_EditSchedule2 Button_OK_Click")
 
-        ' The update method is saved to the registry only while its check box is shown. int_F
-        ' stays 0 whenever the box is hidden or unchecked.
+        ' The update method is saved to the registry only while its check box is shown.
+        ' int_UpdateMode stays 0 whenever the box is hidden or unchecked.
         If CheckBox_Updatemethod.Visible Then '繰り返し用スケジュール更新[20131121]
             Dim regkey As Microsoft.Win32.RegistryKey
             regkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(str_G_Reg & lng_G_Ver, True)
@@ -35,7 +35,7 @@ Partial Public Class Dialog_EditSchedule2
 
             If CheckBox_Updatemethod.Checked Then
                 regkey.SetValue("Updatemethod", 1)
-                int_F = 1
+                int_UpdateMode = 1
             Else
                 regkey.SetValue("Updatemethod", 0)
             End If
@@ -103,7 +103,7 @@ Partial Public Class Dialog_EditSchedule2
                 ' This first call passes 1. Here it is used for the count it leaves in
                 ' lng_MaxRecCnt: 0 aborts, 1 asks for confirmation, and more than lng_G_RepeatLimit
                 ' aborts.
-                Call DB_Schedule_Unit_RepeatWrite(1, lng_MaxRecCnt, rs_S, int_F, dat_Up)
+                Call DB_Schedule_Unit_RepeatWrite(1, lng_MaxRecCnt, rs_S, int_UpdateMode, dat_Up)
                 If lng_MaxRecCnt = 0 Then
                     Call MsgBox("くり返し期間内に、くり返し条件に該当する日が１日もありません。", MsgBoxStyle.Exclamation, Me.Text)
                     bol_G_TimerAck = True
@@ -125,10 +125,11 @@ Partial Public Class Dialog_EditSchedule2
                 End If
             End If
             ' Order matters: old units go first, then the schedule row is written, then the units
-            ' are written again with mode 0. int_F and dat_Up are passed to both unit calls.
-            Call DB_Schedule_Unit_AllDelete(rs_S.Schedule_ID, int_F, dat_Up, lng_C)
+            ' are written again with mode 0. int_UpdateMode and dat_Up are passed to both unit
+            ' calls.
+            Call DB_Schedule_Unit_AllDelete(rs_S.Schedule_ID, int_UpdateMode, dat_Up, lng_C)
             Call DB_Schedule_Write(0, rs_S, 0)
-            Call DB_Schedule_Unit_RepeatWrite(0, lng_MaxRecCnt, rs_S, int_F, dat_Up)
+            Call DB_Schedule_Unit_RepeatWrite(0, lng_MaxRecCnt, rs_S, int_UpdateMode, dat_Up)
         Else
             Call DB_Schedule_Write(1, rs_S, 0)
         End If
@@ -575,7 +576,7 @@ Partial Public Class Dialog_EditSchedule2
     Private Sub Button_Delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Delete.Click
         Dim dat_Up As Date
         Dim int_S As Integer
-        Dim int_F As Integer = 0
+        Dim int_UpdateMode As Integer = 0
 
         ' The prompt warns that every repeated occurrence goes only for int_G_Kind 0 with
         ' repetition checked.
@@ -598,7 +599,7 @@ Partial Public Class Dialog_EditSchedule2
 
                 If CheckBox_Updatemethod.Checked Then
                     regkey.SetValue("Updatemethod", 1)
-                    int_F = 1
+                    int_UpdateMode = 1
                 Else
                     regkey.SetValue("Updatemethod", 0)
                 End If
@@ -611,7 +612,7 @@ Partial Public Class Dialog_EditSchedule2
                 Dim lng_MaxRecCnt As Long
 
                 ' The schedule row itself is deleted only when the call leaves lng_MaxRecCnt at 0.
-                Call DB_Schedule_Unit_AllDelete(rs_S.Schedule_ID, int_F, dat_Up, lng_MaxRecCnt)
+                Call DB_Schedule_Unit_AllDelete(rs_S.Schedule_ID, int_UpdateMode, dat_Up, lng_MaxRecCnt)
                 If lng_MaxRecCnt = 0 Then
                     Call DB_Schedule_Delete(rs_S.Schedule_ID)
                 End If

@@ -338,13 +338,13 @@ Partial Public Class Dialog_EditToDo
         Dim dat_UpdateDate As Date
         Dim lng_Temp1 As Long
         Dim lng_MaxRecCnt As Long
-        Dim int_Temp1 As Integer
+        Dim int_UpdateMode As Integer
         '
         bol_G_TimerAck = False
         '
-        int_Temp1 = 0
+        int_UpdateMode = 0
         ' The preference is saved before any check below, so it stays in the registry even when
-        ' the save is then refused. int_Temp1 becomes 1 only when the box is both visible and
+        ' the save is then refused. int_UpdateMode becomes 1 only when the box is both visible and
         ' checked.
         If CheckBox_Updatemethod.Visible = True Then
             Dim regkey As RegistryKey
@@ -356,7 +356,7 @@ Partial Public Class Dialog_EditToDo
             End If
             If CheckBox_Updatemethod.Checked Then
                 regkey.SetValue("Updatemethod", 1)
-                int_Temp1 = 1
+                int_UpdateMode = 1
             Else
                 regkey.SetValue("Updatemethod", 0)
             End If
@@ -385,7 +385,7 @@ Partial Public Class Dialog_EditToDo
                 ' The count from this call is checked before DB_Schedule_Unit_AllDelete runs. Each
                 ' of the three rejections below therefore returns before the existing units are
                 ' deleted.
-                Call DB_Schedule_Unit_RepeatWrite(1, lng_MaxRecCnt, rs_T, int_Temp1, dat_UpdateDate)
+                Call DB_Schedule_Unit_RepeatWrite(1, lng_MaxRecCnt, rs_T, int_UpdateMode, dat_UpdateDate)
                 If lng_MaxRecCnt = 0 Then '繰り返す日が１日もない時
                     Call MsgBox("くり返し期間内に、くり返し条件に該当する日が１日もありません。", MsgBoxStyle.Exclamation, Me.Text)
                     bol_G_TimerAck = True
@@ -403,14 +403,14 @@ Partial Public Class Dialog_EditToDo
                     Exit Sub
                 End If
                 ' Old units for this ID are deleted before the schedule row and the new units are
-                ' written. int_Temp1 and dat_UpdateDate carry the update-method choice to the
+                ' written. int_UpdateMode and dat_UpdateDate carry the update-method choice to the
                 ' delete as well as to the write.
-                Call DB_Schedule_Unit_AllDelete(rs_T.Schedule_ID, int_Temp1, dat_UpdateDate, lng_Temp1)       '同じＩＤの全てのユニットデータを 削除する
+                Call DB_Schedule_Unit_AllDelete(rs_T.Schedule_ID, int_UpdateMode, dat_UpdateDate, lng_Temp1)       '同じＩＤの全てのユニットデータを 削除する
                 Call DB_Schedule_Write(0, rs_T, False)      '終日予定データを 書き込む
                 ' Second pass, with mode 0, after the count above has been accepted.
-                Call DB_Schedule_Unit_RepeatWrite(0, lng_MaxRecCnt, rs_T, int_Temp1, dat_UpdateDate)
+                Call DB_Schedule_Unit_RepeatWrite(0, lng_MaxRecCnt, rs_T, int_UpdateMode, dat_UpdateDate)
             Else
-                Call DB_Schedule_Unit_AllDelete(rs_T.Schedule_ID, int_Temp1, dat_UpdateDate, lng_Temp1)       '同じＩＤの全てのユニットデータを 削除する
+                Call DB_Schedule_Unit_AllDelete(rs_T.Schedule_ID, int_UpdateMode, dat_UpdateDate, lng_Temp1)       '同じＩＤの全てのユニットデータを 削除する
                 Call DB_Schedule_Write(0, rs_T, False)      '終日予定データを 書き込む
                 ' Display order and check state are copied from the globals, so rewriting the
                 ' entry keeps them.
@@ -456,7 +456,7 @@ Partial Public Class Dialog_EditToDo
         Dim dat_UpdateDate As Date
         Dim lng_UnitCount As Long
         Dim lng_MaxRecCnt As Long
-        Dim int_Temp1 As Integer
+        Dim int_UpdateMode As Integer
         '
         If int_G_Kind = 0 And CheckBox_Repeat.Checked Then
             int_Ret = MsgBox("ＴｏＤｏを削除しますか？" & vbCrLf & vbCrLf & "※くり返し設定されていたＴｏＤｏ全てが削除されます", MsgBoxStyle.OkCancel, "ＴｏＤｏの削除")
@@ -465,7 +465,7 @@ Partial Public Class Dialog_EditToDo
         End If
         dat_UpdateDate = DateTimePicker_UpdateDate.Value.Date
         If int_Ret = MsgBoxResult.Ok Then
-            int_Temp1 = 0
+            int_UpdateMode = 0
             ' Same registry handling as in Button_OK, but it runs only after the delete is
             ' confirmed.
             If CheckBox_Updatemethod.Visible = True Then
@@ -476,7 +476,7 @@ Partial Public Class Dialog_EditToDo
                 End If
                 If CheckBox_Updatemethod.Checked Then
                     regkey.SetValue("Updatemethod", 1)
-                    int_Temp1 = 1
+                    int_UpdateMode = 1
                 Else
                     regkey.SetValue("Updatemethod", 0)
                 End If
@@ -485,7 +485,7 @@ Partial Public Class Dialog_EditToDo
             If int_G_Kind = 0 Then                  '編集モードが、通常予定(0) の時
                 ' The schedule row for this ID is deleted only when the count returned in
                 ' lng_MaxRecCnt is 0.
-                Call DB_Schedule_Unit_AllDelete(rs_T.Schedule_ID, int_Temp1, dat_UpdateDate, lng_MaxRecCnt)       '同じＩＤの全てのユニットデータを 削除する
+                Call DB_Schedule_Unit_AllDelete(rs_T.Schedule_ID, int_UpdateMode, dat_UpdateDate, lng_MaxRecCnt)       '同じＩＤの全てのユニットデータを 削除する
                 If lng_MaxRecCnt = 0 Then
                     Call DB_Schedule_Delete(rs_T.Schedule_ID)                    'スケジュールテーブルを、指定IDで削除
                 End If
