@@ -92,7 +92,7 @@ Partial Public Class Dialog_EditSchedule2
     Private lng_G_Fusen_ID As Long
 
     ''' <summary>
-    ''' This starts True for every new dialog, and nothing in this file sets it back.
+    ''' This starts True for every new dialog; Load sets it back to False when it ends.
     ''' </summary>
     Private bol_G_FormLoad As Boolean = True
 

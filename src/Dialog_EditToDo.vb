@@ -22,7 +22,7 @@ Partial Public Class Dialog_EditToDo
     Friend WithEvents Label2 As System.Windows.Forms.Label
 
     ''' <summary>
-    ''' This stays Nothing until it is assigned, so any read before then must allow for Nothing.
+    ''' Nothing gives the structure's default values; ShowDialog clears and fills it.
     ''' </summary>
     Dim rs_T As rs_Schedule = Nothing               '表示する変数
     Dim int_G_Kind As Integer                       'ToDoの種類
