@@ -341,11 +341,11 @@ Partial Public Class Form_Main
     End Sub
 
     Private Sub Draw_All(ByVal PBox As PictureBox, ByVal VSBar As VScrollBar, ByVal int_Dat_N As Integer)
-        Static bi As Boolean = False
+        Static bol_Drawing As Boolean = False
 
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub             'Add-20060210
         ' A re-entered call leaves the page being drawn in place.
-        If bi Then Exit Sub
+        If bol_Drawing Then Exit Sub
         ' Height pitch * 24 + 20 matches int_WH in Set_ScheduleBox, so every Y computed there fits
         ' in the bitmap.
         If PBox1_img0 IsNot Nothing Then PBox1_img0.Dispose()
@@ -354,13 +354,13 @@ Partial Public Class Form_Main
         PBox1_img1 = New Bitmap(PBox.Width, int_G_TimePitch * 24 + 20)          'Create Bitmap to Draw on
 
         'ﾃﾞｰﾀｰを基に、ﾋﾞｯﾄマップに描画
-        'bi Flag :=> TRUE   ( PictureBox1_Paint() を抑止 )
+        'bol_Drawing Flag :=> TRUE   ( PictureBox1_Paint() を抑止 )
         'VScrollBar1.Max の更新で PictureBox1_Paint() を使用
         '描画処理終了後に前回のVScrollBar1.Value でLine を描画
         If bol_Loading Then Exit Sub
-        ' bi blocks re-entry, because changing the scroll bar range can raise paint or scroll
-        ' events that call back here while drawing.
-        bi = True
+        ' bol_Drawing blocks re-entry, because changing the scroll bar range can raise paint or
+        ' scroll events that call back here while drawing.
+        bol_Drawing = True
         ' Two versions of the page are drawn with Draw_Scale modes 0 and 1. Schedules are drawn
         ' after the scale so they lie on top of it.
         Draw_Scale(PBox1_img0, PBox.BackColor, dat_G_Cal, int_Dat_N, 0)
@@ -370,26 +370,26 @@ Partial Public Class Form_Main
         Set_VScrollBarMax(VScrollBar1, PictureBox1)                             'Set_VScrollBar1Max() で copy complete
         lng_PBox1_OffsetY = -(VSBar.Value)
         PBox.Invalidate()
-        bi = False
+        bol_Drawing = False
     End Sub
     Private Sub Draw_ToDo_All(ByVal PBox As PictureBox, ByVal VSBar As VScrollBar, ByVal int_Dat_N As Integer)
-        Static bj As Boolean = False
+        Static bol_Drawing As Boolean = False
         Dim int_H As Integer
 
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub             'Add-20060210
-        If bj Then Exit Sub
+        If bol_Drawing Then Exit Sub
         If PBox2_img0 IsNot Nothing Then PBox2_img0.Dispose()
         If PBox2_img1 IsNot Nothing Then PBox2_img1.Dispose()
         PBox2_img0 = New Bitmap(PBox.Width, PBox.Height)                        'Create Bitmap to Draw on
         PBox2_img1 = New Bitmap(PBox.Width, PBox.Height)                        'Create Bitmap to Draw on
 
         'ﾃﾞｰﾀｰを基に、ﾋﾞｯﾄマップに描画
-        'bj Flag :=> TRUE   ( PictureBox2_Paint() を抑止 )
+        'bol_Drawing Flag :=> TRUE   ( PictureBox2_Paint() を抑止 )
         'VScrollBar2.Max の更新で PictureBox2_Paint() を使用
         '描画処理終了後に前回のVScrollBar2.Value でLine を描画
         If bol_Loading Then Exit Sub
-        ' bj guards re-entry the same way bi does in Draw_All.
-        bj = True
+        ' bol_Drawing guards re-entry the same way as in Draw_All.
+        bol_Drawing = True
         Draw_ToDo(PBox2_img0, dSet_SS, ToDoBox, dat_G_Cal, int_Dat_N)
         Draw_ToDo(PBox2_img1, dSet_SS, ToDoBox, dat_G_Cal, int_Dat_N)
         ' Here the scale is drawn after the to-do items, so it lies on top of them.
@@ -405,7 +405,7 @@ Partial Public Class Form_Main
         If lng_PBox2_OffsetY < -int_H Then lng_PBox2_OffsetY = -int_H
         VScrollBar2.Value = -lng_PBox2_OffsetY
         PBox.Invalidate()
-        bj = False
+        bol_Drawing = False
     End Sub
 #End Region
 

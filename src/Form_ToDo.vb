@@ -489,7 +489,7 @@ Public Class Form_ToDo
         Siz = New SizeF
         Dim Siz2 As SizeF
         Siz2 = New SizeF
-        Dim ZW As String
+        Dim str_Text As String
 
         Dim n1 As Long
         Dim n2 As Long
@@ -518,14 +518,14 @@ Public Class Form_ToDo
                 If Schedule_Unit_ID > 0 Then
                     dat_Unit = ToDoBox.dat_Start(n2).Date
                     If dat_P1 = dat_Unit Then
-                        ZW = ToDoBox.str_Text(n2)
+                        str_Text = ToDoBox.str_Text(n2)
 
                         ' Text wraps at the image width minus 11 (nStart is Width - 1, less 10).
                         ' Both passes must use the same width, or the drawn rows would not match
                         ' the measured height.
                         Siz2.Width = nStart - 10
                         Siz2.Height = 100000.0F
-                        Siz = g.MeasureString(ZW, Font_ToDo, Siz2, format)
+                        Siz = g.MeasureString(str_Text, Font_ToDo, Siz2, format)
 
                         Rect_S = New RectangleF(New System.Drawing.Point(0, 3), Siz)
 
@@ -561,14 +561,14 @@ Public Class Form_ToDo
                 If Schedule_Unit_ID > 0 Then
                     dat_Unit = ToDoBox.dat_Start(n2).Date
                     If dat_P1 = dat_Unit Then
-                        ZW = ToDoBox.str_Text(n2)
+                        str_Text = ToDoBox.str_Text(n2)
                         col2 = ToDoBox.col_Back(n2)
                         Call Color_Tran(col2, col3)
                         Call Color_Tran(col3, col3)
 
                         Siz2.Width = nStart - 10
                         Siz2.Height = 100000.0F
-                        Siz = g.MeasureString(ZW, Font_ToDo, Siz2, format)
+                        Siz = g.MeasureString(str_Text, Font_ToDo, Siz2, format)
 
                         DY = Siz.Height + 5
                         If DY < 18 Then DY = 18
@@ -612,9 +612,9 @@ Public Class Form_ToDo
 
                         Rect_S = New RectangleF(New System.Drawing.Point(X + 12, nHeight + 2), Siz)
                         If ToDoBox.int_ToDo_Check(n2) > 0 Then
-                            g.DrawString(ZW, Font_ToDoEnd, Brushes.Black, Rect_S, format)
+                            g.DrawString(str_Text, Font_ToDoEnd, Brushes.Black, Rect_S, format)
                         Else
-                            g.DrawString(ZW, Font_ToDo, Brushes.Black, Rect_S, format)
+                            g.DrawString(str_Text, Font_ToDo, Brushes.Black, Rect_S, format)
                         End If
 
                         g.DrawRectangle(Pens.Gray, X, nHeight, Width, DY)
@@ -714,7 +714,7 @@ Public Class Form_ToDo
         Dim n As Integer
         Dim int_Pos_Unit_Num As Integer
 
-        Dim v As String
+        Dim str_Pri As String
         Dim Width As Integer
 
         Width = PBox.Width
@@ -793,15 +793,15 @@ Public Class Form_ToDo
                     '優先度マーク
                     Select Case ToDoBox.int_SPriority(pn)
                         Case int_GConst_PriorityA
-                            v = "A "
+                            str_Pri = "A "
                         Case int_GConst_PriorityB
-                            v = "B "
+                            str_Pri = "B "
                         Case int_GConst_PriorityC
-                            v = "C "
+                            str_Pri = "C "
                         Case int_GConst_PriorityD
-                            v = "D "
+                            str_Pri = "D "
                         Case Else
-                            v = "  "
+                            str_Pri = "  "
                     End Select
 
                     ToDoBox.dat_Date(pn) = dat_P
@@ -812,11 +812,11 @@ Public Class Form_ToDo
                     ToDoBox.dat_End(pn) = dSet.Tables("t_ScheduleScope").Rows(n1).Item("EndTime")
 
                     If ToDoBox.dat_BaseDate(pn).Date < ToDoBox.dat_Start(pn).Date Then
-                        ToDoBox.str_Text(pn) = v & " " & _
+                        ToDoBox.str_Text(pn) = str_Pri & " " & _
                                                 Format(ToDoBox.dat_BaseDate(pn).Date, "yyyy/MM/dd (ddd)") & " より繰越" & vbCrLf & _
                                                 dSet.Tables("t_ScheduleScope").Rows(n1).Item("SMemo")
                     Else
-                        ToDoBox.str_Text(pn) = v & dSet.Tables("t_ScheduleScope").Rows(n1).Item("SMemo")
+                        ToDoBox.str_Text(pn) = str_Pri & dSet.Tables("t_ScheduleScope").Rows(n1).Item("SMemo")
                     End If
                     ToDoBox.col_Back(pn) = ColorTranslator.FromWin32(dSet.Tables("t_ScheduleScope").Rows(n1).Item("BackColor"))
                     ToDoBox.int_Pos(pn) = 1
