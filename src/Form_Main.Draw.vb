@@ -158,7 +158,7 @@ Partial Public Class Form_Main
 							int_Rect_DY = 18
 						End If
 
-						' The division yields a Single that rounds to even on assignment, e.g. 19
+						' The division yields a Double that rounds to even on assignment, e.g. 19
 						' / 2 gives 10 and 21 / 2 also gives 10. The lower half takes the
 						' remainder, so the halves always sum to int_Rect_DY.
 						int_Item_DY = int_Rect_DY / 2

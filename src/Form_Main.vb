@@ -65,7 +65,7 @@ Partial Public Class Form_Main
     Dim dat_G_Cal As Date = Today()
     'カレンダー表示モード　0:月　1:週　2:日
     Dim int_G_CalMode As Integer = 0
-    '表示モード 0:ToDo+Itinerary 1:ToDo 2:Itinerary
+    '表示モード 0:スケジュール+ToDo 1:スケジュール 2:ToDo 3:カレンダー
     Dim int_G_DisplayMode As Integer = 0
 
     '大カレンダー用の配列変数
